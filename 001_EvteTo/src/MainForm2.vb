@@ -1,0 +1,159 @@
+Imports System.Text
+Imports System.Xml
+
+Partial Friend NotInheritable Class MainForm2
+    Inherits System.Windows.Forms.Form
+
+#Region "Class Variables"
+
+    Private _currentFilePath As String = String.Empty
+    Private _counterLock As Object = New Object
+    Private _sessionStepLock As Object = New Object
+    Private _responseCodeLock As Object = New Object
+    Private _attemptsLock As Object = New Object
+    Private _errorCountLock As Object = New Object
+    Private _stopRequestedLock As Object = New Object
+    Private _readLock As Object = New Object
+    Private _writeLock As Object = New Object
+    Private _dataLock As Object = New Object
+    Private _outputLock As Object = New Object
+    Private _syncLock As Object = New Object
+    Private _protocolKind As Protocol = Protocol.None
+    Private _secondaryProtocol As Protocol = Protocol.None
+    Private _protocolLock As Object = New Object
+    Private _activeViewMode As ViewMode
+    Private _samplesLock As Object = New Object
+    ''' <summary>
+    ''' VB array bounds are upper bounds, so this holds 65537 entries, indices 0 through 65536.
+    ''' </summary>
+    Friend ResponseBytes(65536) As Integer
+    Private _savedLeft As Integer = -1
+    Private _savedTop As Integer = -1
+    Private _savedHeight As Integer = -1
+    Private _savedWidth As Integer = -1
+    Private _showWindow As Boolean = False
+    Private _autoConnect As Boolean = False
+    Private _stepValue As Integer = 1
+    Friend ActiveCanVariant As CanVariant
+    Private _pollTimer As New Timer
+    Private _stallCounter As Integer = _stallCounter
+    Private _includeAll As Boolean = False
+    Private _pendingRecords As New Queue
+    Friend WithEvents RefreshTimer As New Timer
+    Private _reportBuilder As New StringBuilder
+    Private _detailBuilder As New StringBuilder
+    Private _currentTableName As String = String.Empty
+    ''' <summary>
+    ''' String keys use the default case-sensitive comparer, so keys that differ only in case are
+    ''' cached as separate entries.
+    ''' </summary>
+    Private _documentCache As New Dictionary(Of String, XmlDocument)
+    Private _loadState As String = StringTable.egs(-1388884528)
+
+#End Region
+
+#Region "Controls"
+
+    Friend WithEvents OptionsGroup As GroupBox
+    Friend WithEvents PrimaryRadio As RadioButton
+    Friend WithEvents SearchBox As TextBox
+    Friend WithEvents TitleLabel As Label
+    Friend WithEvents InputBox As TextBox
+    Friend WithEvents HintLabel As Label
+    Friend WithEvents HelpTip As ToolTip
+    Friend WithEvents MenuEntry01 As MenuItem
+    Friend WithEvents MenuEntry02 As MenuItem
+    Friend WithEvents MenuEntry03 As MenuItem
+    Friend WithEvents MenuEntry04 As MenuItem
+    Friend WithEvents MenuEntry05 As MenuItem
+    Friend WithEvents MenuEntry06 As MenuItem
+    Friend WithEvents MenuEntry07 As MenuItem
+    Friend WithEvents MenuEntry08 As MenuItem
+    Friend WithEvents MenuEntry09 As MenuItem
+    Friend WithEvents MenuEntry10 As MenuItem
+    Friend WithEvents ExportCheckBox As CheckBox
+    Friend WithEvents MenuEntry11 As MenuItem
+    Friend WithEvents MenuEntry12 As MenuItem
+    Friend WithEvents AltRadio As RadioButton
+    Friend WithEvents MenuEntry13 As MenuItem
+    Friend WithEvents MenuEntry14 As MenuItem
+    Friend WithEvents MenuEntry15 As MenuItem
+    Friend WithEvents MenuEntry16 As MenuItem
+    Friend WithEvents MenuEntry17 As MenuItem
+    Friend WithEvents RowContextMenu As ContextMenuStrip
+    Friend WithEvents StripEntry01 As ToolStripMenuItem
+    Friend WithEvents MenuEntry18 As MenuItem
+    Friend WithEvents MenuEntry19 As MenuItem
+    Friend WithEvents StripEntry02 As ToolStripMenuItem
+    Friend WithEvents StripEntry03 As ToolStripMenuItem
+    Friend WithEvents StripEntry04 As ToolStripMenuItem
+    Friend WithEvents MenuEntry20 As MenuItem
+    Friend WithEvents RunButton As Button
+    Friend WithEvents MenuEntry21 As MenuItem
+    Friend WithEvents MenuEntry22 As MenuItem
+    Friend WithEvents MenuEntry23 As MenuItem
+    Friend WithEvents MenuEntry24 As MenuItem
+    Friend WithEvents MenuEntry25 As MenuItem
+    Friend WithEvents MenuEntry26 As MenuItem
+    Friend WithEvents MenuEntry27 As MenuItem
+    Friend WithEvents MenuEntry28 As MenuItem
+    Friend WithEvents MenuEntry29 As MenuItem
+    Friend WithEvents MenuEntry30 As MenuItem
+    Friend WithEvents MenuEntry31 As MenuItem
+    Friend WithEvents MenuEntry32 As MenuItem
+    Friend WithEvents MenuEntry33 As MenuItem
+    Friend WithEvents MainStatusBar As StatusStrip
+    Friend WithEvents StatusProgress As ToolStripProgressBar
+    Friend WithEvents StatusText As ToolStripStatusLabel
+    Friend WithEvents MenuEntry34 As MenuItem
+    Friend WithEvents MenuEntry35 As MenuItem
+    Friend WithEvents MenuEntry36 As MenuItem
+    Friend WithEvents ResultGrid As DataGridView
+    Friend WithEvents KeyColumn As DataGridViewTextBoxColumn
+    Friend WithEvents ActionColumn As DataGridViewButtonColumn
+    Friend WithEvents SecondaryStatusBar As StatusStrip
+    Friend WithEvents SecondaryProgress As ToolStripProgressBar
+    Friend WithEvents SecondaryStatusText As ToolStripStatusLabel
+    Friend WithEvents TertiaryStatusText As ToolStripStatusLabel
+    Friend WithEvents SecondaryCheckBox As CheckBox
+    Friend WithEvents FilterBox As TextBox
+    Friend WithEvents CountLabel As Label
+    Friend WithEvents MenuEntry37 As MenuItem
+    Friend WithEvents MenuEntry38 As MenuItem
+
+#End Region
+
+#Region "Constructors"
+
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+        ' Paint is drawn to an off-screen buffer and background erasing happens inside WM_PAINT,
+        ' which keeps redraws from flickering.
+        Me.SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.DoubleBuffer, True)
+        ' With no grid, the user is warned and the window closes, and none of the grid setup or
+        ' binder creation below runs.
+        If DisplayOptions Is Nothing Then
+            MsgBox(StringTable.egs(-1388884534), MsgBoxStyle.OkOnly)
+            Close()
+        Else
+            ' One fixed row keeps the top row in place while the rest of the grid scrolls.
+            DisplayOptions.FixedRows = 1
+            AddHandler DisplayOptions.Selection.SelectionChanged, AddressOf OnSelectionChanged
+            ' Only one options row can be selected at a time, so the selection handler sees a
+            ' single row.
+            DisplayOptions.Selection.EnableMultiSelection = False
+            ' FocusBackColor is set through SelectionBase, so the cast throws InvalidCastException
+            ' if the grid's selection is of any other type.
+            Dim selection As SourceGrid.Selection.SelectionBase = CType(DisplayOptions.Selection, SourceGrid.Selection.SelectionBase)
+            ' The focused cell takes the plain selection color, so focus does not show as a second
+            ' highlight.
+            selection.FocusBackColor = selection.BackColor
+            _formBinder = New FormBinder(Me)
+            _slotText = ToolStripMenuItemSlot22.Text
+        End If
+    End Sub
+
+#End Region
+
+End Class

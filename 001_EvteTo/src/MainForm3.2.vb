@@ -1,0 +1,6 @@
+Option Strict On
+
+Partial Friend NotInheritable Class MainForm3
+    Inherits System.Windows.Forms.Form
+
+End Class
