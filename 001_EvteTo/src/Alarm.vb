@@ -30,11 +30,18 @@ Imports System.Data.Odbc
     ''' <remarks></remarks>
     Public Sub Trigger(ByRef dr As DataRow)
 
-        ' CustomAlarm is evaluated against the row on every call, and only the exact lowercase
-        ' result "true" fires. Any other result, including an empty one, does nothing.
+        ' CustomAlarm is evaluated against the row on every call; "true" in any case fires.
         Dim evalresult As String = ScanUtilities.EvaluateExpression(CustomAlarm, dr, 0)
+        Fire(LCase(evalresult) = "true")
+    End Sub
 
-        If evalresult = "true" Then
+    ' Per-item check: fires when the value is above AlarmAbove or below AlarmBelow, as chosen.
+    Public Sub lil(ByVal value As Double)
+        Fire(AlarmEnabled AndAlso ((optAlarmAbove AndAlso value > AlarmAbove) OrElse (optAlarmBelow AndAlso value < AlarmBelow)))
+    End Sub
+
+    Private Sub Fire(ByVal hit As Boolean)
+        If hit Then
             'playalarm here..
             If optPlaySoundFile Then
                 Sound.PlayWaveFile(ScanUtilities.LogFolder + "\Sounds\" + SoundFile)

@@ -132,7 +132,7 @@ Friend Class AlarmEditForm
             objAlarm.CommandLine = txtCommandLine.Text
 
             If AlarmIndex >= 0 Then
-                ScanUtilities.Alarms.ModifyAlarm(AlarmIndex, objAlarm)
+                ScanUtilities.Alarms.Item(AlarmIndex) = objAlarm
             Else
                 ScanUtilities.Alarms.AddAlarm(objAlarm)
             End If

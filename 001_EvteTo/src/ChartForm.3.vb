@@ -120,8 +120,8 @@ Partial Friend NotInheritable Class ChartForm
         Else
             FileListHelpers.FillFileCombo(GetPaletteCombo())
             ConfigureAxes()
-            GetGearSelector().SelectedIndex = DataHelpers.SharedCalculator.Startup.GearIndex
-            GetSmoothingCombo().SelectedIndex = DataHelpers.SharedCalculator.Startup.SmoothingIndex
+            GetGearSelector().SelectedIndex = DataHelpers.SharedCalculator.Setup.SampleCount
+            GetSmoothingCombo().SelectedIndex = DataHelpers.SharedCalculator.Setup.DecimalPlaces
             RefreshChart(String.Empty, String.Empty)
             ' This runs while _isLoaded is still False, so selecting a saved layout name here does
             ' not load its file; only a built-in palette takes effect.

@@ -30,14 +30,14 @@ Partial Friend NotInheritable Class ChartForm
         ' Each tuning box that is not numeric shows a message and falls back to a fixed default:
         ' MinRunLength 10, ThresholdStep 40, BaseThreshold 2450, MinValidSpeed 80, ItemsPerGroup
         ' 10.
-        If IsNumeric(__nb8bfc25ab38dec2d8f1a50e1().Text) = False Then
+        If IsNumeric(GetTargetEndBox().Text) = False Then
             MsgBox(StringTable.egs(-1388877354))
             DataHelpers.SharedCalculator.MinRunLength = 10
         Else
             ' IsNumeric accepts fractions and values beyond Int32. CInt then rounds to the nearest
             ' even integer (2.5 gives 2, 3.5 gives 4) or throws OverflowException, which nothing
             ' in this method catches. The same holds for the boxes below.
-            DataHelpers.SharedCalculator.MinRunLength = CInt(__nb8bfc25ab38dec2d8f1a50e1().Text)
+            DataHelpers.SharedCalculator.MinRunLength = CInt(GetTargetEndBox().Text)
         End If
         If IsNumeric(GetTargetIncrementBox().Text) = False Then
             MsgBox(StringTable.egs(-1388877316))
@@ -63,7 +63,7 @@ Partial Friend NotInheritable Class ChartForm
         Else
             DataHelpers.SharedCalculator.ItemsPerGroup = CInt(GetMaxSamplesBox().Text)
         End If
-        DataHelpers.SharedCalculator.Setup.fsy = gearIndex
+        DataHelpers.SharedCalculator.Setup.SampleCount = gearIndex
         Dim hasPrimaryError As Boolean = False
         Dim hasOverlayError As Boolean = False
         Dim xColumn As String
@@ -381,7 +381,7 @@ Partial Friend NotInheritable Class ChartForm
             Else
                 peakTorque = 0
             End If
-            If DataHelpers.SharedCalculator.Setup.ftj() = True Then
+            If DataHelpers.SharedCalculator.Setup.IsMetric() = True Then
 
                 powerLabel.Text = prefix & Math.Round(peakPower, 0).ToString & StringTable.egs(-1388877108) & peakPowerX.ToString(StringTable.egs(-1388891850)) & StringTable.egs(-1388877071) & peakPowerExtra.ToString(StringTable.egs(-1388878530)) & StringTable.egs(-1388877083)
                 torqueLabel.Text = prefix & Math.Round(peakTorque, 0).ToString & StringTable.egs(-1388877077) & peakTorqueX.ToString(StringTable.egs(-1388891850)) & StringTable.egs(-1388877071) & peakTorqueExtra.ToString(StringTable.egs(-1388878530)) & StringTable.egs(-1388877083)
@@ -404,16 +404,16 @@ Partial Friend NotInheritable Class ChartForm
         GetRangeBarOne().fdk(CSng(GetChart().ChartAreas(Me.PrimaryAreaName).AxisX.View.GetViewMaximum()))
         GetRangeBarOne().fdm(CSng(GetChart().ChartAreas(Me.PrimaryAreaName).AxisX.View.GetViewMinimum()))
         GetRangeBarOne().fdk(CSng(GetChart().ChartAreas(Me.PrimaryAreaName).AxisX.View.GetViewMaximum()))
-        ScanUtilities.AppSettings.gvk(StringTable.egs(-1388879198), StringTable.egs(-1388878405), GetRangeBarOne().fdn().ToString)
-        ScanUtilities.AppSettings.gvk(StringTable.egs(-1388879198), StringTable.egs(-1388878509), GetRangeBarOne().fdl().ToString)
+        ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388878405), GetRangeBarOne().fdn().ToString)
+        ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388878509), GetRangeBarOne().fdl().ToString)
         If Me.LoadedData IsNot Nothing Then
             GetRangeBarTwo().fdk(CSng(GetChart().ChartAreas(Me.OverlayAreaName).AxisX.View.GetViewMaximum()))
             GetRangeBarTwo().fdm(CSng(GetChart().ChartAreas(Me.OverlayAreaName).AxisX.View.GetViewMinimum()))
             GetRangeBarTwo().fdk(CSng(GetChart().ChartAreas(Me.OverlayAreaName).AxisX.View.GetViewMaximum()))
             ' These write to the same settings keys as the primary range above, so when an overlay
             ' is loaded its range is the one that ends up saved.
-            ScanUtilities.AppSettings.gvk(StringTable.egs(-1388879198), StringTable.egs(-1388878405), GetRangeBarTwo().fdn().ToString)
-            ScanUtilities.AppSettings.gvk(StringTable.egs(-1388879198), StringTable.egs(-1388878509), GetRangeBarTwo().fdl().ToString)
+            ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388878405), GetRangeBarTwo().fdn().ToString)
+            ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388878509), GetRangeBarTwo().fdl().ToString)
         End If
 
         Dim areaIndex As Integer
@@ -446,9 +446,9 @@ Partial Friend NotInheritable Class ChartForm
         Try
             ' SelectedIndex is converted to text and parsed back, so no selection gives -1. ftz
             ' runs only after loading, so filling the combos during setup does not trigger it.
-            DataHelpers.SharedCalculator.Setup.fsy = Int32.Parse(GetGearSelector().SelectedIndex)
+            DataHelpers.SharedCalculator.Setup.SampleCount = Int32.Parse(GetGearSelector().SelectedIndex)
             If Me._isLoaded Then
-                DataHelpers.SharedCalculator.Setup.ftz()
+                DataHelpers.SharedCalculator.Setup.SaveToFile()
             End If
 
         Catch ex As Exception
@@ -461,9 +461,9 @@ Partial Friend NotInheritable Class ChartForm
 
         Try
             ' As with the gear selector, ftz runs only once the form is loaded.
-            DataHelpers.SharedCalculator.Setup.ftg = GetSmoothingCombo().SelectedIndex()
+            DataHelpers.SharedCalculator.Setup.DecimalPlaces = GetSmoothingCombo().SelectedIndex()
             If Me._isLoaded Then
-                DataHelpers.SharedCalculator.Setup.ftz()
+                DataHelpers.SharedCalculator.Setup.SaveToFile()
             End If
         Catch ex As Exception
             ScanUtilities.WriteErrorLog(StringTable.egs(-1388877209), ex.Message, String.Empty, String.Empty)
@@ -482,18 +482,18 @@ Partial Friend NotInheritable Class ChartForm
             If GetFavouritesOneCombo().Tag.ToString() <> String.Empty Then
                 favCombo = GetFavouritesOneCombo()
                 favName = CStr(favCombo.Tag)
-                logList = __n8adaede5575e97013c281e5a()
-                FileListHelpers.SaveCheckedItems(favName, logList, StringTable.egs(-1388872086), AppHost.cyi().daf().__nb2976753262af40fc7ab720b().Text)
+                logList = GetLogOneList()
+                FileListHelpers.SaveCheckedItems(favName, logList, StringTable.egs(-1388872086), AppHost.cyi().daf().GetLogNameBox().Text)
                 SetLogOneList(logList)
                 favCombo.Tag = favName
             End If
         End If
 
         favCombo = GetFavouritesOneCombo()
-        logList = __n8adaede5575e97013c281e5a()
+        logList = GetLogOneList()
         ' Favourites are keyed by a per-list string plus the text of a control on the host form.
         ' The second list uses its own key, so the two lists never share entries.
-        FileListHelpers.RestoreCheckedItems(favCombo, logList, StringTable.egs(-1388872086), AppHost.cyi().daf().__nb2976753262af40fc7ab720b().Text)
+        FileListHelpers.RestoreCheckedItems(favCombo, logList, StringTable.egs(-1388872086), AppHost.cyi().daf().GetLogNameBox().Text)
         SetLogOneList(logList)
         SetFavouritesOneCombo(favCombo)
 
@@ -511,16 +511,16 @@ Partial Friend NotInheritable Class ChartForm
                 favCombo = GetFavouritesTwoCombo()
                 favName = CStr(favCombo.Tag)
                 logList = GetLogTwoList()
-                FileListHelpers.SaveCheckedItems(favName, logList, StringTable.egs(-1388872183), AppHost.cyi().daf().__nb2976753262af40fc7ab720b().Text)
-                __n22de3a4009061adffcaceed6(logList)
+                FileListHelpers.SaveCheckedItems(favName, logList, StringTable.egs(-1388872183), AppHost.cyi().daf().GetLogNameBox().Text)
+                SetLogTwoList(logList)
                 favCombo.Tag = favName
             End If
         End If
         favCombo = GetFavouritesTwoCombo()
         logList = GetLogTwoList()
-        FileListHelpers.RestoreCheckedItems(favCombo, logList, StringTable.egs(-1388872183), AppHost.cyi().daf().__nb2976753262af40fc7ab720b().Text)
-        __n22de3a4009061adffcaceed6(logList)
-        __n5eedda8c02c69d234261ef51(favCombo)
+        FileListHelpers.RestoreCheckedItems(favCombo, logList, StringTable.egs(-1388872183), AppHost.cyi().daf().GetLogNameBox().Text)
+        SetLogTwoList(logList)
+        SetFavouritesTwoCombo(favCombo)
 
     End Sub
 

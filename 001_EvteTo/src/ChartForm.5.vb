@@ -93,7 +93,7 @@ Partial Friend NotInheritable Class ChartForm
     Private Sub ZoomToSelectedRange(sender As Object, e As EventArgs)
         Try
             If GetRunsCombo().SelectedItem <> String.Empty Then
-                GetChart().ChartAreas(StringTable.GetString(-1388902494)).AxisX.View.Zoom(DataHelpers.RunSession.ZoomRangeSource.GetRange(GetRunsCombo().SelectedIndex).StartValue, DataHelpers.RunSession.ZoomRangeSource.GetRange(GetRunsCombo().SelectedIndex).EndValue)
+                GetChart().ChartAreas(StringTable.GetString(-1388902494)).AxisX.View.Zoom(DataHelpers.SharedCalculator.Segments.GetItem(GetRunsCombo().SelectedIndex).Lower, DataHelpers.SharedCalculator.Segments.GetItem(GetRunsCombo().SelectedIndex).Upper)
                 ' Runs after the zoom so it sees the new view.
                 SyncAxisSettings()
 
@@ -128,7 +128,7 @@ Partial Friend NotInheritable Class ChartForm
     Private Sub ResetAllZooms()
 
         For i As Integer = 0 To GetChart().ChartAreas.Count - 1
-            If GetChart().ChartAreas(0).AxisX.View.IsZoomed Then
+            If GetChart().ChartAreas(i).AxisX.View.IsZoomed Then
                 GetChart().ChartAreas(i).AxisX.View.ZoomReset(1)
                 GetChart().ChartAreas(i).AxisY.View.ZoomReset(1)
             End If
@@ -171,11 +171,11 @@ Partial Friend NotInheritable Class ChartForm
 
         Dim fpc As MainForm = New MainForm
 
-        If File.Exists(ScanUtilities.AppSettings.ReadString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty)) Then
-            fpc.LoadFile(ScanUtilities.AppSettings.ReadString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty), 0)
+        If File.Exists(ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty)) Then
+            fpc.LoadFile(ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty), 0)
         Else
             ' A stored path that no longer exists is cleared in the settings.
-            ScanUtilities.AppSettings.WriteString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty)
+            ScanUtilities.AppSettings.SetValue(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty)
         End If
         fpc.GetMainTabs().SelectedIndex = GetResultTabs().SelectedIndex
         fpc.GetViewTabs().SelectedIndex = 1
@@ -190,13 +190,13 @@ Partial Friend NotInheritable Class ChartForm
         SaveSelections()
         Dim fpc As DataChartForm = New DataChartForm(IsCompact)
 
-        If File.Exists(ScanUtilities.AppSettings.ReadString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty)) Then
-            fpc.LoadRunFile(ScanUtilities.AppSettings.ReadString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty))
+        If File.Exists(ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty)) Then
+            fpc.LoadRunFile(ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty))
         Else
-            ScanUtilities.AppSettings.ReadString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty)
+            ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty)
         End If
         If LoadedData IsNot Nothing Then
-            fpc.LoadFileSource(ScanUtilities.AppSettings.ReadString(StringTable.GetString(-1388879198), StringTable.GetString(-1388878396), String.Empty))
+            fpc.LoadFileSource(ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388879198), StringTable.GetString(-1388878396), String.Empty))
         End If
         fpc.GetMainTabControl().SelectedIndex = GetResultTabs().SelectedIndex
         fpc.Show()
@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class ChartForm
     Private Sub SaveNameSetting(sender As Object, e As EventArgs)
 
         Try
-            ScanUtilities.AppSettings.WriteString(StringTable.GetString(-1388872128), StringTable.GetString(-1388879812), GetPowerRpmCombo().Text)
+            ScanUtilities.AppSettings.SetValue(StringTable.GetString(-1388872128), StringTable.GetString(-1388879812), GetPowerRpmCombo().Text)
         Catch ex As Exception
             ScanUtilities.WriteErrorLog(StringTable.GetString(-1388876513), ex.Message, ex.Message, String.Empty)
 
@@ -273,7 +273,7 @@ Partial Friend NotInheritable Class ChartForm
             End If
 
             Dim rightExtensionOfSavedFileNameYouWant As String = ExtractFileExtension(realFileName)
-            Dim bjulke As Imaging.ImageFormat = Nothing
+            Dim bjulke As Imaging.ImageFormat = Imaging.ImageFormat.Png
             If rightExtensionOfSavedFileNameYouWant = StringTable.GetString(-1388876623) Then
                 bjulke = Imaging.ImageFormat.Png
             ElseIf rightExtensionOfSavedFileNameYouWant = StringTable.GetString(-1388876633) Then
@@ -324,4 +324,129 @@ Partial Friend NotInheritable Class ChartForm
     Private Sub OnPlaceholderClick(sender As Object, e As EventArgs)
 
     End Sub
+
+    Public Sub RefreshChart(ByVal filterOne As String, ByVal filterTwo As String)
+        Cursor.Current = Cursors.WaitCursor
+        GetChart().Series.Clear()
+        ColumnBindings.Clear()
+        If IsCompact Then
+            If GetLogOneList().Items.Count = 0 Then FileListHelpers.FillListView(GetLogOneList())
+            AddListSeries(GetLogOneList(), Nothing, filterOne, String.Empty)
+        Else
+            If _primaryDataSet IsNot Nothing Then AddListSeries(GetLogOneList(), _primaryDataSet, filterOne, String.Empty)
+            If LoadedData IsNot Nothing Then AddListSeries(GetLogTwoList(), LoadedData, filterTwo, SeriesNameSuffix)
+        End If
+        Cursor.Current = Cursors.Default
+    End Sub
+
+    Private Sub AddListSeries(ByVal list As ListView, ByVal data As DataSet, ByVal filter As String, ByVal suffix As String)
+        Dim xColumn As String = StringTable.egs(-1388878899)
+        For Each item As ListViewItem In list.Items
+            Dim binding As ExpressionSettings = ScanUtilities.NamedValues.FindByKey(CStr(item.Tag))
+            If binding Is Nothing Then binding = New ExpressionSettings With {.SourceName = item.Text, .ElementName = CStr(item.Tag), .Scale = 1}
+            Dim newSeries As Series = GetChart().Series.Add(item.Text & suffix)
+            newSeries.Type = SeriesChartType.FastLine
+            newSeries.BorderWidth = 2
+            newSeries.ChartArea = If(suffix = String.Empty, PrimaryAreaName, OverlayAreaName)
+            newSeries.Enabled = item.Checked
+            If data Is Nothing Then
+                ColumnBindings.Add(binding)
+            ElseIf data.Tables(0).Columns.Contains(xColumn) Then
+                newSeries.Points.DataBind(data.Tables(0).Select("[" & binding.ElementName & "] IS NOT NULL" & filter, xColumn), xColumn, binding.ElementName, Nothing)
+            End If
+        Next
+    End Sub
+
+    Private Sub OnLogItemChecked(ByVal sender As Object, ByVal e As ItemCheckedEventArgs)
+        Dim name As String = e.Item.Text & If(sender Is GetLogTwoList(), SeriesNameSuffix, String.Empty)
+        For Each chartSeries As Series In GetChart().Series
+            If chartSeries.Name = name Then chartSeries.Enabled = e.Item.Checked
+        Next
+    End Sub
+
+    Private Sub BuildChartSeries()
+        Dim path As String = ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty)
+        If Not File.Exists(path) Then path = PickLogFile()
+        LoadLog(1, path)
+        GetResultTabs().Visible = True
+        GetCrossTabButton().Visible = True
+        GetMapTracerButton().Visible = True
+        GetLoadLogOneButton().Visible = True
+        GetLoadLogTwoButton().Visible = True
+    End Sub
+
+    Private Function PickLogFile() As String
+        Dim dialog As New OpenFileDialog
+        dialog.InitialDirectory = FileLocator.GetDefaultDirectory()
+        If dialog.ShowDialog() <> DialogResult.OK Then Throw New Exception(StringTable.GetText(-1388872151))
+        Return dialog.FileName
+    End Function
+
+    Private Sub LoadLog(ByVal run As Integer, ByVal path As String)
+        Dim data As DataSet = LoadCsvData(path)
+        If data Is Nothing OrElse data.Tables(0).Rows.Count = 0 Then Throw New Exception(StringTable.GetText(-1388879421))
+        If run = 1 Then
+            _primaryDataSet = data
+            _logPathOne = path
+            GetLogOneLabel().Text = IO.Path.GetFileName(path)
+            FileListHelpers.FillFromDataSet(GetFavouritesOneCombo(), GetLogOneList(), data, String.Empty)
+            GetPowerRpmCombo().Items.Clear()
+            For Each column As DataColumn In data.Tables(0).Columns
+                GetPowerRpmCombo().Items.Add(column.ColumnName)
+            Next
+            GetPowerRpmCombo().Text = ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388872128), StringTable.GetString(-1388879812), String.Empty)
+        Else
+            LoadedData = data
+            _logPathTwo = path
+            GetLogTwoLabel().Text = IO.Path.GetFileName(path)
+            GetLogTwoLabel().Visible = True
+            GetSyncCheck().Visible = True
+            GetRangeBarTwo().Visible = True
+            FileListHelpers.FillFromDataSet(GetFavouritesTwoCombo(), GetLogTwoList(), data, String.Empty)
+        End If
+        ScanUtilities.AppSettings.SetValue(StringTable.GetString(-1388879198), StringTable.GetString(If(run = 1, -1388879276, -1388878396)), path)
+    End Sub
+
+    Private Sub OnLoadLogClick(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            LoadLog(If(sender Is GetLoadLogTwoButton(), 2, 1), PickLogFile())
+            RefreshChart(String.Empty, String.Empty)
+        Catch ex As Exception
+            If ex.Message <> StringTable.GetText(-1388872151) Then ScanUtilities.WriteErrorLog("LoadLog", ex.Message, ex.Message, String.Empty)
+        End Try
+    End Sub
+
+    Private Sub OnCalcPowerClick(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            RebuildChart(GetGearSelector().SelectedIndex, GetSmoothingCombo().SelectedIndex)
+        Catch ex As Exception
+            ScanUtilities.WriteErrorLog("CalcPower", ex.Message, ex.Message, String.Empty)
+        End Try
+    End Sub
+
+    Private Sub RedrawChart(ByVal run As Integer)
+        Dim bar As RangeBar = If(run = 1, GetRangeBarOne(), GetRangeBarTwo())
+        GetChart().ChartAreas(If(run = 1, PrimaryAreaName, OverlayAreaName)).AxisX.View.Zoom(bar.GetStartValue(), bar.GetEndValue())
+        UpdateStatisticLabels(run - 1)
+    End Sub
+
+    Private Sub jsi(ByVal run As Integer)
+        Dim view As AxisDataView = GetChart().ChartAreas(If(run = 1, PrimaryAreaName, OverlayAreaName)).AxisX.View
+        Dim low As Double = view.GetViewMinimum(), high As Double = view.GetViewMaximum()
+        If Double.IsNaN(high) Then
+            low = Double.MaxValue
+            high = Double.MinValue
+            For Each point As DataPoint In GetChart().Series(StringTable.egs(If(run = 1, -1388874400, -1388876842))).Points
+                low = Math.Min(low, point.XValue)
+                high = Math.Max(high, point.XValue)
+            Next
+            If low > high Then Return
+        End If
+        Dim bar As RangeBar = If(run = 1, GetRangeBarOne(), GetRangeBarTwo())
+        bar.fdk(CSng(high))
+        bar.fdm(CSng(low))
+        bar.fdk(CSng(high))
+        UpdateStatisticLabels(run - 1)
+    End Sub
+
 End Class

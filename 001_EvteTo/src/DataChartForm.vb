@@ -50,6 +50,10 @@ Friend NotInheritable Class DataChartForm
     End Sub
 
 
+    Public Function GetMainTabControl() As TabControl
+        Return TabControl1
+    End Function
+
     Private Sub cboChartTemplate_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Windows.Forms.Cursor.Current = Cursors.WaitCursor
@@ -98,7 +102,7 @@ Friend NotInheritable Class DataChartForm
 
     Private Sub DataChartForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        If DataHelpers.SharedCalculator.Startup Is Nothing Then
+        If DataHelpers.SharedCalculator.Setup Is Nothing Then
             Throw New Exception("The EvteTo Schema is missing. Please re-install EvteTo.")
         End If
 
@@ -136,15 +140,15 @@ Friend NotInheritable Class DataChartForm
         On Error Resume Next
 
         If cboFavourites1.SelectedItem IsNot Nothing Then
-            ScanUtilities.AppSettings.SaveSetting("Charting", "Favourites 1", cboFavourites1.SelectedItem)
-            FileListHelpers.SaveCheckedItems(cboFavourites1.SelectedItem.ToString, ListView1, "Primary Favourites", Configuration.cboSelectFavourites.Text)
+            ScanUtilities.AppSettings.SetValue("Charting", "Favourites 1", cboFavourites1.SelectedItem)
+            FileListHelpers.SaveCheckedItems(cboFavourites1.SelectedItem.ToString, ListView1, "Primary Favourites", AppHost.GetCurrent().GetMainForm().GetLogNameBox().Text)
         End If
         If cboFavourites2.SelectedItem IsNot Nothing Then
-            ScanUtilities.AppSettings.SaveSetting("Charting", "Favourites 2", cboFavourites2.SelectedItem)
-            FileListHelpers.SaveCheckedItems(cboFavourites2.SelectedItem.ToString, ListView2, "Secondary Favourites", Configuration.cboSelectFavourites.Text)
+            ScanUtilities.AppSettings.SetValue("Charting", "Favourites 2", cboFavourites2.SelectedItem)
+            FileListHelpers.SaveCheckedItems(cboFavourites2.SelectedItem.ToString, ListView2, "Secondary Favourites", AppHost.GetCurrent().GetMainForm().GetLogNameBox().Text)
         End If
 
-        ScanUtilities.AppSettings.SaveSetting("Charting", "Template", cboChartTemplate.SelectedItem)
+        ScanUtilities.AppSettings.SetValue("Charting", "Template", cboChartTemplate.SelectedItem)
 
     End Sub
 
@@ -527,7 +531,7 @@ Friend NotInheritable Class DataChartForm
             ' The upper bound is the elapsed time in the last row, so the second log needs at
             ' least one row. LoadTheLogFile throws on zero rows, so that holds for logs loaded
             ' through it.
-            DataHelpers.SharedCalculator.SetupStaticLogData("Crank Angle (degrees)", gLoggedDataSet2, 0, CDbl(gLoggedDataSet2.Tables(0).Rows(gLoggedDataSet2.Tables(0).Rows.Count - 1).Item("Data Log Elapsed Time (sec)")), True)
+            DataHelpers.SharedCalculator.BuildSegments("Crank Angle (degrees)", gLoggedDataSet2, 0, CDbl(gLoggedDataSet2.Tables(0).Rows(gLoggedDataSet2.Tables(0).Rows.Count - 1).Item("Data Log Elapsed Time (sec)")), True)
         End If
 
         ' Changing this index raises OnDataChartChanged, which runs RefreshChart a second time.
@@ -547,11 +551,11 @@ Friend NotInheritable Class DataChartForm
             cboRuns.SelectedIndex = iRunsSelectedIndex
         End If
 
-        If Not DataHelpers.SharedCalculator.ZoomRangeSource Is Nothing Then
-            If DataHelpers.SharedCalculator.ZoomRangeSource.Count > 0 Then
+        If Not DataHelpers.SharedCalculator.Segments Is Nothing Then
+            If DataHelpers.SharedCalculator.Segments.Count > 0 Then
                 ' Runs follow the two fixed entries. Combo index 2 therefore maps to GetRecord(1)
                 ' in cboRuns_SelectedIndexChanged.
-                For Each oSampleRecord As SampleRecord In DataHelpers.SharedCalculator.ZoomRangeSource
+                For Each oSampleRecord As SampleRecord In DataHelpers.SharedCalculator.Segments
                     cboRuns.Items.Add(oSampleRecord.Label)
                 Next
             End If
@@ -582,7 +586,7 @@ Friend NotInheritable Class DataChartForm
             End If
 
             'Get the items tag from the first column
-            Dim oLogSchemaItem As ExpressionSettings = ScanUtilities.NamedValues.FindItem(CType(oListView.Items(iListViewItem).Tag, String))
+            Dim oLogSchemaItem As ExpressionSettings = ScanUtilities.NamedValues.FindByKey(CType(oListView.Items(iListViewItem).Tag, String))
 
             'If display name wasnt found then create an item to store the default data
             If oLogSchemaItem Is Nothing Then
@@ -898,7 +902,7 @@ Friend NotInheritable Class DataChartForm
         End Try
     End Sub
 
-    Private Sub EnableChartArrowKeyNavigation(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub EnableChartArrowKeyNavigation(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Chart1.KeyDown
         Try
             If e.KeyCode = Keys.Right Then
                 Chart1.ChartAreas("Default").AxisX.View.Scroll(Dundas.Charting.WinControl.ScrollType.SmallIncrement)
@@ -929,7 +933,7 @@ Friend NotInheritable Class DataChartForm
         End If
     End Function
 
-    Private Sub ToolTips(ByVal sender As Object, ByVal e As Dundas.Charting.WinControl.ToolTipEventArgs)
+    Private Sub ToolTips(ByVal sender As Object, ByVal e As Dundas.Charting.WinControl.ToolTipEventArgs) Handles Chart1.GetToolTipText
         ' The following function provides the tooltips for the chart data points
         Try
             ' This undoes the previous highlight before a new point is checked, so at most one
@@ -1013,7 +1017,7 @@ Friend NotInheritable Class DataChartForm
         End Try
     End Sub
 
-    Private Sub ChangeXAxisLabelFormat(ByVal sender As Object, ByVal e As Dundas.Charting.WinControl.ViewEventArgs)
+    Private Sub ChangeXAxisLabelFormat(ByVal sender As Object, ByVal e As Dundas.Charting.WinControl.ViewEventArgs) Handles Chart1.AxisViewChanged
         Try
             ChangeAxisLabelFormat()
         Catch ex As Exception
@@ -1039,19 +1043,19 @@ Friend NotInheritable Class DataChartForm
         If cboFavourites1.Tag IsNot Nothing AndAlso cboFavourites1.Tag.ToString <> String.Empty Then
             ' The ticks are saved under the name in Tag before the new selection's ticks are
             ' restored over them.
-            FileListHelpers.SaveCheckedItems(cboFavourites1.Tag, ListView1, "Primary Favourites", Configuration.cboSelectFavourites.Text)
+            FileListHelpers.SaveCheckedItems(cboFavourites1.Tag, ListView1, "Primary Favourites", AppHost.GetCurrent().GetMainForm().GetLogNameBox().Text)
         End If
         'Load up the favourites
-        FileListHelpers.RestoreCheckedItems(cboFavourites1, ListView1, "Primary Favourites", Configuration.cboSelectFavourites.Text)
+        FileListHelpers.RestoreCheckedItems(cboFavourites1, ListView1, "Primary Favourites", AppHost.GetCurrent().GetMainForm().GetLogNameBox().Text)
     End Sub
 
     Private Sub cboFilters2_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboFavourites2.SelectedIndexChanged
         'If the filter is not blank, then save the favourites.
         If cboFavourites2.Tag IsNot Nothing AndAlso cboFavourites2.Tag.ToString <> String.Empty Then
-            FileListHelpers.SaveCheckedItems(cboFavourites2.Tag, ListView2, "Secondary Favourites", Configuration.cboSelectFavourites.Text)
+            FileListHelpers.SaveCheckedItems(cboFavourites2.Tag, ListView2, "Secondary Favourites", AppHost.GetCurrent().GetMainForm().GetLogNameBox().Text)
         End If
         'Load up the favourites
-        FileListHelpers.RestoreCheckedItems(cboFavourites2, ListView2, "Secondary Favourites", Configuration.cboSelectFavourites.Text)
+        FileListHelpers.RestoreCheckedItems(cboFavourites2, ListView2, "Secondary Favourites", AppHost.GetCurrent().GetMainForm().GetLogNameBox().Text)
     End Sub
 
     Private Sub chkDisplayLogData_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDisplayLogData.CheckedChanged
@@ -1157,8 +1161,8 @@ Friend NotInheritable Class DataChartForm
                 ' Builds a filter that RefreshChart appends to each Select. For example, Lower
                 ' 12.5 and Upper 30 give " and ([Data Log Elapsed Time (sec)]>=12.50 and [Data Log
                 ' Elapsed Time (sec)]<=30.00)".
-                Me.sDatasetFilter = " and ([Data Log Elapsed Time (sec)]>=" & DataHelpers.SharedCalculator.ZoomRangeSource.GetRecord(cboRuns.SelectedIndex - 1).Lower.ToString("0.00") & _
-                                    " and [Data Log Elapsed Time (sec)]<=" & DataHelpers.SharedCalculator.ZoomRangeSource.GetRecord(cboRuns.SelectedIndex - 1).Upper.ToString("0.00") & ")"
+                Me.sDatasetFilter = " and ([Data Log Elapsed Time (sec)]>=" & DataHelpers.SharedCalculator.Segments.GetItem(cboRuns.SelectedIndex - 1).Lower.ToString("0.00") & _
+                                    " and [Data Log Elapsed Time (sec)]<=" & DataHelpers.SharedCalculator.Segments.GetItem(cboRuns.SelectedIndex - 1).Upper.ToString("0.00") & ")"
             End If
             RefreshChart(String.Empty, String.Empty)
         Catch ex As Exception

@@ -19,7 +19,7 @@ Friend Module FileListHelpers
         di = New System.IO.DirectoryInfo(ScanUtilities.LogFolder + StringTable.egs(-1388872052))
 
 
-        For Each val As System.IO.FileInfo In di.GetFiles()
+        For Each val As System.IO.FileInfo In If(di.Exists, di.GetFiles(), New System.IO.FileInfo() {})
             Dim ctrlType = System.IO.Path.GetFileNameWithoutExtension(val.FullName)
             ' Items.Add returns the new item's index. If no file name matches, SelectedIndex stays
             ' -1 after the Clear.
@@ -59,7 +59,7 @@ Friend Module FileListHelpers
             ' logged instead of raised.
             For Each itm As ListViewItem In lv.Items
 
-                itm.Checked = (ScanUtilities.AppSettings.gvq(controlType & Replace(cb.SelectedItem.ToString, StringTable.egs(-1388891874), String.Empty), _
+                itm.Checked = (ScanUtilities.AppSettings.GetString(controlType & Replace(cb.SelectedItem.ToString, StringTable.egs(-1388891874), String.Empty), _
                                       pageKey & StringTable.egs(-1388903700) & itm.Tag.ToString, StringTable.egs(-1388881156)).ToString = StringTable.egs(-1388880523))
 
             Next
@@ -85,7 +85,7 @@ Friend Module FileListHelpers
                 checked = StringTable.egs(-1388881156)
             End If
 
-            ScanUtilities.AppSettings.gvk(controlType & Replace(cmbBox, StringTable.egs(-1388891874), String.Empty), pagekey & StringTable.egs(-1388903700) & itm.Tag.ToString, checked)
+            ScanUtilities.AppSettings.SetValue(controlType & Replace(cmbBox, StringTable.egs(-1388891874), String.Empty), pagekey & StringTable.egs(-1388903700) & itm.Tag.ToString, checked)
 
         Next
 
@@ -154,7 +154,7 @@ Friend Module FileListHelpers
             Else
 
                 ' Falls back to the raw column name when no named value matches.
-                Dim devicesItem As ExpressionSettings = ScanUtilities.NamedValues.fgp(dc.ColumnName)
+                Dim devicesItem As ExpressionSettings = ScanUtilities.NamedValues.FindByKey(dc.ColumnName)
                 Dim itm As New ListViewItem()
                 If Not devicesItem Is Nothing Then
                     itm.Text = devicesItem.SourceName
@@ -171,13 +171,13 @@ Friend Module FileListHelpers
 
         ' Uses only the last character of the combo's name in the key, so combos sharing that
         ' character share a setting. An empty name makes Substring throw.
-        Dim cakcChecked As String = ScanUtilities.AppSettings.gvq(StringTable.egs(-1388872128), StringTable.egs(-1389003610) & cb.Name.Substring(cb.Name.Length - 1, 1), StringTable.egs(-1388875243))
+        Dim cakcChecked As String = ScanUtilities.AppSettings.GetString(StringTable.egs(-1388872128), StringTable.egs(-1389003610) & cb.Name.Substring(cb.Name.Length - 1, 1), StringTable.egs(-1388875243))
 
         ' Checked items are restored only when the current selection already equals the stored
         ' value.
         If cb.SelectedItem IsNot Nothing AndAlso cb.SelectedItem = cakcChecked Then
             cb.SelectedItem = cakcChecked
-            RestoreCheckedItems(cb, lv, StringTable.egs(-1389026530) & cb.Name.Substring(cb.Name.Length - 1, 1) & StringTable.egs(-1388903700), AppHost.cyi().daf().__nb2976753262af40fc7ab720b().Text)
+            RestoreCheckedItems(cb, lv, StringTable.egs(-1389026530) & cb.Name.Substring(cb.Name.Length - 1, 1) & StringTable.egs(-1388903700), AppHost.cyi().daf().GetLogNameBox().Text)
         Else
             cb.SelectedItem = cakcChecked
         End If
@@ -203,7 +203,7 @@ Friend Module FileListHelpers
 
             Else
 
-                Dim devicesItem As ExpressionSettings = ScanUtilities.NamedValues.fgp(dc.ColumnName)
+                Dim devicesItem As ExpressionSettings = ScanUtilities.NamedValues.FindByKey(dc.ColumnName)
                 Dim itm As New ListViewItem()
                 If Not devicesItem Is Nothing Then
                     itm.Text = devicesItem.SourceName
@@ -221,7 +221,7 @@ Friend Module FileListHelpers
         Dim cakcChecked As String
         Try
             If Not String.IsNullOrEmpty(pageKey) Then
-                cakcChecked = ScanUtilities.AppSettings.gvp(pageKey, StringTable.egs(-1389021061))
+                cakcChecked = ScanUtilities.AppSettings.GetString(pageKey, StringTable.egs(-1389021061))
                 ' A missing key gives Nothing, and the resulting exception is swallowed, so no
                 ' item is checked. At most one item is ever checked here.
                 lv.Items(cakcChecked).Checked = True

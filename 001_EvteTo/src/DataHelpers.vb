@@ -338,8 +338,8 @@ Friend Module DataHelpers
                         Dim ManPressure As Double = GetSelectedLevel()
                         Dim BHPFactor As Double = Setup.Tolerance
 
-                        Dim QG As Integer
-                        Dim DPS As Double
+                        Dim QG As Integer = Setup.WeightPounds + Setup.TargetWeightPounds
+                        Dim DPS As Double = Setup.LengthInches
 
                         Dim TC As Integer = 3000 / (3000 * (DPS / 2) / (ManPressure * BHPFactor * 168))
                         Dim PointsPerUnit As Integer
@@ -541,9 +541,9 @@ Friend Module DataHelpers
                         AverageColumn(StringTable.egs(-1388878899), StringTable.egs(-1388874400), StringTable.egs(-1388878623), NumOfDigits, eq)
                         Row = eq.Select(StringTable.egs(-1388877758), StringTable.egs(-1388878899))
                         Dim t As Double
-                        Dim Qge As Double
-                        Dim Qw As Double
-                        Dim Tw As Double
+                        Dim Qge As Double = Setup.AreaSquareMeters
+                        Dim Qw As Double = Setup.VolumeMilliliters
+                        Dim Tw As Double = Setup.TemperatureCelsius
 
                         For i As Integer = 0 To Row.Length - 1
                             If i < Row.Length AndAlso Not IsDBNull(Row(i)(StringTable.egs(-1388915114))) Then
@@ -972,14 +972,14 @@ Friend Module DataHelpers
         End Sub
 
         ''' <summary>
-        ''' A d of 1 or less returns an empty list. Otherwise fuk runs d - 1 times with half the
+        ''' A d of 1 or less returns an empty list. Otherwise MoveFirst runs d - 1 times with half the
         ''' count rounded to even: 5 points pass 2, 7 pass 4.
         ''' </summary>
         Private Function SplitPoints(ByVal r As List(Of Point), ByVal d As Integer) As List(Of Point)
             Dim orders1 As New PointSplitter
             Dim r2 As New List(Of Point)
             For ii As Integer = 1 To d - 1
-                orders1.fuk(r, CInt(r.Count / 2), r2)
+                orders1.MoveFirst(r, CInt(r.Count / 2), r2)
             Next
             Return r2
         End Function

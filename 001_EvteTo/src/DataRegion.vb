@@ -21,6 +21,7 @@ Public NotInheritable Class DataRegion
         Max = 0
         Mean = 1
         SimpleMean = 2
+        All = 3
         ''' <summary>
         ''' None means no kind has been set yet; CheckValid rejects it.
         ''' </summary>

@@ -28,16 +28,16 @@ Friend NotInheritable Class DeviceSelectionForm
         Dim SerialString As String
         Dim l As Integer
 
-        NativeApi.hlh = NativeApi.hmn(DevCount, strString, Integer.MinValue)
-        If NativeApi.hlh <> 0 Then
+        NativeApi.LastStatus = NativeApi.GetDeviceCount(DevCount, strString, Integer.MinValue)
+        If NativeApi.LastStatus <> 0 Then
             Throw New ApplicationException("Error creating device list.  Ensure that the EvteTo.vy.hmm library is in the \Windows\System32 directory.")
         End If
 
         ' With no devices the list stays empty, so OK then stores -1.
         For l = 0 To DevCount - 1
             SerialString = Space(64)
-            NativeApi.hlh = NativeApi.hmo(l, SerialString, &H40000002)
-            If NativeApi.hlh <> 0 Then
+            NativeApi.LastStatus = NativeApi.ListDeviceByIndex(l, SerialString, &H40000002)
+            If NativeApi.LastStatus <> 0 Then
                 ' A failed read still adds an entry, so each list index stays equal to its device
                 ' number l.
                 cboFTDIDevice.Items.Add("?")

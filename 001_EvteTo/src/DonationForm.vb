@@ -26,14 +26,14 @@ Partial Class DonationForm
     Private Sub DonationForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Try
             ' This key must match the one read in DonationForm_Load.
-            AppSettings.WriteValue("Tips", "showontopup", CheckBox1.Checked)
+            AppSettings.SetValue("Tips", "showontopup", CheckBox1.Checked)
         Catch
         End Try
     End Sub
 
     Private Sub DonationForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
-            CheckBox1.Checked = AppSettings.LoadValue("Tips", "showontopup", True)
+            CheckBox1.Checked = AppSettings.GetBool("Tips", "showontopup", True)
             Dim TipSource As New XmlDocument
             ' With no resolver, the loader does not fetch external DTDs or entities referenced by
             ' the file.
@@ -65,7 +65,7 @@ Partial Class DonationForm
             Next
 
             Try
-                Dim last_showed_idx As Integer = AppSettings.LoadValue("Tips", "lastshowedidx", 0)
+                Dim last_showed_idx As Integer = AppSettings.GetInt("Tips", "lastshowedidx", 0)
                 ' Resumes at the tip after the last one shown, so a stored 3 shows tip 4; ShowTip
                 ' clamps past the end to the last tip.
                 If last_showed_idx > 0 Then
@@ -86,6 +86,7 @@ Partial Class DonationForm
     End Sub
 
     Private Sub ShowTip(ByVal tip_no As Integer)
+        If tips.Count = 0 Then Return
         If tip_no < 0 Then
             ShowTip(0)
         ElseIf tip_no >= tips.Count Then
@@ -105,7 +106,7 @@ Partial Class DonationForm
             End If
             UpdateTip(tip_no)
             ' save this tip no
-            AppSettings.WriteValue("Tips", "lastshowedidx", tip_no)
+            AppSettings.SetValue("Tips", "lastshowedidx", tip_no)
         End If
     End Sub
 

@@ -110,7 +110,7 @@ Partial NotInheritable Class DraggablePanel
 #End Region
 
 #Region "Subs"
-    Public Sub ApplyLayout(ByVal tab As aat)
+    Public Sub ApplyLayout(ByVal tab As TabPage)
         Try
 
         Finally

@@ -154,11 +154,11 @@ Friend NotInheritable Class ExpressionSettings
             Try
                 For i As Integer = 0 To 255
                     ' The placeholder is replaced by the byte's decimal text before evaluation.
-                    _values(i) = CDbl(ScanUtilities.Evaluator.gsx(Replace(expression, StringTable.egs(-1388889598), i.ToString())))
+                    _values(i) = CDbl(ScanUtilities.Evaluator.Evaluate(Replace(expression, StringTable.egs(-1388889598), i.ToString())))
                 Next
                 If Template.Length > 0 AndAlso _expression.Length > 0 Then
                     For j As Integer = 0 To 255
-                        _values(j) = CDbl(ScanUtilities.Evaluator.gsx(Replace(_expression, StringTable.egs(-1388889598), CStr(_values(j)))))
+                        _values(j) = CDbl(ScanUtilities.Evaluator.Evaluate(Replace(_expression, StringTable.egs(-1388889598), CStr(_values(j)))))
                     Next
                 End If
                 IsParsed = True

@@ -82,3 +82,8 @@ Imports System.Runtime.InteropServices
 	End Class
 
 #End Region ' Info Block 
+
+''' <summary>Where a NativeInfoBlock's window comes from; marshalled as a 32-bit value.</summary>
+Friend Enum SourceInfo As Integer
+	None = 0
+End Enum

@@ -3,6 +3,14 @@ Imports System.Runtime.CompilerServices
 Partial Friend Class HeatGridControl
     Inherits Control
 
+    Public Enum ValueMode
+        z_dft = 0
+        z_e0
+        z_ent
+        z_dec
+        z_sci
+    End Enum
+
 #Region "Variables"
     Public Prefix As String = String.Empty
     Private WithEvents _sortTimer As Timer
@@ -63,7 +71,7 @@ Partial Friend Class HeatGridControl
     Private maxCopyCount As Integer = 40
 
     Public Origin As Point
-    Public CellSize As Size
+    Public CellSize As Size = New Size(40, 18)
 
 #End Region
 
@@ -562,16 +570,16 @@ Partial Friend Class HeatGridControl
     End Function
 
     'background of the axis labels
-    Private labelBackBrush As Brush
+    Private labelBackBrush As Brush = SystemBrushes.ControlLight
 
     'text of the axis labels
-    Private labelTextBrush As Brush
+    Private labelTextBrush As Brush = Brushes.Black
 
     'border of the axis labels
-    Private labelBorderPen As Pen
+    Private labelBorderPen As Pen = Pens.Gray
 
     'corners of the axis labels
-    Private labelCornerBrush As Brush
+    Private labelCornerBrush As Brush = SystemBrushes.Control
 
     ''' <summary>
     ''' The border sits one pixel outside the fill on every side, and the four corner pixels are
@@ -625,6 +633,33 @@ Partial Friend Class HeatGridControl
             Dim outlinePen As Pen = New Pen(Brushes.Red, 2)
             g.DrawRectangle(outlinePen, x, y, boxWidth, boxHeight)
         End If
+    End Sub
+
+    ' Lays the cells out from Origin (axis values along the top and left) and paints them.
+    Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+        MyBase.OnPaint(e)
+        Dim w As Integer = CellSize.Width, h As Integer = CellSize.Height
+        Dim left As Integer = Origin.X + w, top As Integer = Origin.Y + h
+        Dim low As Double = Double.MaxValue, high As Double = Double.MinValue
+        For x As Integer = 0 To rowAxis.Count - 1
+            DrawLabel(e.Graphics, rowAxis(x).ToString(), left + x * w, Origin.Y, w, h)
+            For y As Integer = 0 To columnAxis.Count - 1
+                Dim v As Double = ReadCellValue(x, y)
+                If Not Double.IsNaN(v) Then low = Math.Min(low, v) : high = Math.Max(high, v)
+            Next
+        Next
+        For y As Integer = 0 To columnAxis.Count - 1
+            DrawLabel(e.Graphics, columnAxis(y).ToString(), Origin.X, top + y * h, w, h)
+            For x As Integer = 0 To rowAxis.Count - 1
+                cells(x, y).ayp = New Rectangle(left + x * w, top + y * h, w, h)
+                Dim v As Double = ReadCellValue(x, y)
+                If Double.IsNaN(v) Then
+                    e.Graphics.FillRectangle(Brushes.White, cells(x, y).ayp)
+                Else
+                    DrawCell(e.Graphics, cellFont, v, low, high, left + x * w, top + y * h, w, h, valueFormat, cells(x, y).aym, markerVisible AndAlso x = markerX AndAlso y = markerY)
+                End If
+            Next
+        Next
     End Sub
 
 #End Region
@@ -717,16 +752,16 @@ Partial Friend Class HeatGridControl
     Public Sub OnKeyUpCommand(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
 
         'only the table reacts to keys
-        If Me.Name.ToLower <> StringTable.egs(-1389007769) Then Exit Sub
+        If Me.Name.ToLower <> StringTable.egs(-1389007769).ToLower Then Exit Sub
 
         ' Paired with the ToggleBusy call at the end of this sub. Every path must reach it.
         ToggleBusy()
 
         Select Case e.KeyCode
             Case Keys.Oemplus
-                If e.Shift = False AndAlso e.Control = False AndAlso GetNumberFormat() IsNot Nothing AndAlso GetNumberFormat().ToLower = StringTable.egs(-1389019287) Then
+                If e.Shift = False AndAlso e.Control = False AndAlso GetNumberFormat() IsNot Nothing AndAlso GetNumberFormat().ToLower = StringTable.egs(-1389019287).ToLower Then
 
-                    Dim entry As NamedFlag = AppHost.cyi().czs().hda(ReadCellValue(cursorCell.X, cursorCell.Y), GetEmptyText(), GetCellFormat(), Me.FindForm)
+                    Dim entry As NamedFlag = AppHost.cyi().czs().ShowEditor(ReadCellValue(cursorCell.X, cursorCell.Y), GetEmptyText(), GetCellFormat(), Me.FindForm)
 
                     If AppHost.cyi().czs().DialogResult = DialogResult.OK Then
 
@@ -1121,7 +1156,7 @@ Partial Friend Class HeatGridControl
                 InStr(input, StringTable.egs(-1388890045), CompareMethod.Binary) <> 0 Or InStr(input, StringTable.egs(-1388896518), CompareMethod.Binary) <> 0 Or
                 InStr(input, StringTable.egs(-1388888579), CompareMethod.Binary) <> 0 Or InStr(input, StringTable.egs(-1388889366), CompareMethod.Binary) <> 0 Then
 
-                input = ExpressionEvaluator.Evaluate(input).ToString()
+                input = ScanUtilities.Evaluator.Evaluate(input).ToString()
             End If
 
             Dim parsed As Double
@@ -1134,7 +1169,7 @@ Partial Friend Class HeatGridControl
                     MsgBox(StringTable.egs(-1389006961), MsgBoxStyle.OkOnly)
                     result = False
                 Else
-                    parsed = CSng(ExpressionEvaluator.Evaluate(formatText))
+                    parsed = CSng(ScanUtilities.Evaluator.Evaluate(formatText))
                     If ApplyCellValue(x, y, parsed) = True Then
                         ' ApplyCellValue has already raised the cell-edited event, so subscribers
                         ' are notified twice for one edit on this path.
@@ -1179,7 +1214,7 @@ Partial Friend Class HeatGridControl
             ' The cell format's placeholder takes the signed reading. The result is evaluated as
             ' an expression and stored as a Single.
             formatText = formatText.Replace(StringTable.egs(-1388889598), adjusted.ToString()).ToString
-            cells(x, y).aza(CSng(ExpressionEvaluator.Evaluate(formatText)))
+            cells(x, y).aza(CSng(ScanUtilities.Evaluator.Evaluate(formatText)))
 
             If cellEditedSubscribers IsNot Nothing Then cellEditedSubscribers.Invoke()
 
@@ -1709,7 +1744,7 @@ Partial Friend Class HeatGridControl
     ''' </summary>
     Private Function AverageText(ByVal first As Double, ByVal second As Double) As String
 
-        If numberFormat.ToLower = StringTable.egs(-1389006996) Then
+        If numberFormat.ToLower = StringTable.egs(-1389006996).ToLower Then
             Dim average As Decimal = CDec((first + second) / 2)
             Return average.ToString(StringTable.egs(-1389019314))
         Else

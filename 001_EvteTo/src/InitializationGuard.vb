@@ -14,10 +14,10 @@ Friend NotInheritable Class InitializationGuard
             Return True
         Else
             Dim elapsed_ms As Integer = 0
-            NativeApi.OpenResult = NativeApi.OpenDevice(elapsed_ms, NativeApi.DeviceHandle)
+            NativeApi.LastStatus = NativeApi.OpenDevice(elapsed_ms, NativeApi.DeviceHandle)
             ' This is logged after every open attempt, whether it succeeded or not.
             ProgressLogger.GetInstance().AppendMessage(StringTable.GetString(-1388897429))
-            If NativeApi.OpenResult = 0 Then
+            If NativeApi.LastStatus = 0 Then
                 Return True
             Else
                 Return False

@@ -17,3 +17,11 @@ Friend NotInheritable Class InteropHeader
     Public Buffer As IntPtr
     Public Status As Integer
 End Class
+
+Friend Enum HeaderOwner As Integer
+    None = 0
+End Enum
+
+Friend Enum HeaderProvider As Integer
+    None = 0
+End Enum

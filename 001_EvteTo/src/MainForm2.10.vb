@@ -43,18 +43,18 @@ Partial Friend NotInheritable Class MainForm2
                 userName = LoadRegistrySetting("username", String.Empty)
 
                 If devKey = String.Empty Then
-                    userName = InputBox("Enter Username (Case Sensitive)")
+                    userName = Interaction.InputBox("Enter Username (Case Sensitive)")
                     SaveRegistrySetting("username", userName)
-                    devKey = InputBox("Enter Dev Key")
+                    devKey = Interaction.InputBox("Enter Dev Key")
                     ' Dashes are stripped before saving. IsKeyValid also strips them, so keys
                     ' typed with or without dashes compare the same.
                     SaveRegistrySetting("devkey", Replace(devKey, "-", String.Empty))
                 End If
                 If IsKeyValid(userName, devKey) = False Then
                     MsgBox("Device key is not valid for this username")
-                    userName = InputBox("Enter Username (Case Sensitive)")
+                    userName = Interaction.InputBox("Enter Username (Case Sensitive)")
                     SaveRegistrySetting("username", userName)
-                    devKey = InputBox("Enter Dev Key")
+                    devKey = Interaction.InputBox("Enter Dev Key")
                     SaveRegistrySetting("devkey", Replace(devKey, "-", String.Empty))
                     Continue Do
                 End If
@@ -171,7 +171,7 @@ Partial Friend NotInheritable Class MainForm2
             GetMenuEntry04().Checked = IIf(ScanUtilities.AppSettings.GetString("pidlist", "windowstate", "Normal") = "Maximized", True, False)
 
 
-            GetFavoriteText().Text = ScanUtilities.AppSettings.GetString("pidlist", "carfavorite", String.Empty)
+            GetLogNameBox().Text = ScanUtilities.AppSettings.GetString("pidlist", "carfavorite", String.Empty)
             hardwareType = ScanUtilities.AppSettings.GetString("pidlist", "confighardwaretype", String.Empty)
             ' All four radios are cleared first, so only the one picked below ends up checked. An
             ' unknown value falls back to "0".
@@ -197,10 +197,10 @@ Partial Friend NotInheritable Class MainForm2
             protocolName = ScanUtilities.AppSettings.GetString("pidlist", "procotolname", String.Empty)
             ' These boxes are cleared so only the saved protocol's box is checked.
             GetOptionCheckBox56().Checked = False
-            GetDsmOptionCheckBox().Checked = False
+            GetDsmCheckBox().Checked = False
             GetOptionCheckBox58().Checked = False
             GetOptionCheckBox59().Checked = False
-            GetObdiOptionCheckBox().Checked = False
+            GetObdiCheckBox().Checked = False
             GetOptionCheckBox57().Checked = False
             GetExportCheckBox().Checked = False
             Dim ecuDefault As String = ScanUtilities.AppSettings.GetString("pidlist", "selectedcnm", String.Empty)
@@ -215,7 +215,7 @@ Partial Friend NotInheritable Class MainForm2
                 Case "SAE J1850 PWM"
                     Dim keyName As String = "device" & Protocol.DSM.ToString & "PID"
                     GetInputBox().Text = ScanUtilities.AppSettings.GetString("pidlist", keyName, String.Empty)
-                    GetDsmOptionCheckBox().Checked = True
+                    GetDsmCheckBox().Checked = True
                 Case "SAE J1850 VPW"
                     Dim keyName As String = "device" & GetProtocol().ToString & ecuDefault
                     GetInputBox().Text = ScanUtilities.AppSettings.GetString("pidlist", keyName, String.Empty)
@@ -227,7 +227,7 @@ Partial Friend NotInheritable Class MainForm2
                 Case "UART"
                     Dim keyName As String = "device" & Protocol.OBDI.ToString & "PID"
                     GetInputBox().Text = ScanUtilities.AppSettings.GetString("pidlist", keyName, String.Empty)
-                    GetObdiOptionCheckBox().Checked = True
+                    GetObdiCheckBox().Checked = True
                 Case "I2C S-W"
                     Dim keyName As String = "device" & Protocol.OBDII.ToString & "PID"
                     GetInputBox().Text = ScanUtilities.AppSettings.GetString("pidlist", keyName, String.Empty)
@@ -287,27 +287,27 @@ Partial Friend NotInheritable Class MainForm2
         End Try
         Try
             ' Alarms are imported before they are linked to logs, then the view is refreshed.
-            ScanUtilities.ImportAlarmsFromXml(ScanUtilities.LogFolder & "\Config\")
+            ScanUtilities.ImportAlarmsFromXml(ScanUtilities.LogFolder & "\Config\alarms.xml")
             ScanUtilities.LinkAlarmsToLogs()
-            RefreshAlarmView()
+            PopulateAlarmListBox()
         Catch err As Exception
             MsgBox("Error settings up form " & err.Message)
         End Try
         Try
-            DataHelpers.RunSession.Startup.Start()
+            DataHelpers.SharedCalculator.Setup.LoadFromFile()
 
         Catch ex As Exception
             MsgBox("Errorsetting selected interface " & ex.Message)
         End Try
         'config for start up selection
         If GetRadioButtonSlot50().Checked Then
-            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Standard
+            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.UsbDirect
         ElseIf GetAltRadio().Checked Then
-            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Alternate
+            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.SerialAdapter
         ElseIf GetPrimaryRadio().Checked Then
-            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Primary
+            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Serial
         ElseIf GetRadioButtonSlot8().Checked Then
-            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Extended
+            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.PassThru
         End If
         Try
             ApplyStartupSelection()
@@ -478,7 +478,7 @@ Partial Friend NotInheritable Class MainForm2
 
             MessageBox.Show("Your Hardware: Supports Multiple protocols on the fly.." & vbNewLine & "You can select another protocol across a single interface.", "Protocol change restart", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
         Catch ero As Exception
-            AddLogEntry(ero.Message, LogLevel.Warning)
+            ReportStatus(ero.Message, LogLevel.Warning)
             MessageBox.Show(ero.Message)
             ResetSession(String.Empty)
         Finally

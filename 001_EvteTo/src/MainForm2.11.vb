@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class MainForm2
         Do
             ' clearResponse is forced True before a retry, so the second pass always starts with
             ' an empty last-response box.
-            If clearResponse Then Me.txtLastResponse.Text = String.Empty
+            If clearResponse Then Me.GetTextBoxSlot64().Text = String.Empty
             Try
                 ' ResultItems is kept between calls; clearing it on every pass keeps a retry from
                 ' listing items twice.
@@ -31,9 +31,9 @@ Partial Friend NotInheritable Class MainForm2
                 Else
                     Me.ResultItems.Clear()
                 End If
-                Me.txtCylinder.Visible = False
+                Me.GetStopButton().Visible = False
                 Me.StopAndReset()
-                Me.WaitForIdle(100)
+                SpinWaitMilliseconds(100)
                 Me.Active = False
                 ' Cleared again after StopAndReset and on every pass, so a retry pass also starts
                 ' unaborted.
@@ -44,11 +44,11 @@ Partial Friend NotInheritable Class MainForm2
                 Select Case mode
                     Case StringTable.GetString(-1388844335)
                         If Me.GetProtocol() = Protocol.OBDI Then
-                            Me.ShowStatus(StringTable.GetString(-1388844351), LogLevel.Normal)
+                            Me.ReportStatus(StringTable.GetString(-1388844351), LogLevel.Normal)
                             Me.OpenSession(StringTable.GetString(-1388861572), False, Protocol.MUTII, 1953)
                         Else
                             Me.SetProtocol(Protocol.MUTII)
-                            Me.ShowStatus(StringTable.GetString(-1388844315), LogLevel.Normal)
+                            Me.ReportStatus(StringTable.GetString(-1388844315), LogLevel.Normal)
                             Me.ResetSession(String.Empty)
                             Me.Active = False
                             Try
@@ -58,7 +58,7 @@ Partial Friend NotInheritable Class MainForm2
                                 Me.OpenSession(StringTable.GetString(-1388861572), False, Protocol.MUTII, 15625)
                             Catch ex As Exception
                                 If Me.CommFailed Then
-                                    Me.ShowStatus(StringTable.GetString(-1388863650), LogLevel.Normal)
+                                    Me.ReportStatus(StringTable.GetString(-1388863650), LogLevel.Normal)
                                     Me.ResetSession(String.Empty)
                                     Me.Active = False
                                     Me.OpenSession(StringTable.GetString(-1388861572), False, Protocol.MUTII, 62500)
@@ -203,8 +203,8 @@ Partial Friend NotInheritable Class MainForm2
                         Me.ConnectWithRetry()
                         Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388844666) & Me.CurrentCommand & StringTable.GetString(-1388890586)
 
-                        Me.Delay(ScanUtilities.SampleIndex)
-                        Me.SendObdRequest(True, StringTable.GetString(-1388843728), True, 10)
+                        SpinWaitMilliseconds(ScanUtilities.SampleIndex)
+                        SendRequest(True, StringTable.GetString(-1388843728), True, 10)
                         ' The header bytes are only logged; decoding continues after a mismatch.
                         If Me.ResponseBytes(0) = &H48 AndAlso Me.ResponseBytes(1) = &H6B Then
                             Me.WriteLog(StringTable.GetString(-1388843737))
@@ -224,7 +224,7 @@ Partial Friend NotInheritable Class MainForm2
                             ' requested bytes. The / operator yields a Double, so the fraction
                             ' survives until Ceiling.
                             Dim frameCount As Double = Math.Ceiling(codeTotal / 3)
-                            Me.SendObdRequest(True, StringTable.GetString(-1388843806), True, CInt(11 * frameCount))
+                            SendRequest(True, StringTable.GetString(-1388843806), True, CInt(11 * frameCount))
 
                             For frame As Integer = 0 To CInt(frameCount - 1)
                                 ' A frame's codes sit at start, start + 2 and start + 4, with
@@ -377,7 +377,7 @@ Partial Friend NotInheritable Class MainForm2
                                     ' byte shown.
                                     If Me.ResponseBytes(5) <> &H50 Then
                                         If Me.ResponseBytes(5) = &H7F Then
-                                            Me.Delay(500)
+                                            SpinWaitMilliseconds(500)
                                             Me.SendTwoPartRequest(StringTable.GetString(-1388843505) & frameId & StringTable.GetString(-1388843472), StringTable.GetString(-1388866695), frameId, StringTable.GetString(-1388866695), replyId)
                                             If Me.ResponseBytes(5) <> &H50 Then
                                                 If Me.ResponseBytes(5) = &H7F Then

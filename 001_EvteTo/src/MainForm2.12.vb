@@ -5,7 +5,7 @@ Partial Friend NotInheritable Class MainForm2
         IsAborted = False '''Reset stop condition
         ' On False the caller does Exit Select, which still reaches Leave and restores the saved
         ' protocol.
-        If ScanUtilities.LeftPanelState <> ScanUtilities.PanelState.PortSelected Then MsgBox("Need to select port.") : Return False
+        If ScanUtilities.LeftPanelState <> ScanUtilities.PanelState.PassThru Then MsgBox("Need to select port.") : Return False
         If GetProtocol() <> Protocol.CAN AndAlso GetProtocol() <> Protocol.ISO15765 Then MsgBox("Function reserved for CAN only") : Return False
         GetTextBoxSlot64().Text &= vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
         GetTextBoxSlot64().Text += "Starting elbc_kwp_2Kdataline_2 " & vbNewLine
@@ -26,10 +26,10 @@ Partial Friend NotInheritable Class MainForm2
     ''' </summary>
     Private Function TryBeginLoggedSession() As Boolean
         IsAborted = False '''Reset stop condition
-        If ScanUtilities.LeftPanelState <> ScanUtilities.PanelState.PortSelected Then MsgBox("Need to select port.") : Return False
+        If ScanUtilities.LeftPanelState <> ScanUtilities.PanelState.PassThru Then MsgBox("Need to select port.") : Return False
         If GetProtocol() <> Protocol.CAN AndAlso GetProtocol() <> Protocol.ISO15765 Then MsgBox("Function reserved for CAN only") : Return False
-        WriteLog(vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss"), LogLevel.All) '''Print start indicator
-        WriteLog("Starting elbc_kwp_2Kdataline_2 ", LogLevel.All)
+        ReportStatus(vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss"), LogLevel.All) '''Print start indicator
+        ReportStatus("Starting elbc_kwp_2Kdataline_2 ", LogLevel.All)
         Try
             ConfigureAdapterAt(500000)
         Catch ex As Exception
@@ -75,11 +75,11 @@ Partial Friend NotInheritable Class MainForm2
                 ' Only the first failure reaches here. A 4 second pause happens only when the
                 ' secondary protocol is not OBDII.
                 If attempts = 1 AndAlso GetSecondaryProtocol() <> Protocol.OBDII Then
-                    WriteStatus("Not connected to car. Re-opening the port...")
-                    Delay(4000)
-                    WriteStatus("Attempting SSM II init...")
+                    ReportStatus("Not connected to car. Re-opening the port...")
+                    SpinWaitMilliseconds(4000)
+                    ReportStatus("Attempting SSM II init...")
                 Else
-                    WriteStatus(ex.Message)
+                    ReportStatus(ex.Message)
                 End If
                 ' Cleared before each retry so timer1 sees the failed attempt.
                 Active = False '''Tell the timer1 that transmission was not successful.
@@ -96,7 +96,7 @@ Partial Friend NotInheritable Class MainForm2
         ' command switches it.
         Dim previousProtocol As Protocol = GetProtocol()
         Dim previousVariant As CanVariant = ActiveCanVariant
-        If clearFaultBuffer Then GetFaultTextBox().Text = String.Empty '''Clear fault buffer if it is a actual scan
+        If clearFaultBuffer Then GetTextBoxSlot64().Text = String.Empty '''Clear fault buffer if it is a actual scan
 
         Try
 
@@ -104,7 +104,7 @@ Partial Friend NotInheritable Class MainForm2
 
             StopAndReset()
 
-            SetCommandDelay(100)
+            SpinWaitMilliseconds(100)
 
             Active = False  '''Force to false since scanning is about to begin
             IsAborted = False
@@ -125,35 +125,35 @@ Partial Friend NotInheritable Class MainForm2
                         GetTextBoxSlot64().Text &= "Faults: " & vbNewLine & CurrentCommand & vbNewLine
                     End If
                     SendHexRequest("FF03FC", 12)
-                    FlushInput() '''Flush buffer
+                    ResetLinkState() '''Flush buffer
 
                     If IsAborted Then GoTo Leave '''Has stop been pushed?
-                    WriteStatus("Clear success?")
-                    WriteStatus("Clear again.")
+                    ReportStatus("Clear success?")
+                    ReportStatus("Clear again.")
                     GetTextBoxSlot64().Text &= vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine & "----------------" & vbNewLine & "Fault Clear failed." & vbNewLine
                 Case StringTable.GetString(-1388843776)
                     SetProtocol(Protocol.OBDII)
                     ConnectWithRetry() '''Connect to the ECU. Retries init if failed.
 
-                    Delay(ScanUtilities.SampleIndex)
-                    SendCommand(True, "EC02104", True, 6)
+                    SpinWaitMilliseconds(ScanUtilities.SampleIndex)
+                    SendRequest(True, "EC02104", True, 6)
                     ' ResponseBytes must hold at least two entries here. Only &H48 followed by
                     ' &H6B counts as an answer.
                     If ResponseBytes(0) = &H48 AndAlso ResponseBytes(1) = &H6B Then
-                        WriteStatus("Clear success?")
+                        ReportStatus("Clear success?")
                     Else
-                        WriteStatus("Fault Clear failed. Send 14 At xx? " & ResponseBytes(0).ToString("X"c) & " At " & ResponseBytes(1).ToString("X"c))
+                        ReportStatus("Fault Clear failed. Send 14 At xx? " & ResponseBytes(0).ToString("X"c) & " At " & ResponseBytes(1).ToString("X"c))
                         Exit Sub
                     End If
-                    Delay(ScanUtilities.SampleIndex)
-                    SendCommand(True, "14FF00", True, 5)
+                    SpinWaitMilliseconds(ScanUtilities.SampleIndex)
+                    SendRequest(True, "14FF00", True, 5)
                     If ResponseBytes(0) = &H48 AndAlso ResponseBytes(1) = &H6B Then
-                        WriteStatus("Clear success?")
+                        ReportStatus("Clear success?")
                     Else
-                        WriteStatus("Fault Clear failed. Send 14 At xx? " & ResponseBytes(0).ToString("X"c) & " At " & ResponseBytes(1).ToString("X"c))
+                        ReportStatus("Fault Clear failed. Send 14 At xx? " & ResponseBytes(0).ToString("X"c) & " At " & ResponseBytes(1).ToString("X"c))
                         Exit Sub
                     End If
-                    WriteStatus("Clear again.")
+                    ReportStatus("Clear again.")
                     GetTextBoxSlot64().Text = vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
                     GetTextBoxSlot64().Text &= "Fault Clear failed." & vbNewLine
 
@@ -180,7 +180,7 @@ Partial Friend NotInheritable Class MainForm2
                         ' Only &H7F earns one retry after 500 ms. Any other value ends the branch
                         ' with a timeout message.
                         If ResponseBytes(5) = &H7F Then '''Wrong mode?
-                            Delay(500)
+                            SpinWaitMilliseconds(500)
                             SendTwoPartRequest("Begin" & " " & "40" & " " & "40", "8D F5 ", "8D", "8D F5 ", "F1 FF 00")  ''Clear fault codes
                             If ResponseBytes(5) <> &H44 Then
                                 If ResponseBytes(5) = &H7F Then
@@ -191,19 +191,19 @@ Partial Friend NotInheritable Class MainForm2
                                     Exit Select
                                 End If
                             Else
-                                WriteStatus("Clear success?")
+                                ReportStatus("Clear success?")
                             End If
                         Else
                             GetTextBoxSlot64().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                             Exit Select
                         End If
                     Else
-                        WriteStatus("Clear success?")
+                        ReportStatus("Clear success?")
                     End If
                     If ResponseBytes(5) <> &H44 Then
                         GetTextBoxSlot64().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                     Else
-                        WriteStatus("Clear again.")
+                        ReportStatus("Clear again.")
                         GetTextBoxSlot64().Text = vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
                         GetTextBoxSlot64().Text &= "Fault Clear failed." & vbNewLine
                     End If
@@ -238,7 +238,7 @@ Partial Friend NotInheritable Class MainForm2
                     SendTwoPartRequest("8D " & header & " 01 00", "8D F5 ", header, "8D F5 ", headerReply)
                     If ResponseBytes(5) <> &H50 Then
                         If ResponseBytes(5) = &H7F Then '''Wrong mode?
-                            Delay(500)
+                            SpinWaitMilliseconds(500)
                             SendTwoPartRequest("8D " & header & " 01 00", "8D F5 ", header, "8D F5 ", headerReply)
                             If ResponseBytes(5) <> &H50 Then
                                 If ResponseBytes(5) = &H7F Then
@@ -249,25 +249,25 @@ Partial Friend NotInheritable Class MainForm2
                                     Exit Select
                                 End If
                             Else
-                                WriteStatus("Clear success?")
+                                ReportStatus("Clear success?")
                             End If
                         Else
                             GetTextBoxSlot64().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                             Exit Select
                         End If
                     Else
-                        WriteStatus("Clear success?")
+                        ReportStatus("Clear success?")
                     End If
                     ' This is sent even when the request above ended without &H50 in a branch that
                     ' does not exit. The expected reply here is &H54.
                     SendTwoPartRequest("8D " & header & " 05 00", "8D F5 ", header, "8D F5 ", headerReply)    ''Actually clear
                     If ResponseBytes(5) <> &H54 Then
                         If ResponseBytes(5) = &H7F Then '''Wrong mode?
-                            Delay(500)
+                            SpinWaitMilliseconds(500)
                             SendTwoPartRequest("8D " & header & " 05 00", "8D F5 ", header, "8D F5 ", headerReply)
                         End If
                     Else
-                        WriteStatus("Clear success?")
+                        ReportStatus("Clear success?")
                     End If
 
 
@@ -294,13 +294,13 @@ Leave:
             SetProtocol(previousProtocol)  ''Reset protocol
 
             ''Do not throw ex, this is sent from another thread
-            WriteStatus(ex.Message)
+            ReportStatus(ex.Message)
             GetTextBoxSlot64().Text &= ex.Message
             System.Windows.Forms.MessageBox.Show(ex.Message, "Clear Error")
             ResetSession(StringTable.GetString(-1388850482))  ''Clear incoming buffer
         Catch ex As Exception
             SetProtocol(previousProtocol)  ''Reset protocol
-            WriteStatus(ex.Message)
+            ReportStatus(ex.Message)
             GetTextBoxSlot64().Text &= ex.Message
             ResetSession(StringTable.GetString(-1388850482))  ''Clear incoming buffer
         End Try

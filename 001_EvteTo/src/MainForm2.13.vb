@@ -37,7 +37,7 @@ Partial Friend NotInheritable Class MainForm2
                 selected = selected.Split("("c)(0).Trim()
             End If
             _isSessionOpen = True
-            lak(selected, True)
+            ReadTroubleCodes(selected, True)
             _isSessionOpen = False
         Catch ex As Exception
             ' Errors are added to the log text box instead of being rethrown.

@@ -383,7 +383,7 @@ Partial Friend NotInheritable Class MainForm2
             GetLabelSlot47().Text = "1 Field Selected"
             GetInfoPanel().Visible = False
             ' Grid row 1 maps to expression index 0; for example, row 3 reads expression 2.
-            Dim entry As ExpressionSettings = ScanUtilities.ActiveProfile.GetExpression(rowIndex - 1)
+            Dim entry As ExpressionSettings = ScanUtilities.ActiveProfile.GetRecordAt(rowIndex - 1)
             GetTextBoxSlot64().Text = entry.Unit
             GetTextBoxSlot64().Tag = entry.ElementName
             selectedEntry = entry
@@ -406,7 +406,7 @@ Partial Friend NotInheritable Class MainForm2
             MsgBox("Stop Error: " + ex.Message)
         End Try
         Try
-            If Not ScanUtilities.ActiveProfile Is Nothing Then ScanUtilities.ActiveProfile.ResetChannels()
+            If Not ScanUtilities.ActiveProfile Is Nothing Then ScanUtilities.ActiveProfile.SaveSettings()
         Catch ex As Exception
             MsgBox("Reset channels: " + ex.Message)
         End Try
@@ -440,7 +440,7 @@ Partial Friend NotInheritable Class MainForm2
             IsAborted = True
         End SyncLock
         If _activeSession IsNot Nothing Then _activeSession.SetCancelled(True)
-        If _session IsNot Nothing Then _session.Cancel(True)
+        If _session IsNot Nothing Then _session.SetCancelled(True)
         ' This must run before the text box is cleared below, since the edit is taken from that
         ' text box.
         ApplyEditToNode(New ColumnOptions(GetSelectedRowIndex))
@@ -558,7 +558,7 @@ Partial Friend NotInheritable Class MainForm2
                 GetActionButton03().Enabled = False
                 GetButtonSlot45().Enabled = False
                 GetButtonSlot46().Enabled = False
-                GetActionButton04().Enabled = False
+                GetPlaybackButton().Enabled = False
                 _loadState = "Playingback..."
 
                 GetProgressLabel().Text = String.Empty
@@ -607,7 +607,7 @@ Partial Friend NotInheritable Class MainForm2
                     _loadState = "Load Playback Data..."
                     GetButtonSlot45().Enabled = True
                     GetButtonSlot46().Enabled = True
-                    GetActionButton04().Enabled = True
+                    GetPlaybackButton().Enabled = True
                     GetButtonSlot42().Enabled = True
                     GetActionButton03().Enabled = True
                 End If
@@ -617,7 +617,7 @@ Partial Friend NotInheritable Class MainForm2
                 IsAborted = True  'set stop flag
             End SyncLock
             If _activeSession IsNot Nothing Then _activeSession.SetCancelled(True)
-            If _session IsNot Nothing Then _session.Cancel(True)
+            If _session IsNot Nothing Then _session.SetCancelled(True)
             _loadState = "Playback File..."
         End If
     End Sub

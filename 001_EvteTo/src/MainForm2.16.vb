@@ -8,69 +8,69 @@ Partial Friend NotInheritable Class MainForm2
     Public Sub InitializeDevice()
         Dim loc_count As Integer
         Dim loc_text As String = StringTable.GetString(-1388890381)
-        NativeApi.Status = NativeApi.ListDeviceCount(loc_count, loc_text, &H80000000)
-        If NativeApi.Status <> 0 Then
+        NativeApi.LastStatus = NativeApi.GetDeviceCount(loc_count, loc_text, &H80000000)
+        If NativeApi.LastStatus <> 0 Then
             Throw New ApplicationException(StringTable.GetString(-1388880059))
         End If
 
         Dim loc_buffer As String = Space(16)
         Dim loc_index As Integer
-        NativeApi.Status = NativeApi.ListDevice(loc_index, loc_buffer, &H40000001)
-        If NativeApi.Status <> 0 Then
+        NativeApi.LastStatus = NativeApi.ListDeviceByIndex(loc_index, loc_buffer, &H40000001)
+        If NativeApi.LastStatus <> 0 Then
             Throw New InvalidOperationException(StringTable.GetString(-1388915927))
         End If
         NativeApi.SerialNumber = Strings.Left(loc_buffer, InStr(1, loc_buffer, StringTable.GetString(-1388890381)) - 1)
 
         loc_buffer = Space(64)
-        NativeApi.Status = NativeApi.ListDevice(loc_index, loc_buffer, &H40000002)
-        If NativeApi.Status <> 0 Then
+        NativeApi.LastStatus = NativeApi.ListDeviceByIndex(loc_index, loc_buffer, &H40000002)
+        If NativeApi.LastStatus <> 0 Then
             Throw New ApplicationException(StringTable.GetString(-1388864976))
         End If
         NativeApi.Description = Strings.Left(loc_buffer, InStr(1, loc_buffer, StringTable.GetString(-1388890381)) - 1)
 
-        NativeApi.Status = NativeApi.OpenEx(NativeApi.Description, 2, NativeApi.Handle)
-        If NativeApi.Status <> 0 Then
+        NativeApi.LastStatus = NativeApi.OpenEx(NativeApi.Description, 2, NativeApi.DeviceHandle)
+        If NativeApi.LastStatus <> 0 Then
             Throw New ApplicationException(StringTable.GetString(-1388864040))
         End If
 
-        NativeApi.Status = NativeApi.ResetDevice(NativeApi.Handle)
-        If NativeApi.Status <> 0 Then
+        NativeApi.LastStatus = NativeApi.ResetDevice(NativeApi.DeviceHandle)
+        If NativeApi.LastStatus <> 0 Then
             Throw New ApplicationException(StringTable.GetString(-1388915981))
         End If
 
-        NativeApi.Status = NativeApi.Purge(NativeApi.Handle, 3)
-        If NativeApi.Status <> 0 Then
+        NativeApi.LastStatus = NativeApi.PurgeBuffers(NativeApi.DeviceHandle, 3)
+        If NativeApi.LastStatus <> 0 Then
             Throw New ApplicationException(StringTable.GetString(-1388890606))
         End If
 
-        NativeApi.Status = NativeApi.SetBaudRate(NativeApi.Handle, CInt(GetInputBox().Text))
-        If NativeApi.Status <> 0 Then
+        NativeApi.LastStatus = NativeApi.SetBaudRate(NativeApi.DeviceHandle, CInt(GetInputBox().Text))
+        If NativeApi.LastStatus <> 0 Then
             Throw New ApplicationException(StringTable.GetString(-1388864112) & GetInputBox().Text)
         End If
 
-        NativeApi.Status = NativeApi.SetDataCharacteristics(NativeApi.Handle, 8, 0, 0)
-        If NativeApi.Status <> 0 Then
+        NativeApi.LastStatus = NativeApi.SetDataCharacteristics(NativeApi.DeviceHandle, 8, 0, 0)
+        If NativeApi.LastStatus <> 0 Then
             Throw New ApplicationException(StringTable.GetString(-1388864085))
         End If
 
-        NativeApi.Status = NativeApi.SetFlowControl(NativeApi.Handle, 0, 0, 0)
-        If NativeApi.Status <> 0 Then
+        NativeApi.LastStatus = NativeApi.SetFlowControl(NativeApi.DeviceHandle, 0, 0, 0)
+        If NativeApi.LastStatus <> 0 Then
             Throw New ApplicationException(StringTable.GetString(-1388864149))
         End If
 
-        NativeApi.Status = NativeApi.SetTimeouts(NativeApi.Handle, 60000, 60000)
-        If NativeApi.Status <> 0 Then
+        NativeApi.LastStatus = NativeApi.SetTimeouts(NativeApi.DeviceHandle, 60000, 60000)
+        If NativeApi.LastStatus <> 0 Then
             Throw New ApplicationException(StringTable.GetString(-1388864221))
         End If
 
         Dim loc_latency As Byte
-        NativeApi.Status = NativeApi.GetLatencyTimer(NativeApi.Handle, loc_latency)
-        If NativeApi.Status <> 0 Then
+        NativeApi.LastStatus = NativeApi.GetLatencyTimer(NativeApi.DeviceHandle, loc_latency)
+        If NativeApi.LastStatus <> 0 Then
             Throw New ApplicationException(StringTable.GetString(-1388864257))
         End If
 
-        NativeApi.Status = NativeApi.SetLatencyTimer(NativeApi.Handle, 1)
-        If NativeApi.Status <> 0 Then
+        NativeApi.LastStatus = NativeApi.SetLatencyTimer(NativeApi.DeviceHandle, 1)
+        If NativeApi.LastStatus <> 0 Then
             Throw New ApplicationException(StringTable.GetString(-1388864332))
         End If
     End Sub
@@ -165,11 +165,11 @@ Partial Friend NotInheritable Class MainForm2
 
             For Each loc_expr As ExpressionSettings In ScanUtilities.NamedValues
                 If loc_expr.GetCommand() = StringTable.GetString(-1388860185) Then
-                    ScanUtilities.ActiveProfile.SetExpressionEnabled(loc_expr, True)
+                    ScanUtilities.ActiveProfile.SetRecordFlag(loc_expr, True)
                 Else
-                    ScanUtilities.ActiveProfile.SetExpressionEnabled(loc_expr, False)
+                    ScanUtilities.ActiveProfile.SetRecordFlag(loc_expr, False)
                 End If
-                Dim tmp_CheckBox As SourceGrid.Cells.CheckBox = CType(GetDisplayOptions()(ScanUtilities.ActiveProfile.IndexOfExpression(loc_expr) + 1, 0), SourceGrid.Cells.CheckBox)
+                Dim tmp_CheckBox As SourceGrid.Cells.CheckBox = CType(GetDisplayOptions()(ScanUtilities.ActiveProfile.GetSortPosition(loc_expr) + 1, 0), SourceGrid.Cells.CheckBox)
                 tmp_CheckBox.Checked = loc_expr.IsEnabled
 
             Next
@@ -603,7 +603,7 @@ Partial Friend NotInheritable Class MainForm2
                 GetMenuCommand38().Checked = False
             End If
 
-            ScanUtilities.ActiveProfile.Reset()
+            ScanUtilities.ActiveProfile.SaveSettings()
             ScanUtilities.IsRunning = GetMenuCommand37().Checked
             LoadGrid(GetComboBoxSlot49().Text, ScanUtilities.IsRunning, True)
 
@@ -623,7 +623,7 @@ Partial Friend NotInheritable Class MainForm2
                 GetMenuCommand37().Checked = False
             End If
 
-            ScanUtilities.ActiveProfile.Reset()
+            ScanUtilities.ActiveProfile.SaveSettings()
             ScanUtilities.IsRunning = GetMenuCommand37().Checked
             LoadGrid(GetComboBoxSlot49().Text, ScanUtilities.IsRunning, True)
 

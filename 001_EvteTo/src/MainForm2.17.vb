@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class MainForm2
 
 
             ' Create box. 
-            ScanUtilities.ActiveProfile.Prepare()
+            ScanUtilities.ActiveProfile.SaveSettings()
             Dim i As New EditRowDialog(GetComboBoxSlot49().Text, 0)
             i.ShowDialog(Me)
             ' Reload the grid. 
@@ -191,7 +191,7 @@ Partial Friend NotInheritable Class MainForm2
             ' Clicking this event should toggle.  
             GetMenuEntry04().Checked = Not (GetMenuEntry04().Checked)
 
-            ScanUtilities.ActiveProfile.Prepare()
+            ScanUtilities.ActiveProfile.SaveSettings()
             ' IsRunning is taken from MenuCommand37, and the reload below uses that value.
             ScanUtilities.IsRunning = GetMenuCommand37().Checked
 
@@ -216,8 +216,8 @@ Partial Friend NotInheritable Class MainForm2
             options.ShowDialog()
             ' The filters are written after the dialog closes, whether or not the dialog was
             ' cancelled.
-            ScanUtilities.AppSettings.WriteValue("Realtime", "Yamaha Filter", Bootstrap.YamahaFilter)
-            ScanUtilities.AppSettings.WriteValue("Realtime", "Rav4 Filter", Bootstrap.Rav4Filter)
+            ScanUtilities.AppSettings.SetValue("Realtime", "Yamaha Filter", Bootstrap.YamahaFilter)
+            ScanUtilities.AppSettings.SetValue("Realtime", "Rav4 Filter", Bootstrap.Rav4Filter)
 
 
         Catch ex As Exception
@@ -261,9 +261,9 @@ Partial Friend NotInheritable Class MainForm2
         Try
 
             Dim r As New DataChartForm(False)
-            Dim lastFile As String = ScanUtilities.AppSettings.ReadValue(StringTable.GetString(-1388879198), "LastSavedFile", String.Empty)
+            Dim lastFile As String = ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388879198), "LastSavedFile", String.Empty)
             ' If the last saved file no longer exists, the chart opens empty.
-            If File.Exists(lastFile) Then r.LoadRunFile(lastFile) Else ScanUtilities.AppSettings.ReadValue(StringTable.GetString(-1388879198), "LastSavedFile", String.Empty)
+            If File.Exists(lastFile) Then r.LoadRunFile(lastFile) Else ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388879198), "LastSavedFile", String.Empty)
             r.Show()
 
         Catch ex As Exception
@@ -279,7 +279,7 @@ Partial Friend NotInheritable Class MainForm2
 
         Try
 
-            ScanUtilities.ActiveProfile.Prepare()
+            ScanUtilities.ActiveProfile.SaveSettings()
             Dim i As New EditRowDialog(GetComboBoxSlot49().Text, 0)
             i.ShowDialog(Me)
             ' Reload the grid. 
@@ -327,7 +327,7 @@ Partial Friend NotInheritable Class MainForm2
 
         Try
 
-            ScanUtilities.ActiveProfile.Prepare()
+            ScanUtilities.ActiveProfile.SaveSettings()
             Dim row As Integer = GetSelectedRowIndex()
             If row <> -1 Then
                 ' The grid row is turned into a zero-based item index. Passing -1 means no row is
@@ -377,7 +377,7 @@ Partial Friend NotInheritable Class MainForm2
             ' left as they are.
             If node.ParentNode.Attributes.GetNamedItem(StringTable.GetString(-1388893544)).Value = _currentTableName Then
 
-                If ScanUtilities.ActiveProfile.IsXmlBacked() Then
+                If ScanUtilities.ActiveProfile.IsDefaultProfile() Then
                     ' Grid rows start at 1 (row 0 is the header), while XML children start at 0,
                     ' hence the minus one.
                     Dim copy As XmlNode = node.ChildNodes.Item(fromRow - 1).Clone()
@@ -402,7 +402,7 @@ Partial Friend NotInheritable Class MainForm2
 
                 ' The profile is moved with zero-based indices, matching the XML children and not
                 ' the grid rows.
-                ScanUtilities.ActiveProfile.MoveItem(fromRow - 1, toRow - 1)
+                ScanUtilities.ActiveProfile.MoveProfile(fromRow - 1, toRow - 1)
 
                 If fromRow < toRow Then GetDisplayOptions().Rows.Move(fromRow, toRow) Else GetDisplayOptions().Rows.Move(fromRow, toRow)
                 ' Only the first node whose parent matches the current table is moved.
@@ -542,13 +542,13 @@ Partial Friend NotInheritable Class MainForm2
 
         ' The checks run in this order. If no radio is checked, the panel state is left unchanged.
         If GetRadioButtonSlot50().Checked Then
-            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Extended
+            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.UsbDirect
         ElseIf GetAltRadio().Checked Then
-            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Alternate
-        ElseIf GetStandardRadio().Checked Then
-            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Standard
+            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.SerialAdapter
+        ElseIf GetPrimaryRadio().Checked Then
+            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Serial
         ElseIf GetRadioButtonSlot8().Checked Then
-            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Full
+            ScanUtilities.LeftPanelState = ScanUtilities.PanelState.PassThru
         End If
 
     End Sub
@@ -585,11 +585,11 @@ Partial Friend NotInheritable Class MainForm2
 
 
     Private Sub OnEnableLoggingClick(ByVal sender As Object, ByVal e As EventArgs)
-        NativeApi.EnableLogging(NativeApi.LogChannel)
+        NativeApi.EnableLogging(NativeApi.DeviceHandle)
     End Sub
 
     Private Sub OnDisableLoggingClick(ByVal sender As Object, ByVal e As EventArgs)
-        NativeApi.DisableLogging(NativeApi.LogChannel)
+        NativeApi.DisableLogging(NativeApi.DeviceHandle)
     End Sub
 
     Private Sub OnToggleDebugModeClick(ByVal sender As Object, ByVal e As EventArgs)

@@ -68,7 +68,7 @@ Partial Friend NotInheritable Class MainForm2
     ''' Safe to call from any thread. Invoke is synchronous, so a worker waits here until the UI
     ''' thread has applied the text.
     ''' </summary>
-    Private Sub ReportStatus(ByVal text As String)
+    Private Sub ReportStatus(ByVal text As String, Optional ByVal level As LogLevel = LogLevel.Normal)
         Try
             Dim updater As New StatusUpdater(AddressOf UpdateStatusText)
             If InvokeRequired Then

@@ -333,14 +333,14 @@ Partial Friend NotInheritable Class MainForm2
     End Function
 
     Public Function GetOutputText() As String
-        Return Me.GetOutputTextBox().Text
+        Return Me.GetTextBoxSlot54().Text
     End Function
     Public Function GetOutputTextSafe() As String
         Try
-            If Me.GetOutputTextBox().InvokeRequired Then
-                Return CStr(Me.GetOutputTextBox().Invoke(New TextGetter(AddressOf GetOutputText)))
+            If Me.GetTextBoxSlot54().InvokeRequired Then
+                Return CStr(Me.GetTextBoxSlot54().Invoke(New TextGetter(AddressOf GetOutputText)))
             Else
-                Return Me.GetOutputTextBox().Text
+                Return Me.GetTextBoxSlot54().Text
             End If
         Finally
         End Try
@@ -446,7 +446,7 @@ Partial Friend NotInheritable Class MainForm2
 
                 ' Settings are saved before the scan starts, so a failed start still keeps the
                 ' chosen settings.
-                ScanUtilities.AppSettings.Save()
+                ScanUtilities.AppSettings.SaveToFile()
                 ' This is the text IsStartLabel tests for, so IsStartLabel is True while a scan
                 ' runs.
                 Me.GetButtonSlot42().Text = StringTable.GetText(-1388891829)
@@ -468,12 +468,12 @@ Partial Friend NotInheritable Class MainForm2
                     _activeSession.SetCancelled(True)
                 End If
                 If _session IsNot Nothing Then
-                    _session.SetStopped(True)
+                    _session.SetCancelled(True)
                 End If
                 Me.GetButtonSlot42().Text = StringTable.GetText(-1388859760)
             End If
         Catch ex As Exception
-            LogMessage(ex.Message, LogLevel.Failure)
+            ReportStatus(ex.Message, LogLevel.Failure)
             StopScan()
         End Try
     End Sub
@@ -504,7 +504,7 @@ Partial Friend NotInheritable Class MainForm2
             PassThruApi.PassThruGetLastError(errorText)
             Throw New System.InvalidOperationException(StringTable.GetText(-1388859767) & errorText)
         End If
-        LogStatus(StringTable.GetText(-1388859736))
+        ReportStatus(StringTable.GetText(-1388859736))
 
 
         Dim firmwareVersion As String = Space(80)
@@ -517,7 +517,7 @@ Partial Friend NotInheritable Class MainForm2
             PassThruApi.PassThruGetLastError(errorText)
             Throw New System.InvalidOperationException(StringTable.GetText(-1388859826) & errorText)
         End If
-        LogStatus(StringTable.GetText(-1388859806) & PassThruApi.TrimNullString(firmwareVersion))
+        ReportStatus(StringTable.GetText(-1388859806) & PassThruApi.TrimNullString(firmwareVersion))
 
         Dim vcmBaud As Integer
         PassThruApi.Timeout = PassThruApi.PassThruIoctl(deviceId, 3, 0, vcmBaud)
@@ -528,7 +528,7 @@ Partial Friend NotInheritable Class MainForm2
             Throw New System.InvalidOperationException(StringTable.GetText(-1388859885) & errorText)
         End If
         ' The value is logged in thousands, e.g. 500000 shows as 500.
-        Me.LogStatus(StringTable.GetText(-1388859854) & (vcmBaud / 1000).ToString() & StringTable.GetText(-1388859867))
+        Me.ReportStatus(StringTable.GetText(-1388859854) & (vcmBaud / 1000).ToString() & StringTable.GetText(-1388859867))
 
         Dim channelId As Integer
         ' Only CAN and MUTII open a channel. For any other protocol, Timeout still holds the zero
@@ -548,7 +548,7 @@ Partial Friend NotInheritable Class MainForm2
             PassThruApi.PassThruGetLastError(errorText)
             Throw New System.InvalidOperationException(StringTable.GetText(-1388859859) & errorText)
         End If
-        LogStatus(StringTable.GetText(-1388867124))
+        ReportStatus(StringTable.GetText(-1388867124))
 
         Dim status As Integer
         Dim filterMask As PassThruApi.FilterMask
@@ -563,10 +563,10 @@ Partial Friend NotInheritable Class MainForm2
             status = PassThruApi.SetIoctlValue(channelId, 10, 0)
             status = PassThruApi.SetIoctlValue(channelId, 12, 0)
 
-            LogStatus(StringTable.GetText(-1388867103))
+            ReportStatus(StringTable.GetText(-1388867103))
 
 
-            LogStatus(StringTable.GetText(-1388867175))
+            ReportStatus(StringTable.GetText(-1388867175))
             filterMask.Protocol = 3
             filterMask.Flags = 0
             filterMask.DataSize = 64
@@ -576,11 +576,11 @@ Partial Friend NotInheritable Class MainForm2
             filterMask.Bytes = Nothing
 
             status = PassThruApi.PassThruStartMsgFilter(channelId, 1, filterMask, filterMask, 0, filterId)
-            LogStatus(StringTable.GetText(-1388867155) & filterId)
-            LogStatus(StringTable.GetText(-1388867238))
+            ReportStatus(StringTable.GetText(-1388867155) & filterId)
+            ReportStatus(StringTable.GetText(-1388867238))
             status = PassThruApi.ReadIoctlByte(channelId, 0, versionInfo)
-            LogStatus(StringTable.GetText(-1388867252))
-            Delay(400)
+            ReportStatus(StringTable.GetText(-1388867252))
+            SpinWaitMilliseconds(400)
             ' 0 To 10 runs 11 read-then-write rounds.
             For attempt As Integer = 0 To 10
                 Dim msg As PassThruApi.Message
@@ -602,9 +602,9 @@ Partial Friend NotInheritable Class MainForm2
                     For i As Integer = 0 To CInt(msg.DataSize - 1)
                         s = s & msg.RawData(i).ToString(StringTable.GetText(-1388867321)) & StringTable.GetText(-1388891874)
                     Next
-                    LogStatus(s)
+                    ReportStatus(s)
                 Else
-                    LogStatus(StringTable.GetText(-1388867316) & CStr(numMsgs) & StringTable.GetText(-1388867272) & CStr(readTimeout))
+                    ReportStatus(StringTable.GetText(-1388867316) & CStr(numMsgs) & StringTable.GetText(-1388867272) & CStr(readTimeout))
                 End If
 
                 Dim request As PassThruApi.TxMessage
@@ -625,10 +625,10 @@ Partial Friend NotInheritable Class MainForm2
         End If
 
         ' The channel is disconnected before the device is closed, the reverse of the open order.
-        LogStatus(StringTable.GetText(-1388867288))
+        ReportStatus(StringTable.GetText(-1388867288))
         PassThruApi.PassThruDisconnect(channelId)
         PassThruApi.PassThruClose(deviceId)
-        LogStatus(StringTable.GetText(-1388867380))
+        ReportStatus(StringTable.GetText(-1388867380))
     End Sub
 
 
@@ -662,14 +662,14 @@ Partial Friend NotInheritable Class MainForm2
 
         Me.GetButtonSlot45().Enabled = True
         Me.GetButtonSlot46().Enabled = True
-        Me.GetSetupButton().Enabled = True
+        Me.GetPlaybackButton().Enabled = True
 
         _pollTimer.Stop()
         If Me.GetMenuCommand49().Checked Then
             Dim player As New EvteTo.Sound
             EvteTo.Sound.PlayWaveFile(ScanUtilities.LogFolder & StringTable.GetText(-1388867411))
         End If
-        LogStatus(StringTable.GetText(-1388867466))
+        ReportStatus(StringTable.GetText(-1388867466))
         ' The handler list is copied to a local first, so a concurrent removal cannot null it
         ' between the check and the call.
         Dim completed As CompletedHandler = _completedHandlers
@@ -691,7 +691,7 @@ Partial Friend NotInheritable Class MainForm2
     Public Sub SendHexRequest(ByVal messageHex As String, ByVal responseLength As Integer)
 
 
-        If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Serial Then
+        If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.UsbDirect Then
             If GetProtocol() = Protocol.DSM OrElse GetProtocol() = Protocol.OBDII Then
                 Dim sAsciiMsg As String = messageHex
                 ' Each pair of hex characters becomes one byte, so "0102A0" gives three bytes 01
@@ -701,14 +701,14 @@ Partial Friend NotInheritable Class MainForm2
                 Dim aSendMsg(iLength - 1) As Byte
                 Dim bytesWritten As Integer
                 ' The SampleIndex delay runs once, before the first byte of every request.
-                Delay(ScanUtilities.SampleIndex)
+                SpinWaitMilliseconds(ScanUtilities.SampleIndex)
                 For i As Integer = 0 To sAsciiMsg.Length - 1 Step 2
-                    aSendMsg(i / 2) = HexToValue(sAsciiMsg.Chars(i) & sAsciiMsg.Chars(i + 1))
+                    aSendMsg(i / 2) = ObdLogger.ParseHexByte(sAsciiMsg.Chars(i) & sAsciiMsg.Chars(i + 1))
                     ' When SampleTotal is above zero, each byte is written on its own with that
                     ' delay before it. Otherwise the whole buffer goes out in the single write
                     ' below.
                     If ScanUtilities.SampleTotal > 0 Then
-                        Delay(ScanUtilities.SampleTotal)
+                        SpinWaitMilliseconds(ScanUtilities.SampleTotal)
                         NativeApi.LastStatus = NativeApi.WriteBytes(NativeApi.DeviceHandle, aSendMsg(CInt(i / 2)), 1, bytesWritten)
                         If NativeApi.LastStatus Then Throw New System.ApplicationException(StringTable.GetText(-1388867474) & NativeApi.LastStatus.ToString())
                     End If
@@ -723,7 +723,7 @@ Partial Friend NotInheritable Class MainForm2
                 Dim ilen As Integer = CInt(messageHex.Length() / 2)
                 Dim aMsg(ilen - 1) As Byte
                 For i As Integer = 0 To messageHex.Length - 1 Step 2
-                    aMsg(i / 2) = HexToValue(messageHex.Chars(i) & messageHex.Chars(i + 1))
+                    aMsg(i / 2) = ObdLogger.ParseHexByte(messageHex.Chars(i) & messageHex.Chars(i + 1))
                 Next
                 Dim written As Integer
                 NativeApi.LastStatus = NativeApi.WriteBytes(NativeApi.DeviceHandle, aMsg(0), ilen, written)
@@ -745,7 +745,7 @@ Partial Friend NotInheritable Class MainForm2
             ' 24 hex characters runs past the array.
             Dim aMsg(11) As Byte
             For i As Integer = 0 To sAsciiMsg.Length - 1 Step 2
-                aMsg(i / 2) = HexToValue(sAsciiMsg.Chars(i) & sAsciiMsg.Chars(i + 1))
+                aMsg(i / 2) = ObdLogger.ParseHexByte(sAsciiMsg.Chars(i) & sAsciiMsg.Chars(i + 1))
             Next
             canMessage.Payload = aMsg
             Dim NumVals As UInt32 = CType(1, UInt32)
@@ -768,7 +768,7 @@ Partial Friend NotInheritable Class MainForm2
             Dim iLength As Integer = CInt(sAsciiMsg.Length / 2)
             Dim aMsg(11) As Byte
             For i As Integer = 0 To sAsciiMsg.Length - 1 Step 2
-                aMsg(i / 2) = HexToValue(sAsciiMsg.Chars(i) & sAsciiMsg.Chars(i + 1))
+                aMsg(i / 2) = ObdLogger.ParseHexByte(sAsciiMsg.Chars(i) & sAsciiMsg.Chars(i + 1))
             Next
             txMessage.Payload = aMsg
             ' Interval ends up holding the request byte count, e.g. 3 for "0102A0", replacing the
@@ -801,7 +801,7 @@ Partial Friend NotInheritable Class MainForm2
     Public Sub SendSingleByte(ByVal value As Integer)
 
 
-        If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Serial Then
+        If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.UsbDirect Then
             Dim count As Integer = 1
             Dim buffer(0) As Byte
             ' CByte throws for values outside 0 to 255.
@@ -863,11 +863,11 @@ Partial Friend NotInheritable Class MainForm2
 
 
         End If
-        If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Serial Then
+        If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.UsbDirect Then
             Dim length As Integer = CInt(messageHex.Length / 2)
             Dim buffer(length - 1) As Byte
             For i As Integer = 0 To messageHex.Length - 1 Step 2
-                buffer(i / 2) = HexToValue(messageHex.Chars(i) & messageHex.Chars(i + 1))
+                buffer(i / 2) = ObdLogger.ParseHexByte(messageHex.Chars(i) & messageHex.Chars(i + 1))
             Next
             Dim written As Integer
 
@@ -887,7 +887,7 @@ Partial Friend NotInheritable Class MainForm2
             ' buffer.
             Dim buffer(11) As Byte
             For i As Integer = 0 To messageHex.Length - 1 Step 2
-                buffer(i / 2) = HexToValue(messageHex.Chars(i) & messageHex.Chars(i + 1))
+                buffer(i / 2) = ObdLogger.ParseHexByte(messageHex.Chars(i) & messageHex.Chars(i + 1))
             Next
             txMessage.Payload = buffer
 

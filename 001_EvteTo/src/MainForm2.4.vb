@@ -80,24 +80,24 @@ Partial Friend NotInheritable Class MainForm2
 
             Select Case GetProtocol()
                 Case Protocol.Holden
-                    Return ScanUtilities.AppSettings.GetValue(StringTable.GetString(-1388872128), lInput, "CHECKSUM OK ")
+                    Return ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388872128), lInput, "CHECKSUM OK ")
                 Case Protocol.MUTII
-                    Return ScanUtilities.AppSettings.GetValue(StringTable.GetString(-1388872128), lInput, "SUM OK")
+                    Return ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388872128), lInput, "SUM OK")
                 Case Protocol.DSM
-                    Return ScanUtilities.AppSettings.GetValue(StringTable.GetString(-1388872128), lInput, "SUM OK")
+                    Return ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388872128), lInput, "SUM OK")
                 Case Protocol.Nissan
-                    Return ScanUtilities.AppSettings.GetValue(StringTable.GetString(-1388872128), lInput, "CHECKSUM OK")
+                    Return ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388872128), lInput, "CHECKSUM OK")
                 Case Protocol.OBDI
-                    Return ScanUtilities.AppSettings.GetValue(StringTable.GetString(-1388872128), lInput, "SUM OK")
+                    Return ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388872128), lInput, "SUM OK")
                 Case Protocol.OBDII
-                    Return ScanUtilities.AppSettings.GetValue(StringTable.GetString(-1388872128), lInput, "CHECKSUM OK ")
+                    Return ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388872128), lInput, "CHECKSUM OK ")
                 Case Protocol.SSM
                     If GetComboBoxSlot49().Text.Contains("SH7") Then
-                        Return ScanUtilities.AppSettings.GetValue(StringTable.GetString(-1388872128), lInput, "CHECKSUM OK")
+                        Return ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388872128), lInput, "CHECKSUM OK")
                     End If
-                    Return ScanUtilities.AppSettings.GetValue(StringTable.GetString(-1388872128), lInput, "SUM OK")
+                    Return ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388872128), lInput, "SUM OK")
                 Case Protocol.CAN
-                    Return ScanUtilities.AppSettings.GetValue(StringTable.GetString(-1388872128), lInput, "SUM OK")
+                    Return ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388872128), lInput, "SUM OK")
                 ' Protocols without a case fall back to "SUM OK" without reading settings.
                 Case Else
                     Return "SUM OK"
@@ -163,7 +163,7 @@ Partial Friend NotInheritable Class MainForm2
                 End If
                 ' The current state is passed as the default, so an entry with no stored setting
                 ' keeps its state.
-                tempStr = ScanUtilities.AppSettings.GetValue(StringTable.GetString(-1388865668), tableName + ",ECU='" + entry.ElementName, tempStr)
+                tempStr = ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388865668), tableName + ",ECU='" + entry.ElementName, tempStr)
                 ' Only the exact disabled value turns an entry off. Any other stored text enables
                 ' it.
                 entry.IsEnabled = (Not (tempStr = StringTable.GetString(-1388881156)))
@@ -176,10 +176,10 @@ Partial Friend NotInheritable Class MainForm2
 
     Public Sub ResetDevice()
 
-        NativeApi.ReturnCode = NativeApi.FlushBuffers(NativeApi.DeviceHandle)
+        NativeApi.LastStatus = NativeApi.ResetDevice(NativeApi.DeviceHandle)
 
         ' Only the reset's return code survives in ReturnCode.
-        NativeApi.ReturnCode = NativeApi.ResetInterface(NativeApi.DeviceHandle)
+        NativeApi.LastStatus = NativeApi.ResetDevice(NativeApi.DeviceHandle)
 
     End Sub
 
@@ -197,8 +197,8 @@ Partial Friend NotInheritable Class MainForm2
 
         Dim startIndex As Integer = 1
 
-        NativeApi.ReturnCode = NativeApi.GetStatus(NativeApi.DeviceHandle, NativeApi.BytesInUse)
-        If (NativeApi.ReturnCode <> 0) Then Throw New ApplicationException("Read Reply Error #" & NativeApi.ReturnCode)
+        NativeApi.LastStatus = NativeApi.GetStatus(NativeApi.DeviceHandle, NativeApi.BytesInUse)
+        If (NativeApi.LastStatus <> 0) Then Throw New ApplicationException("Read Reply Error #" & NativeApi.LastStatus)
 
         'For ssm2 ecu it returns 0's when reading beyond buffer, we will take over and deal
         'with this situation by only reading the amount remaining
@@ -206,21 +206,21 @@ Partial Friend NotInheritable Class MainForm2
             ' Drains available bytes until at least expectedLength are queued. The loop ends only
             ' then or when GetStatus fails.
             Do
-                NativeApi.ReturnCode = NativeApi.ReadAvailable(NativeApi.DeviceHandle, startIndex, count)
+                NativeApi.LastStatus = NativeApi.ReadAvailable(NativeApi.DeviceHandle, startIndex, count)
                 'clear the buffer of no longer needed bytes
                 NativeApi.ClearBuffer(count, 10)
                 'refresh the value of NativeApi.BytesInUse
-                NativeApi.ReturnCode = NativeApi.GetStatus(NativeApi.DeviceHandle, NativeApi.BytesInUse)
-                If (NativeApi.ReturnCode <> 0) Then Throw New ApplicationException("Read Reply Error #" & NativeApi.ReturnCode)
+                NativeApi.LastStatus = NativeApi.GetStatus(NativeApi.DeviceHandle, NativeApi.BytesInUse)
+                If (NativeApi.LastStatus <> 0) Then Throw New ApplicationException("Read Reply Error #" & NativeApi.LastStatus)
             Loop Until (NativeApi.BytesInUse >= expectedLength)
         End If
 
         Dim SizeActual As Integer
 
-        NativeApi.ReturnCode = NativeApi.ReadBuffer(NativeApi.DeviceHandle, b, expectedLength, SizeActual)
+        NativeApi.LastStatus = NativeApi.ReadBuffer(NativeApi.DeviceHandle, b, expectedLength, SizeActual)
 
         'check return code
-        If NativeApi.ReturnCode = 0 Then
+        If NativeApi.LastStatus = 0 Then
 
             If SizeActual = expectedLength Then
                 Try
@@ -233,7 +233,7 @@ Partial Friend NotInheritable Class MainForm2
                         End If
                     Next
                 Catch ex As Exception
-                    WriteLog("@@Error while reading ssm data @@" & vbNewLine & SizeActual, LogLevel.Warning)
+                    ReportStatus("@@Error while reading ssm data @@" & vbNewLine & SizeActual, LogLevel.Warning)
                     SyncLock _syncLock
                         IsAborted = True
                     End SyncLock
@@ -276,16 +276,16 @@ Partial Friend NotInheritable Class MainForm2
         ' Only KLINE produces a string. The other states fill ResponseBytes and return Nothing.
         Select Case ScanUtilities.LeftPanelState
 
-            Case ScanUtilities.PanelState.SSM2
+            Case ScanUtilities.PanelState.UsbDirect
                 ReadFrame(length, offset)
 
-            Case ScanUtilities.PanelState.KLINE
+            Case ScanUtilities.PanelState.SerialAdapter
                 result = WaitForReply()
 
-            Case ScanUtilities.PanelState.SSM9141
+            Case ScanUtilities.PanelState.Serial
                 ReadSerialBuffer(length, offset)
 
-            Case ScanUtilities.PanelState.CAN
+            Case ScanUtilities.PanelState.PassThru
                 ReadMessages(length, offset)
 
         End Select
@@ -301,7 +301,7 @@ Partial Friend NotInheritable Class MainForm2
 
         Select Case ScanUtilities.LeftPanelState
 
-            Case ScanUtilities.PanelState.SSM2
+            Case ScanUtilities.PanelState.UsbDirect
                 ' Reads the four header bytes that follow the first length bytes, so
                 ' ResponseBytes(0) is the first header byte.
                 ReadFrame(length + 4, length)
@@ -315,10 +315,10 @@ Partial Friend NotInheritable Class MainForm2
                     ReadFrame(ResponseBytes(3) + 1, 0)
                 End If
 
-            Case ScanUtilities.PanelState.KLINE
+            Case ScanUtilities.PanelState.SerialAdapter
                 Throw New Exception("Kline Not Supported")
 
-            Case ScanUtilities.PanelState.SSM9141
+            Case ScanUtilities.PanelState.Serial
                 ReadSerialBuffer(length + 4, length)
 
                 If (ResponseBytes(0) = 128 And ResponseBytes(1) = 240 And ResponseBytes(2) = 16) Then
@@ -397,8 +397,8 @@ Partial Friend NotInheritable Class MainForm2
     Public Function ReadResponse() As Integer
         Select Case ScanUtilities.LeftPanelState
 
-            Case ScanUtilities.PanelState.SSM2
-                NativeApi.RefreshStatus()
+            Case ScanUtilities.PanelState.UsbDirect
+                NativeApi.QueryBuffer()
                 ' Only whole groups of three bytes are read, so with 8 bytes waiting, 6 are read
                 ' and 2 stay buffered. With 3 or fewer waiting, a full 3-byte read is still
                 ' requested.
@@ -409,9 +409,9 @@ Partial Friend NotInheritable Class MainForm2
                     ReadFrame(NativeApi.BytesInUse - NativeApi.BytesInUse Mod 3, 0)
                 End If
                 Return NativeApi.BytesInUse
-            Case ScanUtilities.PanelState.KLINE
+            Case ScanUtilities.PanelState.SerialAdapter
                 Throw New Exception("Kline Not Supported")
-            Case ScanUtilities.PanelState.SSM9141
+            Case ScanUtilities.PanelState.Serial
 
         End Select
     End Function
@@ -423,7 +423,7 @@ Partial Friend NotInheritable Class MainForm2
         ' contents are lost. Callers must copy anything they need before the next read.
         ReDim ResponseBytes(512)
         Dim bytesRead As Integer
-        NativeApi.ReturnCode = NativeApi.ReadBuffer(NativeApi.DeviceHandle, b, length, bytesRead)
+        NativeApi.LastStatus = NativeApi.ReadBuffer(NativeApi.DeviceHandle, b, length, bytesRead)
         Dim i As Integer
         Dim hexText As String
         For i = 0 To bytesRead - 1
@@ -431,7 +431,7 @@ Partial Friend NotInheritable Class MainForm2
         Next
 
         'check return code
-        If NativeApi.ReturnCode = 0 Then
+        If NativeApi.LastStatus = 0 Then
 
             If bytesRead = length Then
                 Dim j As Integer
@@ -472,7 +472,7 @@ Partial Friend NotInheritable Class MainForm2
                 ' A non-zero return code throws while the session is live. Otherwise IsAborted
                 ' stays set and the read returns with no data.
                 If IsAborted = False Then
-                    Throw New ApplicationException("Ecu SSM2 Timeout. Last command error #1" & NativeApi.ReturnCode.ToString)
+                    Throw New ApplicationException("Ecu SSM2 Timeout. Last command error #1" & NativeApi.LastStatus.ToString)
                 End If
             End SyncLock
 
@@ -681,7 +681,7 @@ Partial Friend NotInheritable Class MainForm2
             Next
 
         Catch ex As Exception
-            WriteLog(ex.Message, LogLevel.Error)
+            ReportStatus(ex.Message, LogLevel.Error)
             CommFailed = True
         End Try
 
@@ -690,30 +690,30 @@ Partial Friend NotInheritable Class MainForm2
 
     Private Sub ReadDeviceReply(ByVal length As Integer)
 
-        WriteLog("ssm1Read", LogLevel.Debug)
+        ReportStatus("ssm1Read", LogLevel.Debug)
 
         Dim b() As Byte
         Dim bytesReturned As Integer
 
         Try
-            If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.SSM2 Then
+            If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.UsbDirect Then
 
                 NativeApi.BytesInUse = 0
 
-                PrepareRead(-1)
+                NativeApi.SetTimeouts(-1, -1)
 
                 Do
-                    WriteLog("entering do", LogLevel.Debug)
-                    NativeApi.ReturnCode = NativeApi.GetStatus(NativeApi.DeviceHandle, NativeApi.BytesInUse)
-                    WriteLog("bytes in buffer now " & NativeApi.BytesInUse, LogLevel.Debug)
-                    If NativeApi.ReturnCode <> 0 Then
+                    ReportStatus("entering do", LogLevel.Debug)
+                    NativeApi.LastStatus = NativeApi.GetStatus(NativeApi.DeviceHandle, NativeApi.BytesInUse)
+                    ReportStatus("bytes in buffer now " & NativeApi.BytesInUse, LogLevel.Debug)
+                    If NativeApi.LastStatus <> 0 Then
                         Throw New ApplicationException("Read Error #")
                     End If
 
-                    WriteLog("before check", LogLevel.Debug)
+                    ReportStatus("before check", LogLevel.Debug)
 
                     If NativeApi.BytesInUse >= length Then
-                        WriteLog(StringTable.GetString(-1388865187) & NativeApi.BytesInUse, LogLevel.Debug)
+                        ReportStatus(StringTable.GetString(-1388865187) & NativeApi.BytesInUse, LogLevel.Debug)
                     End If
 
                 Loop Until (NativeApi.BytesInUse >= length Or IsAborted Or CommFailed)
@@ -729,9 +729,9 @@ Partial Friend NotInheritable Class MainForm2
 
                 ' Reads everything queued, which can be more than length.
                 ReDim b(NativeApi.BytesInUse - 1)
-                NativeApi.ReturnCode = NativeApi.ReadBuffer(NativeApi.DeviceHandle, b, b.Length, bytesReturned)
-                If NativeApi.ReturnCode <> 0 Then
-                    Throw New ApplicationException("Read Error #" & NativeApi.ReturnCode)
+                NativeApi.LastStatus = NativeApi.ReadBuffer(NativeApi.DeviceHandle, b, b.Length, bytesReturned)
+                If NativeApi.LastStatus <> 0 Then
+                    Throw New ApplicationException("Read Error #" & NativeApi.LastStatus)
                 End If
 
 
@@ -750,7 +750,7 @@ Partial Friend NotInheritable Class MainForm2
 
 
         Catch ex As Exception
-            WriteLog(ex.Message, LogLevel.Error)
+            ReportStatus(ex.Message, LogLevel.Error)
             CommFailed = True
         End Try
 
@@ -833,7 +833,7 @@ Partial Friend NotInheritable Class MainForm2
                     .DataBits = 8
                     .StopBits = StopBits.One
                     .Parity = Parity.None
-                    .ReadTimeout = Integer.Parse(GetTimeoutTextBox().Text)
+                    .ReadTimeout = Integer.Parse(GetTimeoutBox().Text)
                 End With
 
                 ScanUtilities.SerialConnection.Open()
@@ -881,7 +881,7 @@ Partial Friend NotInheritable Class MainForm2
                     .Parity = Parity.None
                     ' A non-numeric timeout text throws here, which leaves the port unopened and
                     ' puts the error in the status text.
-                    .ReadTimeout = Integer.Parse(GetTimeoutTextBox().Text)
+                    .ReadTimeout = Integer.Parse(GetTimeoutBox().Text)
                 End With
                 ScanUtilities.SerialConnection.Open()
 
@@ -914,7 +914,7 @@ Partial Friend NotInheritable Class MainForm2
             count = 1
 
             For position = 1 To Len(hexText) Step +2
-                values(count) = HexToValue(Mid(hexText, position, 2))
+                values(count) = ObdLogger.ParseHexByte(Mid(hexText, position, 2))
                 count += 1
             Next
 

@@ -51,7 +51,7 @@ Partial Friend NotInheritable Class MainForm2
             Throw New System.InvalidOperationException(StringTable.GetString(-1388865357))
         End If
 
-        LogStatus(StringTable.GetString(-1388859736))
+        ReportStatus(StringTable.GetString(-1388859736))
 
         Dim dKeyName As String = Space(80)
         Dim dKeyValue As String = Space(80)
@@ -66,7 +66,7 @@ Partial Friend NotInheritable Class MainForm2
             Throw New System.InvalidOperationException(StringTable.GetString(-1388859826) & dRetMsg)
         End If
 
-        LogStatus(StringTable.GetString(-1388864565) & PassThruApi.TrimNullString(dKeyName))
+        ReportStatus(StringTable.GetString(-1388864565) & PassThruApi.TrimNullString(dKeyName))
 
         Dim batteryVoltage As UInteger
         iRetCode = PassThruApi.PassThruIoctl(PassThruApi.ConnectCount, 3, 0, batteryVoltage)
@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class MainForm2
             Throw New System.InvalidOperationException(StringTable.GetString(-1388859885) & dRetMsg)
         End If
 
-        LogStatus(StringTable.GetString(-1388859854) & (batteryVoltage / 1000).ToString() & StringTable.GetString(-1388859867))
+        ReportStatus(StringTable.GetString(-1388859854) & (batteryVoltage / 1000).ToString() & StringTable.GetString(-1388859867))
         ' READ_VBATT reports millivolts, e.g. 12400 gives 12.4 V. Below 5 V the device is not
         ' connected at all.
         If (batteryVoltage / 1000) < 5 Then Throw New System.InvalidOperationException(StringTable.GetString(-1388864543))
@@ -363,9 +363,9 @@ Partial Friend NotInheritable Class MainForm2
 
         Select Case ScanUtilities.LeftPanelState
             Case ScanUtilities.PanelState.Serial
-                OpenSerialPort(1, CInt(GetInputBox().Text), 8, Parity.None, StopBits.One, CInt(GetTimeoutBox().Text))
+                ConnectPort(CInt(GetInputBox().Text))
             Case ScanUtilities.PanelState.SerialAdapter
-                OpenSerialPort(5, 9600, 8, Parity.None, StopBits.One, 1000)
+                ConnectPort(9600)
             Case ScanUtilities.PanelState.UsbDirect, ScanUtilities.PanelState.PassThru
                 If ece = Protocol.SSM AndAlso GetComboBoxSlot49().Text.Contains(StringTable.GetString(-1388861659)) Then
                     ConfigureAdapterAt(baudRate)
@@ -380,7 +380,7 @@ Partial Friend NotInheritable Class MainForm2
                 End If
         End Select
 
-        LogStatus(StringTable.GetString(-1388864435))
+        ReportStatus(StringTable.GetString(-1388864435))
         ' Reset after the adapter is configured and before any read, so an exception while
         ' connecting leaves the previous values in place.
         CommFailed = False
@@ -399,7 +399,7 @@ Partial Friend NotInheritable Class MainForm2
                 ' starts clean.
                 If CommFailed AndAlso GetComboBoxSlot49().Text.Contains(StringTable.GetString(-1388861659)) Then
                     ReleaseResources()
-                    LogStatus(StringTable.GetString(-1388864403))
+                    ReportStatus(StringTable.GetString(-1388864403))
                     ConfigureAdapter(1953, True)
                     CurrentCommand = String.Empty
                     CommFailed = False
@@ -425,11 +425,11 @@ Partial Friend NotInheritable Class MainForm2
                 EvteTo.Sound.PlayWaveFile(ScanUtilities.LogFolder & StringTable.GetString(-1388864457))
             End If
             SetSecondaryProtocol(ece)
-            LogMessage(StringTable.GetString(-1388863531), LogLevel.Normal)
+            ReportStatus(StringTable.GetString(-1388863531), LogLevel.Normal)
             Active = True
             GetInputBox02().Focus()
         Else
-            LogStatus(StringTable.GetString(-1388863500))
+            ReportStatus(StringTable.GetString(-1388863500))
             ' The abort flag is set under the lock before both loggers are cancelled.
             SyncLock _syncLock
                 IsAborted = True
@@ -461,7 +461,7 @@ Partial Friend NotInheritable Class MainForm2
         If needsInit Then
             CommFailed = False
             SendInitSequence(command, False, False)
-            LogStatus(StringTable.GetString(-1388863565))
+            ReportStatus(StringTable.GetString(-1388863565))
 
             Try
                 ' The number of bytes read after init depends on the command: 4 for the prefix
@@ -500,23 +500,23 @@ Partial Friend NotInheritable Class MainForm2
             ' below. The box is then rewritten so the next connect uses the rate that was just
             ' applied.
             If CommFailed AndAlso GetMenuEntry16().Checked AndAlso GetInputBox().Text = StringTable.GetString(-1388865626) AndAlso Not IsAborted Then
-                LogMessage(StringTable.GetString(-1388863650), LogLevel.Normal)
+                ReportStatus(StringTable.GetString(-1388863650), LogLevel.Normal)
                 NativeApi.LastStatus = NativeApi.SetBaudRate(NativeApi.DeviceHandle, 62500)
                 If NativeApi.LastStatus <> 0 Then Throw New System.ApplicationException(StringTable.GetString(-1388863632))
                 CommFailed = False
                 SendHexRequest(StringTable.GetString(-1388874067), 12)
                 ReadValue(2)
                 GetInputBox().Text = StringTable.GetString(-1388864020)
-                UpdateBaudDisplay()
+                SaveSpeedSetting()
             ElseIf CommFailed AndAlso GetMenuEntry16().Checked AndAlso GetInputBox().Text = StringTable.GetString(-1388864020) AndAlso Not IsAborted Then
-                LogMessage(StringTable.GetString(-1388863692), LogLevel.Normal)
+                ReportStatus(StringTable.GetString(-1388863692), LogLevel.Normal)
                 NativeApi.LastStatus = NativeApi.SetBaudRate(NativeApi.DeviceHandle, 15625)
                 If NativeApi.LastStatus <> 0 Then Throw New System.ApplicationException(StringTable.GetString(-1388863787))
                 CommFailed = False
                 SendHexRequest(StringTable.GetString(-1388874067), 12)
                 ReadValue(2)
                 GetInputBox().Text = StringTable.GetString(-1388865626)
-                UpdateBaudDisplay()
+                SaveSpeedSetting()
             End If
         End If
 
@@ -526,16 +526,16 @@ Partial Friend NotInheritable Class MainForm2
                 ' read in the second round; the first round's values are not used.
                 Case command.StartsWith(StringTable.GetString(-1388861572)), command = StringTable.GetString(-1388861666), command = StringTable.GetString(-1388861598), command = StringTable.GetString(-1388861592)
                     SendHexRequest(StringTable.GetString(-1388863767), 12)
-                    ReceiveReply()
+                    ReadDeviceReply(2)
                     SendHexRequest(StringTable.GetString(-1388863842), 12)
-                    ReceiveReply()
+                    ReadDeviceReply(2)
                     SendHexRequest(StringTable.GetString(-1388863767), 12)
-                    ReceiveReply()
+                    ReadDeviceReply(2)
                     Dim idPrefix As String = ReadErrorCount().ToString(StringTable.GetString(-1388867321))
                     SendHexRequest(StringTable.GetString(-1388863842), 12)
-                    ReceiveReply()
+                    ReadDeviceReply(2)
                     CurrentCommand = idPrefix & ReadErrorCount().ToString(StringTable.GetString(-1388867321))
-                    LogMessage(StringTable.GetString(-1388863865) & CurrentCommand, LogLevel.Normal)
+                    ReportStatus(StringTable.GetString(-1388863865) & CurrentCommand, LogLevel.Normal)
             End Select
         End If
     End Function
@@ -543,27 +543,27 @@ Partial Friend NotInheritable Class MainForm2
     Friend Function ReadSsmData(ByVal command As String) As ReadResult
         Dim retryCount As Integer
 
-        NativeApi.ResetLine(NativeApi.DeviceHandle)
+        NativeApi.ResetDevice(NativeApi.DeviceHandle)
 
         If command = StringTable.GetString(-1388861659) Then
-            LogStatus(StringTable.GetString(-1388863818))
+            ReportStatus(StringTable.GetString(-1388863818))
             SendHexRequest(StringTable.GetString(-1388863918), 12)
             ' The identifier needs ResponseBytes(1) to (4), so it is built only when at least 5
             ' bytes arrived. Only the first character of the last formatted byte is kept.
             Dim frameLength As Integer = ReadFrameLength(6)
-            LogStatus(StringTable.GetString(-1388863935) & frameLength.ToString() & StringTable.GetString(-1388863887))
+            ReportStatus(StringTable.GetString(-1388863935) & frameLength.ToString() & StringTable.GetString(-1388863887))
             If frameLength >= 5 Then
                 CurrentCommand = ResponseBytes(1).ToString(StringTable.GetString(-1388867321)) & _
                                  ResponseBytes(2).ToString(StringTable.GetString(-1388867321)) & _
                                  ResponseBytes(3).ToString(StringTable.GetString(-1388867321)) & _
                                  StringTable.GetString(-1388891850) & _
                                  ResponseBytes(4).ToString(StringTable.GetString(-1388867321)).Substring(0, 1)
-                LogStatus(StringTable.GetString(-1388863865) & CurrentCommand)
+                ReportStatus(StringTable.GetString(-1388863865) & CurrentCommand)
             End If
         ElseIf command.Contains(StringTable.GetString(-1388861634)) AndAlso Not command.Contains(StringTable.GetString(-1388861659)) Then
-            LogStatus(StringTable.GetString(-1388863892))
+            ReportStatus(StringTable.GetString(-1388863892))
             SendHexRequest(StringTable.GetString(-1388874088), 12)
-            Delay(100)
+            SpinWaitMilliseconds(100)
             ResetLinkState()
 
             ' Up to 3 retries follow the first attempt, 4 tries in all. An abort during a retry
@@ -572,14 +572,14 @@ Partial Friend NotInheritable Class MainForm2
             Do
                 Try
                     ExecuteWithRetry(StringTable.GetString(-1388863989), StringTable.GetString(-1388863952), StringTable.GetString(-1388881255), False)
-                    Delay(120)
+                    SpinWaitMilliseconds(120)
                 Catch ex As Exception
                     If retryCount < 3 Then
                         Active = False
                         CommFailed = False
                         If IsAborted Then Exit Function
                         retryCount += 1
-                        LogStatus(StringTable.GetString(-1388863961))
+                        ReportStatus(StringTable.GetString(-1388863961))
                         Continue Do
                     End If
                     Active = False
@@ -591,26 +591,26 @@ Partial Friend NotInheritable Class MainForm2
 
             If IsAborted Then Exit Function
             SendHexRequest(StringTable.GetString(-1388871229), 12)
-            Delay(120)
+            SpinWaitMilliseconds(120)
             If IsAborted Then Exit Function
             Dim responseLength As Integer = ReadResponse()
             If IsAborted Then Exit Function
-            Delay(120)
+            SpinWaitMilliseconds(120)
             ' The request is sent twice and only the second reply is used. Its last three bytes
             ' form the identifier, and the length check keeps responseLength - 3 from going
             ' negative.
             SendHexRequest(StringTable.GetString(-1388871229), 12)
             If IsAborted Then Exit Function
-            Delay(120)
+            SpinWaitMilliseconds(120)
             responseLength = ReadResponse()
 
             If responseLength >= 3 Then
                 CurrentCommand = ResponseBytes(responseLength - 3).ToString(StringTable.GetString(-1388867321)) & _
                                  ResponseBytes(responseLength - 2).ToString(StringTable.GetString(-1388867321)) & _
                                  ResponseBytes(responseLength - 1).ToString(StringTable.GetString(-1388867321))
-                LogMessage(StringTable.GetString(-1388863865) & CurrentCommand, LogLevel.Normal)
+                ReportStatus(StringTable.GetString(-1388863865) & CurrentCommand, LogLevel.Normal)
             Else
-                LogMessage(StringTable.GetString(-1388871182), LogLevel.Normal)
+                ReportStatus(StringTable.GetString(-1388871182), LogLevel.Normal)
             End If
 
             Dim searchText As String
@@ -638,7 +638,7 @@ Partial Friend NotInheritable Class MainForm2
 
     Friend Function ReadObdData(ByVal command As String) As ReadResult
         If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.UsbDirect Then
-            NativeApi.ResetLine(NativeApi.DeviceHandle)
+            NativeApi.ResetDevice(NativeApi.DeviceHandle)
         Else
             ' J2534 defines UInteger.MaxValue as voltage off, applied here to pin 1.
             PassThruApi.PassThruSetProgrammingVoltage(PassThruApi.ConnectCount, 1, UInteger.MaxValue)
@@ -649,19 +649,19 @@ Partial Friend NotInheritable Class MainForm2
             ScanUtilities.SerialConnection.ReadTimeout = 5000
             WriteOutput(StringTable.GetString(-1388871289))
             Dim reply As String = WaitForReply()
-            LogMessage(StringTable.GetString(-1388871283), LogLevel.Normal)
-            LogMessage(StringTable.GetString(-1388871256), LogLevel.Normal)
-            LogMessage(StringTable.GetString(-1388871302), LogLevel.Normal)
+            ReportStatus(StringTable.GetString(-1388871283), LogLevel.Normal)
+            ReportStatus(StringTable.GetString(-1388871256), LogLevel.Normal)
+            ReportStatus(StringTable.GetString(-1388871302), LogLevel.Normal)
         Else
-            LogStatus(StringTable.GetString(-1388871397))
+            ReportStatus(StringTable.GetString(-1388871397))
 
             Dim needsInit As Boolean
             Try
                 ' A failed short request waits 2 s and then falls back to the full wake-up
                 ' sequence. A MUTII secondary protocol waits 5 s more.
-                SendInitCommand(True, StringTable.GetString(-1388871375), True, 10)
+                SendRequest(True, StringTable.GetString(-1388871375), True, 10)
             Catch ex As Exception
-                Delay(2000)
+                SpinWaitMilliseconds(2000)
                 Active = False
                 CommFailed = False
                 needsInit = True
@@ -669,8 +669,8 @@ Partial Friend NotInheritable Class MainForm2
 
             If needsInit Then
                 If GetSecondaryProtocol() = Protocol.MUTII Then
-                    LogStatus(StringTable.GetString(-1388871388))
-                    Delay(5000)
+                    ReportStatus(StringTable.GetString(-1388871388))
+                    SpinWaitMilliseconds(5000)
                 End If
 
                 SendInitSequence(StringTable.GetString(-1388861686), False, False)
@@ -680,11 +680,11 @@ Partial Friend NotInheritable Class MainForm2
                     ' after a 25 ms wait. With 148, 148 it is sent with no wait. Any other pair
                     ' ends the handshake without setting Active.
                     If ResponseBytes(1) = 8 AndAlso ResponseBytes(2) = 8 Then
-                        LogStatus(StringTable.GetString(-1388871483))
+                        ReportStatus(StringTable.GetString(-1388871483))
                         ScanUtilities.SampleIndex = 25
                         ScanUtilities.SampleTotal = 5
                     ElseIf ResponseBytes(1) = 148 AndAlso ResponseBytes(2) = 148 Then
-                        LogStatus(StringTable.GetString(-1388871448))
+                        ReportStatus(StringTable.GetString(-1388871448))
                         ScanUtilities.SampleIndex = 0
                         ScanUtilities.SampleTotal = 0
                     Else
@@ -695,9 +695,9 @@ Partial Friend NotInheritable Class MainForm2
                     ' 85 is 0x55, the sync byte that opens an ISO 9141 wake-up reply. Anything
                     ' else stops the handshake here and logs the byte received.
                     If ResponseBytes(0) = 85 Then
-                        LogStatus(StringTable.GetString(-1388871489))
+                        ReportStatus(StringTable.GetString(-1388871489))
                     Else
-                        LogStatus(StringTable.GetString(-1388871585) & ResponseBytes(0).ToString(StringTable.GetString(-1388867321)))
+                        ReportStatus(StringTable.GetString(-1388871585) & ResponseBytes(0).ToString(StringTable.GetString(-1388867321)))
                         Exit Function
                     End If
 
@@ -711,7 +711,7 @@ Partial Friend NotInheritable Class MainForm2
                         Exit Function
                     End If
 
-                    Delay(ScanUtilities.SampleIndex)
+                    SpinWaitMilliseconds(ScanUtilities.SampleIndex)
                     ' The reply to the second key byte is its bitwise complement, e.g. 8 Xor 255 =
                     ' 247 and 148 Xor 255 = 107.
                     SendSingleByte(ResponseBytes(1) Xor 255)
@@ -719,31 +719,31 @@ Partial Friend NotInheritable Class MainForm2
                     ' 204 (0xCC) is the only byte accepted as the control unit's final handshake
                     ' answer.
                     If ResponseBytes(0) = 204 Then
-                        LogStatus(StringTable.GetString(-1388871558))
+                        ReportStatus(StringTable.GetString(-1388871558))
                     Else
-                        LogStatus(StringTable.GetString(-1388871656) & ResponseBytes(0).ToString(StringTable.GetString(-1388867321)))
+                        ReportStatus(StringTable.GetString(-1388871656) & ResponseBytes(0).ToString(StringTable.GetString(-1388867321)))
                         Exit Function
                     End If
                 End If
             End If
 
             Try
-                Delay(100)
+                SpinWaitMilliseconds(100)
             Catch ex As Exception
                 CommFailed = False
             End Try
 
             ' One retry after 2 s. A second failure propagates to the caller.
             Try
-                SendInitCommand(True, StringTable.GetString(-1388871375), True, 10)
+                SendRequest(True, StringTable.GetString(-1388871375), True, 10)
             Catch ex As Exception
-                Delay(2000)
+                SpinWaitMilliseconds(2000)
                 CommFailed = False
-                SendInitCommand(True, StringTable.GetString(-1388871375), True, 10)
+                SendRequest(True, StringTable.GetString(-1388871375), True, 10)
             End Try
 
             ' Parameter flags are applied only when no session is already open.
-            If Not _isSessionOpen Then ApplyParameterFlags()
+            If Not _isSessionOpen Then CheckSupportedPids()
             Active = True
         End If
     End Function

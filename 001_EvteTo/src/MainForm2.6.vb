@@ -14,7 +14,7 @@ Partial Friend NotInheritable Class MainForm2
     Friend Sub CheckSupportedPids()
         If IsAborted Then Exit Sub
 
-        ShowStatus("Check Supported PIDs...")
+        ReportStatus("Check Supported PIDs...")
 
         Dim namesFor1D() As String = {"", "", "", "", "", "", "", "",
                                       "", "", "", "", "", "", "", "",
@@ -74,14 +74,14 @@ Partial Friend NotInheritable Class MainForm2
                         For Each item As ExpressionSettings In ScanUtilities.NamedValues
                             ' Prefix must hold at least two characters, or Substring throws. Its
                             ' first two characters are matched as the PID number.
-                            If HexToInt(item.Prefix.Substring(0, 2)) = pidBase + pidOffset Then
+                            If ObdLogger.ParseHexByte(item.Prefix.Substring(0, 2)) = pidBase + pidOffset Then
                                 AppendLogLine("" & item.GetCommand() & "" & item.Prefix & "" & item.ElementName & "" & item.SourceName & "")
                                 item.IsVisible = True
                             End If
                         Next
                     Else
                         For Each item As ExpressionSettings In ScanUtilities.NamedValues
-                            If HexToInt(item.Prefix.Substring(0, 2)) = pidBase + pidOffset Then item.IsVisible = False
+                            If ObdLogger.ParseHexByte(item.Prefix.Substring(0, 2)) = pidBase + pidOffset Then item.IsVisible = False
                         Next
                     End If
 
@@ -166,7 +166,7 @@ Partial Friend NotInheritable Class MainForm2
         Dim i As Integer
 
         If bB Then
-            ScanUtilities.ActiveProfile.Attach()
+            ScanUtilities.ActiveProfile.LoadSettings()
             LoadGrid(GetComboBoxSlot49().Text, ScanUtilities.IsRunning, True)
         Else
 
@@ -175,7 +175,7 @@ Partial Friend NotInheritable Class MainForm2
             ' Rows are walked from the end so a removal does not shift rows not yet checked. Row 0
             ' is never removed.
             For i = CType(GetDisplayOptions().Rows, SourceGrid.RowInfoCollection).Count - 1 To 1 Step -1
-                If ScanUtilities.ActiveProfile.FindIndex(CStr(CType(GetDisplayOptions().Rows(i), SourceGrid.RowInfo).Tag)) = -1 Then
+                If ScanUtilities.ActiveProfile.IndexOfEntry(CStr(CType(GetDisplayOptions().Rows(i), SourceGrid.RowInfo).Tag)) = -1 Then
                     CType(GetDisplayOptions().Rows, SourceGrid.RowInfoCollection).Remove(i)
                 End If
             Next
@@ -187,7 +187,7 @@ Partial Friend NotInheritable Class MainForm2
     End Sub
 
     Friend Function ExecuteCommand(ByVal strMode As String) As ReadResult
-        ShowStatus("Check Supported PIDs...")
+        ReportStatus("Check Supported PIDs...")
 
         If strMode.Equals("") AndAlso Not _isSessionOpen Then
 
@@ -202,12 +202,12 @@ Partial Friend NotInheritable Class MainForm2
 
         End If
 
-        ShowStatus("Check Supported PIDs done")
+        ReportStatus("Check Supported PIDs done")
     End Function
 
     Friend Function RunStartupSequence(ByVal strMode As String) As ReadResult
-        NativeApi.ResetDevice(NativeApi.PortHandle)
-        ShowStatus("Connect...")
+        NativeApi.ResetDevice(NativeApi.DeviceHandle)
+        ReportStatus("Connect...")
 
         ' A link already marked active is probed with one request. On failure, Active is cleared
         ' and the full init runs. On success, init is skipped entirely.
@@ -229,20 +229,20 @@ slowInit:
         ' RunDiagnosticSession ends by setting the secondary protocol to MUTII, so a later startup
         ' here waits the full 5 seconds.
         If GetSecondaryProtocol() = Protocol.MUTII Then
-            ShowStatus("Reset ScanTool and Cable")
-            Delay(5000)
+            ReportStatus("Reset ScanTool and Cable")
+            SpinWaitMilliseconds(5000)
         End If
 
-        InitializeEcu("0100", False, False)
+        SendInitSequence("0100", False, False)
 
         'First try fast init with 81 response else slow pattern init
         ReadData(6, 3)
 
         ' Without the expected first byte, the routine returns without reading the ECU ID.
         If ResponseBytes(0) = &H55 Then
-            ShowStatus("Set Fast init to 3C")
+            ReportStatus("Set Fast init to 3C")
         Else
-            ShowStatus("No fast init response:" & ResponseBytes(0).ToString("x2"))
+            ReportStatus("No fast init response:" & ResponseBytes(0).ToString("x2"))
             GoTo skip
         End If
 
@@ -252,14 +252,14 @@ slowInit:
 
             ScanUtilities.SampleIndex = 25
             ScanUtilities.SampleTotal = 5
-            ShowStatus("Set Fast init to 3C")
+            ReportStatus("Set Fast init to 3C")
 
         ElseIf ResponseBytes(1) = &H94 AndAlso ResponseBytes(2) = &H94 Then
 
             ScanUtilities.SampleIndex = 0
             ScanUtilities.SampleTotal = 0
 
-            ShowStatus("Set Fast init to 3C")
+            ReportStatus("Set Fast init to 3C")
 
         Else
             GoTo skip
@@ -272,16 +272,16 @@ slowInit:
         ReadData(2, 1)
 
         If ResponseBytes(0) = &HCC Then
-            ShowStatus("Set Fast init to 3C")
+            ReportStatus("Set Fast init to 3C")
         Else
-            ShowStatus("Get fast init response " & ResponseBytes(0).ToString("x2"))
+            ReportStatus("Get fast init response " & ResponseBytes(0).ToString("x2"))
             GoTo skip
         End If
 
 readEcuId:
         Try
 
-            Delay(100)
+            SpinWaitMilliseconds(100)
 
             SendRequest(True, "300100000000", True, 6)
             ' The ECU ID is byte 4 of each reply, each as two hex digits. For example, &H12 and
@@ -291,7 +291,7 @@ readEcuId:
             SendRequest(True, "528A", True, 6)
             CurrentCommand = strECUID1 + ResponseBytes(4).ToString("x2")
 
-            WriteLog("ECU ID  - " & CurrentCommand, LogLevel.Normal)
+            ReportStatus("ECU ID  - " & CurrentCommand, LogLevel.Normal)
 
         Catch ex As Exception
             CommFailed = False
@@ -333,14 +333,14 @@ resetState:
         CommFailed = False
 
         If GetSecondaryProtocol() = Protocol.OBDII Then
-            ShowStatus("Reset ScanTool and Cable")
-            Delay(5000)
+            ReportStatus("Reset ScanTool and Cable")
+            SpinWaitMilliseconds(5000)
         End If
 
-        InitializeEcu(strMode, bConnectRequestFromUser, False)
-        ShowStatus("")
+        SendInitSequence(strMode, bConnectRequestFromUser, False)
+        ReportStatus("")
 
-        If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Expanded Then
+        If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.UsbDirect Then
             Try
                 Select Case True
                     Case strMode.StartsWith("")
@@ -365,52 +365,52 @@ resetState:
                     Throw ex
                 End If
             End Try
-        ElseIf ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Collapsed Then
-            Delay(400)
+        ElseIf ScanUtilities.LeftPanelState = ScanUtilities.PanelState.PassThru Then
+            SpinWaitMilliseconds(400)
         End If
 
         If CommFailed AndAlso GetMenuEntry16().Checked AndAlso GetInputBox().Text = "" AndAlso Not IsAborted Then
-            WriteLog("", LogLevel.Normal)
+            ReportStatus("", LogLevel.Normal)
             ' A non-zero status from the speed change aborts with an exception before anything is
             ' sent at the new rate.
-            NativeApi.Status = NativeApi.SetBaudRate(NativeApi.PortHandle, 62500)
-            If NativeApi.Status <> 0 Then Throw New ApplicationException("")
+            NativeApi.LastStatus = NativeApi.SetBaudRate(NativeApi.DeviceHandle, 62500)
+            If NativeApi.LastStatus <> 0 Then Throw New ApplicationException("")
             CommFailed = False
             SendHexRequest("", 12)
             ReadValue(2)
             GetInputBox().Text = ""
-            ReopenPort()
+            SaveSpeedSetting()
         ElseIf CommFailed AndAlso GetMenuEntry16().Checked AndAlso GetInputBox().Text = "" AndAlso Not IsAborted Then
-            WriteLog("", LogLevel.Normal)
-            NativeApi.Status = NativeApi.SetBaudRate(NativeApi.PortHandle, 15625)
-            If NativeApi.Status <> 0 Then Throw New ApplicationException("")
+            ReportStatus("", LogLevel.Normal)
+            NativeApi.LastStatus = NativeApi.SetBaudRate(NativeApi.DeviceHandle, 15625)
+            If NativeApi.LastStatus <> 0 Then Throw New ApplicationException("")
             CommFailed = False
             SendHexRequest("1A90", 12)
             ReadValue(2)
             GetInputBox().Text = ""
-            ReopenPort()
+            SaveSpeedSetting()
         End If
 
         ' This gives the link a pause after init or the speed change, before the identification
         ' requests.
-        Pause(150)
+        SpinWaitMilliseconds(150)
 
 identify:
         If Not IsAborted Then
             If strMode.StartsWith("") Then
                 SendHexRequest("", 12)
-                WaitForReply()
+                ReadDeviceReply(2)
                 SendHexRequest("", 12)
-                WaitForReply()
+                ReadDeviceReply(2)
                 SendHexRequest("", 12)
-                WaitForReply()
+                ReadDeviceReply(2)
                 ' The ID is taken from LastValue after the third and fourth replies. Their order
                 ' matters.
                 Dim strECUID1 As String = LastValue.ToString("x2")
                 SendHexRequest("", 12)
-                WaitForReply()
+                ReadDeviceReply(2)
                 CurrentCommand = strECUID1 + LastValue.ToString("x2")
-                WriteLog("ECU ID  - " & CurrentCommand, LogLevel.Normal)
+                ReportStatus("ECU ID  - " & CurrentCommand, LogLevel.Normal)
                 SendHexRequest("1A90", 12)
                 WaitForReply()
                 SendHexRequest("1A90", 12)
@@ -431,7 +431,7 @@ identify:
                         SendHexRequest("", 12)
                         WaitForReply()
                         CurrentCommand = strECUID1 + LastValue.ToString("x2")
-                        WriteLog("ECU ID  - " & CurrentCommand, LogLevel.Normal)
+                        ReportStatus("ECU ID  - " & CurrentCommand, LogLevel.Normal)
                         SendHexRequest("1A90", 12)
                         WaitForReply()
                         SendHexRequest("1A90", 12)
@@ -447,35 +447,35 @@ identify:
 
     Friend Function ExecuteTimedOperation(ByVal mode As String) As ReadResult
         ' The one-byte reply must be read at the lower rate, before switching back to 62500.
-        NativeApi.Status = NativeApi.SetBaudRate(NativeApi.PortHandle, 7812)
-        If NativeApi.Status <> 0 Then Throw New ApplicationException("")
+        NativeApi.LastStatus = NativeApi.SetBaudRate(NativeApi.DeviceHandle, 7812)
+        If NativeApi.LastStatus <> 0 Then Throw New ApplicationException("")
 
         SendHexRequest("", 12)
         ReadValue(1)
-        WriteLog("" & LastValue.ToString("x2"), LogLevel.Normal)
+        ReportStatus("" & LastValue.ToString("x2"), LogLevel.Normal)
 
-        NativeApi.Status = NativeApi.SetBaudRate(NativeApi.PortHandle, 62500)
-        If NativeApi.Status <> 0 Then Throw New ApplicationException("")
+        NativeApi.LastStatus = NativeApi.SetBaudRate(NativeApi.DeviceHandle, 62500)
+        If NativeApi.LastStatus <> 0 Then Throw New ApplicationException("")
 
-        WriteLog("", LogLevel.Normal)
+        ReportStatus("", LogLevel.Normal)
         SendHexRequest("", 12)
-        Delay(1)
+        SpinWaitMilliseconds(1)
     End Function
 
     Public Sub LogParameterRange(ByVal count As Integer)
         ' count must not exceed the length of ResponseBytes.
         For i As Integer = 0 To count - 1
-            ShowStatus("" & ResponseBytes(i).ToString("x2"))
+            ReportStatus("" & ResponseBytes(i).ToString("x2"))
         Next
     End Sub
 
     Friend Function ProcessIdleRequest(ByVal mode As String) As ReadResult
-        NativeApi.ResetDevice(NativeApi.PortHandle)
+        NativeApi.ResetDevice(NativeApi.DeviceHandle)
         Return ReadResult.Success
     End Function
 
     Friend Function ProcessStandbyRequest(ByVal mode As String) As ReadResult
-        NativeApi.ResetDevice(NativeApi.PortHandle)
+        NativeApi.ResetDevice(NativeApi.DeviceHandle)
         Return ReadResult.Success
     End Function
 
@@ -514,8 +514,8 @@ identify:
             _session.SetKeepOpenGetter(AddressOf GetKeepOpen)
             _session.SetActiveSetter(AddressOf SetActive)
             _session.SetActiveGetter(AddressOf IsActive)
-            _session.SetStatusCallback(AddressOf ShowStatus)
-            _session.SetLogCallback(AddressOf WriteLog)
+            _session.SetStatusCallback(AddressOf ReportStatus)
+            _session.SetLogCallback(AddressOf ReportStatus)
             _session.SetPauseCallback(AddressOf SetPaused)
             _session.SetFileName(fileName)
             _session.SetAppend(append)
@@ -531,7 +531,7 @@ identify:
 
             ' Inline mode runs synchronously and blocks the form until Run returns. It is used
             ' only when already on the UI thread.
-            If Not Me.InvokeRequired AndAlso GetInlineModeCheck().Checked Then
+            If Not Me.InvokeRequired AndAlso GetDirectModeMenuItem().Checked Then
                 _session.Run()
             Else
                 _workerThread = New Thread(New ParameterizedThreadStart(AddressOf RunSessionThread))
@@ -543,6 +543,7 @@ identify:
                 _workerThread.Start(_session)
                 ' The timer drains records on the UI thread every 30 ms while the worker runs.
                 _pollTimer.Interval = 30
+                RemoveHandler _pollTimer.Tick, AddressOf ProcessNextRecord
                 AddHandler _pollTimer.Tick, AddressOf ProcessNextRecord
                 _pollTimer.Enabled = True
                 _pollTimer.Start()
@@ -567,12 +568,12 @@ identify:
         ' InvalidOperationException and DllNotFoundException are tested first, because the last
         ' branch matches every exception.
         If TypeOf e.GetException() Is InvalidOperationException Then
-            WriteLog(e.GetException().Message, LogLevel.Error)
+            ReportStatus(e.GetException().Message, LogLevel.Error)
             Me.BringToFront()
             MessageBox.Show(e.GetException().Message, "", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             StopScan()
         ElseIf TypeOf e.GetException() Is DllNotFoundException Then
-            WriteLog(e.GetException().Message, LogLevel.Error)
+            ReportStatus(e.GetException().Message, LogLevel.Error)
             StopScan()
             If MsgBox("" & Application.StartupPath & "", MsgBoxStyle.YesNo, "") = MsgBoxResult.Yes Then
                 If OsInfo.Is64BitOs() Then
@@ -583,14 +584,14 @@ identify:
                 Application.Exit()
             End If
         ElseIf TypeOf e.GetException() Is Exception Then
-            WriteLog(e.GetException().Message, LogLevel.Error)
+            ReportStatus(e.GetException().Message, LogLevel.Error)
             ' Automatic reconnect happens only when not aborted, the option is on, and the link
             ' failed. PerfTicks counts attempts, and after 10000 the scan stops.
             If Not IsAborted And GetMenuCommand40().Checked And CommFailed Then
                 ScanUtilities.PerfTicks += 1
                 If ScanUtilities.PerfTicks <= 10000 Then
                     ReleaseResources()
-                    Reconnect()
+                    StartScan()
                 Else
                     StopScan()
                 End If
@@ -692,7 +693,7 @@ identify:
             ' A session still running is cancelled and dropped before recording starts, so two
             ' sessions never run together.
             If _session IsNot Nothing AndAlso Not _session.IsCompleted() Then
-                _session.Cancel(True)
+                _session.SetCancelled(True)
                 _session = Nothing
             End If
             args(0) = e.GetResult()
@@ -708,7 +709,7 @@ identify:
         Try
             ' The running session is cancelled the same way before the update check runs.
             If _session IsNot Nothing AndAlso Not _session.IsCompleted() Then
-                _session.Cancel(True)
+                _session.SetCancelled(True)
                 _session = Nothing
             End If
             args(0) = e.GetResult()

@@ -62,7 +62,7 @@ Partial Friend NotInheritable Class MainForm2
             _activeSession.SetArrayGetter(New ObdLogger.ArrayGetter(AddressOf GetSamples))
             _activeSession.SetReadA(GetMenuEntry09().Checked)
             _activeSession.SetBusy(GetMenuEntry32().Checked)
-            _activeSession.SetDiagnosticHandler(New ObdLogger.DiagnosticHandler(AddressOf SetMsgToStatusBarPanelCtrl))
+            _activeSession.SetDiagnosticHandler(New ObdLogger.DiagnosticHandler(AddressOf ReportStatus))
             _activeSession.SetReadB(GetMenuEntry30().Checked)
             _activeSession.SetBypass(GetBypassMenuItem().Checked)
             _activeSession.SetSelectedName(GetSortModeName())
@@ -212,7 +212,7 @@ Partial Friend NotInheritable Class MainForm2
     Private Sub UpdateGridCell(ByVal logEventargs As DataRecord)
         ' If the key is not found, IndexOf returns -1 and the write below goes to row 0. Grid rows
         ' are offset by one, and column 3 holds the value.
-        Dim rowindex As Integer = ScanUtilities.ActiveProfile.IndexOf(logEventargs.GetKey())
+        Dim rowindex As Integer = ScanUtilities.ActiveProfile.GetSortPosition(logEventargs.GetKey())
 
         If logEventargs.IsGridCleared() Then
             GetDisplayOptions()(rowindex + 1, 3).Value = String.Empty
@@ -305,7 +305,7 @@ Partial Friend NotInheritable Class MainForm2
         Return GetComboBoxSlot49().Text
     End Function
     Private Function IsOptionChecked() As Boolean
-        Return GetOptionCheckBox().Checked
+        Return GetExtraOption2().Checked
     End Function
     Private Function GetTitleText() As String
         Return GetInputBox().Text
@@ -376,7 +376,7 @@ Partial Friend NotInheritable Class MainForm2
 
             If TypeOf e.GetException() Is InvalidOperationException Then
 
-                SetMsgToStatusBarPanelCtrl(e.GetException().Message, LogLevel.Information)
+                ReportStatus(e.GetException().Message, LogLevel.Information)
 
                 Me.BringToFront()
 
@@ -386,14 +386,14 @@ Partial Friend NotInheritable Class MainForm2
 
             ElseIf TypeOf e.GetException() Is DllNotFoundException Then
 
-                SetMsgToStatusBarPanelCtrl(e.GetException().Message, LogLevel.Information)
+                ReportStatus(e.GetException().Message, LogLevel.Information)
                 StopScan()
 
                 ' Answering Yes starts the program from the startup folder and then exits this
                 ' application.
                 If MsgBox(StringTable.GetString(-1388843006) & System.Windows.Forms.Application.StartupPath & StringTable.GetString(-1388842073), MsgBoxStyle.YesNo, StringTable.GetString(-1388842915)) = MsgBoxResult.Yes Then
 
-                    If OsInfo.IsModernOs() Then
+                    If OsInfo.Is64BitOs() Then
 
                         Shell(System.Windows.Forms.Application.StartupPath & StringTable.GetString(-1388842986))
 
@@ -407,7 +407,7 @@ Partial Friend NotInheritable Class MainForm2
                 End If
 
             ElseIf TypeOf e.GetException() Is Exception Then
-                SetMsgToStatusBarPanelCtrl(e.GetException().Message, LogLevel.Information)
+                ReportStatus(e.GetException().Message, LogLevel.Information)
                 ' An automatic restart happens only when the user did not abort, the menu option
                 ' is checked, and the failure was a communication failure. PerfTicks is never
                 ' reset here, so after 10000 restarts the scan stops for good.
@@ -419,7 +419,7 @@ Partial Friend NotInheritable Class MainForm2
                         ' The adapter and serial port are released before restarting, so the new
                         ' session can open them again.
                         ReleaseResources()
-                        StartEngineCommand()
+                        StartScan()
 
                     Else
 
@@ -434,9 +434,9 @@ Partial Friend NotInheritable Class MainForm2
 
             End If
 
-        ElseIf CType(e.GetSource(), ScanDoneArgs).GetMode() = MessageStyle.PlayBack Then
-            SetMsgToStatusBarPanelCtrl(e.GetException().Message, LogLevel.Information)
-            SetStartEndConnectStatus(StringTable.GetString(-1388842365))
+        ElseIf TypeOf e.GetSource() Is ScanDoneArgs AndAlso CType(e.GetSource(), ScanDoneArgs).GetMode() = MessageStyle.PlayBack Then
+            ReportStatus(e.GetException().Message, LogLevel.Information)
+            ReportStatus(StringTable.GetString(-1388842365))
             ' These are the same menu and button updates that ApplyPlaybackState applies when a
             ' playback ends.
             GetMenuItemSlot67().Checked = CType(e.GetSource(), ScanDoneArgs).GetReferenceFlag()
@@ -482,7 +482,7 @@ Partial Friend NotInheritable Class MainForm2
     ''' </summary>
     Friend Sub ApplyPlaybackState(ByVal userclass As MessageStyle, ByVal optionEndConnect As Boolean, ByVal optionSendDTC As Boolean, ByVal Playback As Boolean)
         If userclass = MessageStyle.PlayBack Then
-            SetStartEndConnectStatus(StringTable.GetString(-1388842365))
+            ReportStatus(StringTable.GetString(-1388842365))
             GetMenuItemSlot67().Checked = Playback
             GetMenuItemSlot59().Checked = optionEndConnect
             GetMenuItemSlot68().Checked = optionSendDTC
@@ -633,7 +633,7 @@ Partial Friend NotInheritable Class MainForm2
         If Errormsg <> String.Empty Then
 
 
-            SetMsgToStatusBarPanelCtrl(Errormsg, LogLevel.Normal)
+            ReportStatus(Errormsg, LogLevel.Normal)
         End If
 
 
@@ -706,10 +706,10 @@ Partial Friend NotInheritable Class MainForm2
         End Try
 
         Try
-            NativeApi.LastStatus = NativeApi.ReleaseHandle(NativeApi.PrimaryHandle)
+            NativeApi.LastStatus = NativeApi.ReleaseHandle(NativeApi.DeviceHandle)
         Catch ex As Exception
         Finally
-            NativeApi.PrimaryHandle = 0
+            NativeApi.DeviceHandle = 0
         End Try
 
         Try

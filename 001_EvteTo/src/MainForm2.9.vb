@@ -232,7 +232,7 @@ Partial Friend NotInheritable Class MainForm2
                         ' The stored setting is keyed by source name and element name. The file
                         ' attribute is only the default when nothing is stored. The entry is
                         ' enabled only on an exact match with the expected value.
-                        If ScanUtilities.AppSettings.GetSetting(StringTable.GetString(-1388865668), sourceName & StringTable.GetString(-1388903700) & pc.ElementName, tmp.Attributes.GetNamedItem(StringTable.GetString(-1388880953)).Value) = StringTable.GetString(-1388880523) Then
+                        If ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388865668), sourceName & StringTable.GetString(-1388903700) & pc.ElementName, tmp.Attributes.GetNamedItem(StringTable.GetString(-1388880953)).Value) = StringTable.GetString(-1388880523) Then
                             pc.IsEnabled = True
                         Else
                             pc.IsEnabled = False
@@ -570,7 +570,7 @@ Partial Friend NotInheritable Class MainForm2
                         Case DialogResult.Yes
                             ' Owner must be a MainForm2. The session is marked unmodified only
                             ' after that save call returns.
-                            CType(Owner, MainForm2).OnSaveMenuClick(Me, New EventArgs)
+                            Me.OnSaveMenuClick(Me, New EventArgs)
                             tmp.SetModified(False)
                     End Select
                 End If

@@ -60,4 +60,13 @@ Partial Friend NotInheritable Class MainForm2
     Friend WithEvents OptionCheckBox57 As CheckBox
     Friend WithEvents OptionCheckBox58 As CheckBox
     Friend WithEvents OptionCheckBox59 As CheckBox
+    Friend WithEvents OptionCheckBox60 As CheckBox
+    Friend WithEvents MenuNode01 As MenuItem
+    Friend WithEvents MenuNode02 As MenuItem
+    Friend WithEvents MenuNode03 As MenuItem
+    Private components As System.ComponentModel.IContainer
+
+    Friend Class OptionsState
+        Inherits SourceGrid.Grid
+    End Class
 End Class

@@ -27,12 +27,12 @@ Partial Friend NotInheritable Class MainForm2
     ''' VB array bounds are upper bounds, so this holds 65537 entries, indices 0 through 65536.
     ''' </summary>
     Friend ResponseBytes(65536) As Integer
-    Private _savedLeft As Integer = -1
-    Private _savedTop As Integer = -1
-    Private _savedHeight As Integer = -1
-    Private _savedWidth As Integer = -1
-    Private _showWindow As Boolean = False
-    Private _autoConnect As Boolean = False
+    Friend _savedLeft As Integer = -1
+    Friend _savedTop As Integer = -1
+    Friend _savedHeight As Integer = -1
+    Friend _savedWidth As Integer = -1
+    Friend _showWindow As Boolean = False
+    Friend _autoConnect As Boolean = False
     Private _stepValue As Integer = 1
     Friend ActiveCanVariant As CanVariant
     Private _pollTimer As New Timer
@@ -153,6 +153,92 @@ Partial Friend NotInheritable Class MainForm2
             _slotText = ToolStripMenuItemSlot22.Text
         End If
     End Sub
+
+#End Region
+
+#Region "Window"
+
+    ' The alarm list box lists the alarms by name.
+    Friend Sub PopulateAlarmListBox()
+        GetListBoxSlot40().Items.Clear()
+        For Each item As Alarm In ScanUtilities.Alarms
+            GetListBoxSlot40().Items.Add(item.AlarmName)
+        Next
+    End Sub
+
+    ' The items the ECU reported (ResultItems) are kept per adapter and ECU; ConfirmSelection saves them.
+    Private Sub SaveConfigFor(ByVal state As ScanUtilities.PanelState, ByVal ecuName As String, ByVal append As Boolean)
+        Dim key As String = state.ToString() & ",ECU='" & ecuName
+        ScanUtilities.AppSettings.SetValue("pidlist", key, Join(ResultItems.ToArray(), vbTab))
+        ScanUtilities.AppSettings.SaveToFile()
+    End Sub
+
+    ' At start-up the items saved for the chosen adapter and ECU become the current ones.
+    Private Sub ApplyStartupSelection()
+        Dim items As String = ScanUtilities.AppSettings.GetString("pidlist", ScanUtilities.LeftPanelState.ToString() & ",ECU='" & GetComboBoxSlot49().Text, String.Empty)
+        If items <> String.Empty Then ResultItems = New ArrayList(items.Split(CChar(vbTab)))
+    End Sub
+
+    ' The designer builds the profile submenu and the select-all entry but leaves them out of the row menu.
+    Private Sub FinishInitialization()
+        RowContextMenu.Items.AddRange(New ToolStripItem() {StripEntry04, ToolStripMenuItemSlot21})
+    End Sub
+
+    ' No server client exists in this program, so the command goes to the message log.
+    Private Sub SendServerCommand(ByVal target As String, ByVal command As String)
+        WriteLog(target & command)
+    End Sub
+
+    Private Sub UpdateModeList(ByVal caption As String)
+        GetLabelSlot47().Text = caption
+    End Sub
+
+    Private Sub ShowGraphPanel()
+        GetGraphPanel().Visible = True
+        GetGraphPanel().BringToFront()
+    End Sub
+
+    ' Rows whose entry is not recorded are drawn in grey.
+    Private Sub UpdateRowColors()
+        Dim plain As New SourceGrid.Cells.Views.Cell With {.BackColor = Color.Transparent}
+        Dim grey As New SourceGrid.Cells.Views.Cell With {.BackColor = Color.Transparent, .ForeColor = SystemColors.GrayText}
+        For row As Integer = 1 To GetDisplayOptions().Rows.Count - 1
+            Dim box As SourceGrid.Cells.CheckBox = TryCast(GetDisplayOptions()(row, 0), SourceGrid.Cells.CheckBox)
+            If box Is Nothing Then Continue For
+            For col As Integer = 1 To 4
+                DirectCast(GetDisplayOptions()(row, col), SourceGrid.Cells.ICellVirtual).View = If(box.Checked, plain, grey)
+            Next
+        Next
+    End Sub
+
+    ' The ECU in use: its definition file, and the log file saved last.
+    Friend ReadOnly Property Rom As RomInfo
+        Get
+            Dim ecu As String = GetComboBoxSlot49().Text
+            Return New RomInfo With {.IdFile = If(ScanUtilities.ResourceStrings.ContainsKey(ecu), ScanUtilities.ResourceStrings(ecu), String.Empty), .FilePath = ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388879198), "LastSavedFile", String.Empty)}
+        End Get
+    End Property
+
+    Friend NotInheritable Class RomInfo
+        Friend IdFile As String
+        Friend FilePath As String
+    End Class
+
+    ' A click on a row's check box records or drops that entry in the active profile.
+    Private NotInheritable Class RowCheckController
+        Inherits SourceGrid.Cells.Controllers.ControllerBase
+        Private ReadOnly _owner As MainForm2
+        Friend Sub New(ByVal owner As MainForm2)
+            _owner = owner
+        End Sub
+        Public Overrides Sub OnClick(ByVal sender As SourceGrid.CellContext, ByVal e As EventArgs)
+            Dim box As SourceGrid.Cells.CheckBox = TryCast(sender.Cell, SourceGrid.Cells.CheckBox)
+            If box Is Nothing Then Return
+            box.Checked = Not box.Checked
+            ScanUtilities.ActiveProfile.SetRecordFlag(ScanUtilities.ActiveProfile.GetRecordAt(sender.Position.Row - 1), box.Checked)
+            _owner.UpdateRowColors()
+        End Sub
+    End Class
 
 #End Region
 

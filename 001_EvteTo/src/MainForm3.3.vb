@@ -64,8 +64,8 @@ RetryRead:
                 ' On any failure, the bytes still waiting in the adapter are read and logged
                 ' before the error text, so the trace shows what arrived last.
                 NativeApi.QueryBuffer()
-                ScanUtilities.ActiveConfig.ReadData(NativeApi.BufferedCount, 0)
-                For index = 0 To NativeApi.BufferedCount - 1
+                ScanUtilities.ActiveConfig.ReadData(NativeApi.BytesInUse, 0)
+                For index = 0 To NativeApi.BytesInUse - 1
                     GetTextBox9().Text &= ScanUtilities.ActiveConfig.ResponseBytes(index).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388891874)
                 Next
                 GetTextBox9().Text &= StringTable.GetString(-1388890586)
@@ -86,10 +86,10 @@ RetryRead:
     End Sub
 
     Private Sub OnSelectPrimaryChannelClicked(ByVal sender As Object, ByVal e As System.EventArgs)
-        NativeApi.SelectPrimaryChannel(NativeApi.ChannelHandle)
+        NativeApi.SelectPrimaryChannel(NativeApi.DeviceHandle)
     End Sub
     Private Sub OnSelectSecondaryChannelClicked(ByVal sender As Object, ByVal e As System.EventArgs)
-        NativeApi.SelectSecondaryChannel(NativeApi.ChannelHandle)
+        NativeApi.SelectSecondaryChannel(NativeApi.DeviceHandle)
     End Sub
 
     Private Sub OnSetFrequencyClicked(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -127,13 +127,13 @@ RetryRead:
                 GoTo PCM_Param
             End Try
 
-            Delay(150)
+            SpinWaitMilliseconds(150)
             ScanUtilities.ActiveConfig.SendHexRequest(StringTable.GetString(-1389032995), 12)
-            Delay(150)
+            SpinWaitMilliseconds(150)
             ScanUtilities.ActiveConfig.SendHexRequest(StringTable.GetString(-1389033022), 12)
-            Delay(150)
+            SpinWaitMilliseconds(150)
             ScanUtilities.ActiveConfig.SendHexRequest(StringTable.GetString(-1388843514), 12)
-            Delay(150)
+            SpinWaitMilliseconds(150)
             ScanUtilities.ActiveConfig.ReadData(3, 0)
             ' After setup, control passes through the cancel check at Exit_Param before the first
             ' poll.
@@ -246,20 +246,20 @@ Exit_Param:
             NativeApi.SetTimeouts(10000, 10000)
             ScanUtilities.ActiveConfig.ResetLinkState()
             ScanUtilities.ActiveConfig.ReadData(3, 0)
-            Delay(1800)
+            SpinWaitMilliseconds(1800)
             ScanUtilities.ActiveConfig.SendHexRequest(StringTable.GetString(-1389032995), 12)
-            Delay(250)
+            SpinWaitMilliseconds(250)
             ScanUtilities.ActiveConfig.SendHexRequest(StringTable.GetString(-1389033035), 12)
-            Delay(250)
+            SpinWaitMilliseconds(250)
             ScanUtilities.ActiveConfig.SendHexRequest(StringTable.GetString(-1388843514), 12)
 
             ' The setup reply is retried from the two requests at the top of this loop until five
             ' single bytes are read in one pass. The cancel box is not checked here.
             While True
                 Try
-                    Delay(250)
+                    SpinWaitMilliseconds(250)
                     ScanUtilities.ActiveConfig.SendHexRequest(StringTable.GetString(-1389033030), 12)
-                    Delay(250)
+                    SpinWaitMilliseconds(250)
                     ScanUtilities.ActiveConfig.SendHexRequest(StringTable.GetString(-1388868533), 12)
                     ScanUtilities.ActiveConfig.ReadData(1, 0)
                     For index = 0 To 0
@@ -283,7 +283,7 @@ Exit_Param:
                     Next
                     GetTextBox9().Text &= StringTable.GetString(-1388890586)
                     Application.DoEvents()
-                    Delay(50)
+                    SpinWaitMilliseconds(50)
                     ' One full pass is enough, and polling below starts only after it.
                     Exit While
                 Catch ex As Exception
@@ -407,16 +407,16 @@ Exit_Param:
             Next
             Application.DoEvents()
 
-            Delay(2100)
+            SpinWaitMilliseconds(2100)
             GetTextBox9().Text &= StringTable.GetString(-1389033149)
             Application.DoEvents()
             ScanUtilities.ActiveConfig.SendHexRequest(StringTable.GetString(-1389032995), 12)
-            Delay(50)
+            SpinWaitMilliseconds(50)
 
             GetTextBox9().Text &= StringTable.GetString(-1389033143)
             Application.DoEvents()
             ScanUtilities.ActiveConfig.SendHexRequest(StringTable.GetString(-1389033089), 12)
-            Delay(50)
+            SpinWaitMilliseconds(50)
 
 
             GetTextBox9().Text &= StringTable.GetString(-1389033116)
@@ -474,11 +474,11 @@ Exit_Param:
             ' nothing.
             NativeApi.QueryBuffer()
 
-            If NativeApi.BufferedCount > 0 Then
-                ScanUtilities.ActiveConfig.ReadValue(NativeApi.BufferedCount)
+            If NativeApi.BytesInUse > 0 Then
+                ScanUtilities.ActiveConfig.ReadValue(NativeApi.BytesInUse)
             End If
 
-            For index = 0 To NativeApi.BufferedCount - 1
+            For index = 0 To NativeApi.BytesInUse - 1
                 GetTextBox9().Text &= ScanUtilities.ActiveConfig.ResponseBytes(index).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388891874)
             Next
             GetTextBox9().Text &= StringTable.GetString(-1389033936) & ex.Message & StringTable.GetString(-1388890586)
@@ -491,7 +491,7 @@ Exit_Param:
 
 
     Private Sub OnIncrementCounterClicked(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetTxtNotes().Text = (MainForm2.ParseNumber(GetTxtNotes().Text) + 1).ToString(StringTable.GetString(-1388867321))
+        GetTxtNotes().Text = (ObdLogger.ParseHexByte(GetTxtNotes().Text) + 1).ToString(StringTable.GetString(-1388867321))
     End Sub
 
 
@@ -518,7 +518,7 @@ Exit_Param:
 #Region "Read Trace Extra Routines"
 
     Private Sub OnApplyCurrentSettingClicked(ByVal sender As Object, ByVal e As System.EventArgs)
-        NativeApi.ApplyCurrentSetting(NativeApi.ChannelHandle)
+        NativeApi.ResetDevice(NativeApi.DeviceHandle)
     End Sub
 
     Private Sub OnShiftTextClicked(ByVal sender As Object, ByVal e As System.EventArgs)

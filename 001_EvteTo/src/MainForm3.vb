@@ -9,6 +9,22 @@ Friend NotInheritable Partial Class MainForm3
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        ' Texts are hidden: handlers in code order go to the numbered buttons in creation order, leaving out
+        ' those beside boxes no handler reads (Button10/16/17/24, Button25, Button28).
+        AddHandler Button6.Click, AddressOf OnRunFullReadoutClicked
+        AddHandler Button7.Click, AddressOf OnSelectPrimaryChannelClicked
+        AddHandler Button8.Click, AddressOf OnSelectSecondaryChannelClicked
+        AddHandler Button9.Click, AddressOf OnSetFrequencyClicked
+        AddHandler Button11.Click, AddressOf OnClearPortClicked
+        AddHandler Button12.Click, AddressOf OnRunQuickScanClicked
+        AddHandler Button13.Click, AddressOf OnRunExtendedScanClicked
+        AddHandler Button14.Click, AddressOf OnRunDeepScanClicked
+        AddHandler Button15.Click, AddressOf OnIncrementCounterClicked
+        AddHandler Button19.Click, AddressOf OnOpenMainWindowClicked
+        AddHandler Button20.Click, AddressOf OnApplyCurrentSettingClicked
+        AddHandler Button21.Click, AddressOf OnShiftTextClicked
+        AddHandler Button222.Click, AddressOf OnExtractMarkedTextClicked
+        AddHandler Button232.Click, AddressOf ParseFrameResponse
     End Sub
 
     ''' <summary>
@@ -50,5 +66,33 @@ Friend NotInheritable Partial Class MainForm3
     ''' </summary>
     Private _currentIndex As Integer = 0
 #End Region
+
+    Private Function GetTextBox9() As TextBox
+        Return TextBox9
+    End Function
+
+    Private Function GetTxtNote() As TextBox
+        Return TxtNote
+    End Function
+
+    Private Function GetTxtNotes() As TextBox
+        Return TxtNotes
+    End Function
+
+    Private Function GetTxtTestBaudRate() As TextBox
+        Return TxtTestBaudRate
+    End Function
+
+    Private Function GetChkCancel() As CheckBox
+        Return ChkCancel
+    End Function
+
+    Private Function GetCheckBox1() As CheckBox
+        Return CheckBox1
+    End Function
+
+    Private Function GetCheckBox2() As CheckBox
+        Return CheckBox2
+    End Function
 
 End Class

@@ -80,7 +80,7 @@ Friend NotInheritable Class MainForm7
                             If SystemUtilities.CurrentTimer IsNot Nothing Then
                                 SystemUtilities.TimerReady = True
                                 Dim Dalajouterrichtig As String = "Chip ID Code." & Now.ToString("G")
-                                SystemUtilities.CurrentTimer.hbs(Dalajouterrichtig)
+                                SystemUtilities.CurrentTimer.ReadEcuToFile(Dalajouterrichtig)
                             End If
                             EvteTo.Sound.PlayWaveFile(ScanUtilities.LogFolder & "ScanGood1.wav")
 

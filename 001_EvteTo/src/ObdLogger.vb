@@ -1282,18 +1282,18 @@ EmitValue:
                         ' NaN and infinite results are published and stored as 0.
                         If Double.IsNaN(value) Then value = 0
                         If Double.IsInfinity(value) Then value = 0
-                        If record Is Nothing Then record = New DataRecord() Else record.ixl()
-                        record.ixe(setting)
+                        If record Is Nothing Then record = New DataRecord() Else record.Reset()
+                        record.SetKey(setting)
                         If Not GetCancelled() Then
                             If value <> -999 Then
                                 setting.Key = value.ToString()
-                                record.ixb(value.ToString())
+                                record.SetGridText(value.ToString())
                             End If
                             _endCycle.Invoke()
                             If _queueSizeGetter.Invoke() > 0 Then
-                                record.ixg(StringTable.egs(-1388919889) & CStr(_counterGetter.Invoke()) & StringTable.egs(-1389012971) & CStr(_queueSizeGetter.Invoke()) & StringTable.egs(-1389012963))
+                                record.SetStreamText(StringTable.egs(-1388919889) & CStr(_counterGetter.Invoke()) & StringTable.egs(-1389012971) & CStr(_queueSizeGetter.Invoke()) & StringTable.egs(-1389012963))
                             Else
-                                record.ixg(StringTable.egs(-1388919889) & CStr(_counterGetter.Invoke()) & StringTable.egs(-1388891509))
+                                record.SetStreamText(StringTable.egs(-1388919889) & CStr(_counterGetter.Invoke()) & StringTable.egs(-1388891509))
                             End If
                             RaiseItemReady(Me, record)
                         End If
@@ -1349,7 +1349,7 @@ EmitValue:
                 row(StringTable.egs(-1388879552)) = elapsed.ToString()
                 _rowSink.Invoke(row)
                 record = New DataRecord()
-                record.iwt(row)
+                record.SetRow(row)
                 _sendSink.Invoke(record)
                 _itemSink.Invoke(record)
                 _sendSink2.Invoke(record)
@@ -1566,24 +1566,24 @@ Retry:
                                     ParseStatusFrame(value, responseValue, data, dataCount, statusMessage)
                                     If statusMessage <> String.Empty Then
                                         hasStatusError = True
-                                        If record Is Nothing Then record = New DataRecord() Else record.ixl()
-                                        record.ixe(setting)
-                                        record.ixk(StringTable.egs(-1389011720))
-                                        record.ixi(statusMessage)
+                                        If record Is Nothing Then record = New DataRecord() Else record.Reset()
+                                        record.SetKey(setting)
+                                        record.SetSecondaryText(StringTable.egs(-1389011720))
+                                        record.SetText(statusMessage)
                                         RaiseItemReady(Me, record)
                                     ElseIf hasStatusError Then
                                         hasStatusError = False
-                                        If record Is Nothing Then record = New DataRecord() Else record.ixl()
-                                        record.ixe(setting)
-                                        record.ixk(StringTable.egs(-1388861529))
-                                        record.ixi(StringTable.egs(-1388891874))
+                                        If record Is Nothing Then record = New DataRecord() Else record.Reset()
+                                        record.SetKey(setting)
+                                        record.SetSecondaryText(StringTable.egs(-1388861529))
+                                        record.SetText(StringTable.egs(-1388891874))
                                         RaiseItemReady(Me, record)
                                     End If
                                 Catch ex As Exception
-                                    If record Is Nothing Then record = New DataRecord() Else record.ixl()
-                                    record.ixe(setting)
-                                    record.ixk(StringTable.egs(-1389011816))
-                                    record.ixi(ex.Message)
+                                    If record Is Nothing Then record = New DataRecord() Else record.Reset()
+                                    record.SetKey(setting)
+                                    record.SetSecondaryText(StringTable.egs(-1389011816))
+                                    record.SetText(ex.Message)
                                     RaiseItemReady(Me, record)
                                 End Try
                             ElseIf _bypass Then
@@ -1592,17 +1592,17 @@ Retry:
                                     ' what the parser had set before the failure.
                                     ParseDtcFrame(value, responseValue, data, dataCount, dtcMessage)
                                     If dtcMessage <> String.Empty Then
-                                        If record Is Nothing Then record = New DataRecord() Else record.ixl()
-                                        record.ixe(setting)
-                                        record.ixk(StringTable.egs(-1389011720))
-                                        record.ixi(dtcMessage)
+                                        If record Is Nothing Then record = New DataRecord() Else record.Reset()
+                                        record.SetKey(setting)
+                                        record.SetSecondaryText(StringTable.egs(-1389011720))
+                                        record.SetText(dtcMessage)
                                         hasStatusError = True
                                         RaiseItemReady(Me, record)
                                     ElseIf hasStatusError Then
-                                        If record Is Nothing Then record = New DataRecord() Else record.ixl()
-                                        record.ixe(setting)
-                                        record.ixk(StringTable.egs(-1388861529))
-                                        record.ixi(String.Empty)
+                                        If record Is Nothing Then record = New DataRecord() Else record.Reset()
+                                        record.SetKey(setting)
+                                        record.SetSecondaryText(StringTable.egs(-1388861529))
+                                        record.SetText(String.Empty)
                                         hasStatusError = False
                                         RaiseItemReady(Me, record)
                                     End If
@@ -1721,7 +1721,7 @@ Retry:
                         ' Mode and Kind are looked up once, while Kind is still None, and are then
                         ' kept on the setting. A NotFound result throws, so the item is reported
                         ' and read as -998.
-                        If setting.HasStopPrefix AndAlso DeviceState.bmm >= 0 Then
+                        If setting.HasStopPrefix AndAlso DeviceState.AuxDeviceIndex >= 0 Then
                             Try
                                 If setting.Mode = 0 AndAlso setting.Kind = DeviceState.LookupResult.None Then
                                     DeviceState.bmr(setting.ElementName, setting.Mode, setting.Kind)
@@ -1730,33 +1730,33 @@ Retry:
                                 Dim deviceMessage As String = String.Empty
                                 DeviceState.bms(setting.Mode, setting.Kind, value, deviceMessage)
                                 If deviceMessage <> String.Empty Then
-                                    If record Is Nothing Then record = New DataRecord() Else record.ixl()
-                                    record.ixe(setting)
-                                    record.ixk(StringTable.egs(-1389011083))
-                                    record.ixi(deviceMessage)
+                                    If record Is Nothing Then record = New DataRecord() Else record.Reset()
+                                    record.SetKey(setting)
+                                    record.SetSecondaryText(StringTable.egs(-1389011083))
+                                    record.SetText(deviceMessage)
                                     hasStatusError = True
                                     RaiseItemReady(Me, record)
                                 ElseIf hasStatusError Then
-                                    If record Is Nothing Then record = New DataRecord() Else record.ixl()
-                                    record.ixe(setting)
-                                    record.ixk(StringTable.egs(-1388861529))
-                                    record.ixi(String.Empty)
+                                    If record Is Nothing Then record = New DataRecord() Else record.Reset()
+                                    record.SetKey(setting)
+                                    record.SetSecondaryText(StringTable.egs(-1388861529))
+                                    record.SetText(String.Empty)
                                     hasStatusError = False
                                     RaiseItemReady(Me, record)
                                 End If
                             Catch ex As Exception
-                                If record Is Nothing Then record = New DataRecord() Else record.ixl()
-                                record.ixe(setting)
-                                record.ixk(StringTable.egs(-1389011089))
-                                record.ixi(ex.Message)
+                                If record Is Nothing Then record = New DataRecord() Else record.Reset()
+                                record.SetKey(setting)
+                                record.SetSecondaryText(StringTable.egs(-1389011089))
+                                record.SetText(ex.Message)
                                 RaiseItemReady(Me, record)
                                 Try
-                                    NativeApi.hlh = NativeApi.hmt(DeviceState.bml)
+                                    NativeApi.LastStatus = NativeApi.ReleaseHandle(DeviceState.DeviceHandle)
                                 Catch ex2 As Exception
                                 Finally
-                                    ' DeviceState.bml is cleared in Finally even when the call
+                                    ' DeviceState.DeviceHandle is cleared in Finally even when the call
                                     ' that uses it throws.
-                                    DeviceState.bml = 0
+                                    DeviceState.DeviceHandle = 0
                                 End Try
                                 value = -998
                             End Try
@@ -1784,14 +1784,14 @@ Retry:
                                     ' For this protocol name the command text goes through
                                     ' ParseHexByte and MainForm2.krm before it is sent.
                                     If _protocolName = StringTable.egs(-1388861666) Then
-                                        SendHexCommand(MainForm2.krm(ParseHexByte(setting.GetCommand())), 12)
+                                        SendHexCommand(MainForm2.FormatHex(ParseHexByte(setting.GetCommand())), 12)
                                     Else
                                         SendHexCommand(setting.GetCommand(), 12)
                                     End If
                                     _resetAction.Invoke()
                                     Dim highByte As Integer = _readIntGetter.Invoke()
                                     If _protocolName = StringTable.egs(-1388861666) Then
-                                        SendHexCommand(MainForm2.krm(ParseHexByte(setting.Filter)), 12)
+                                        SendHexCommand(MainForm2.FormatHex(ParseHexByte(setting.Filter)), 12)
                                     Else
                                         SendHexCommand(setting.Filter, 12)
                                     End If
@@ -1806,7 +1806,7 @@ Retry:
                                 End If
                                 If setting.DefaultCount <> 1 Then
                                     If _protocolName = StringTable.egs(-1388861666) Then
-                                        SendHexCommand(MainForm2.krm(ParseHexByte(setting.GetCommand())), 12)
+                                        SendHexCommand(MainForm2.FormatHex(ParseHexByte(setting.GetCommand())), 12)
                                     Else
                                         SendHexCommand(setting.GetCommand(), 12)
                                     End If
@@ -1853,7 +1853,7 @@ Retry:
                                     GoTo EmitValue
                                 End If
                                 If _protocolName = StringTable.egs(-1388861666) Then
-                                    SendHexCommand(MainForm2.krm(ParseHexByte(setting.GetCommand())), 12)
+                                    SendHexCommand(MainForm2.FormatHex(ParseHexByte(setting.GetCommand())), 12)
                                 Else
                                     SendHexCommand(setting.GetCommand(), 12)
                                 End If
@@ -2257,8 +2257,8 @@ Retry:
 EmitValue:
                         If Double.IsNaN(value) Then value = 0
                         If Double.IsInfinity(value) Then value = 0
-                        If record Is Nothing Then record = New DataRecord() Else record.ixl()
-                        record.ixe(setting)
+                        If record Is Nothing Then record = New DataRecord() Else record.Reset()
+                        record.SetKey(setting)
                         If Not GetCancelled() Then
                             ' -999 leaves setting.Key and the displayed value untouched, so the
                             ' screen keeps the previous reading. -998 is shown and stored as 0.
@@ -2267,16 +2267,16 @@ EmitValue:
                             ElseIf value = -998 Then
                                 value = 0
                                 setting.Key = CStr(0)
-                                record.ixb(value.ToString())
+                                record.SetGridText(value.ToString())
                             Else
                                 setting.Key = value.ToString()
-                                record.ixb(value.ToString())
+                                record.SetGridText(value.ToString())
                             End If
                             _endCycle.Invoke()
                             If _queueSizeGetter.Invoke() > 0 Then
-                                record.ixg(StringTable.egs(-1388919889) & CStr(_counterGetter.Invoke()) & StringTable.egs(-1389012971) & CStr(_queueSizeGetter.Invoke()) & StringTable.egs(-1389012963))
+                                record.SetStreamText(StringTable.egs(-1388919889) & CStr(_counterGetter.Invoke()) & StringTable.egs(-1389012971) & CStr(_queueSizeGetter.Invoke()) & StringTable.egs(-1389012963))
                             Else
-                                record.ixg(StringTable.egs(-1388919889) & CStr(_counterGetter.Invoke()) & StringTable.egs(-1388891509))
+                                record.SetStreamText(StringTable.egs(-1388919889) & CStr(_counterGetter.Invoke()) & StringTable.egs(-1388891509))
                             End If
                             RaiseItemReady(Me, record)
                             Application.DoEvents()
@@ -2308,7 +2308,7 @@ AfterRead:
                         ' been resolved.
                         If setting.Indices IsNot Nothing AndAlso setting.Indices.Length > 0 Then
                             For alarmIndex As Integer = 0 To setting.Indices.Length - 1
-                                Dim alarm As EvteTo.Alarm = ScanUtilities.Alarms.brs(setting.Indices(alarmIndex))
+                                Dim alarm As EvteTo.Alarm = ScanUtilities.Alarms.Item(setting.Indices(alarmIndex))
                                 alarm.lil(value)
                             Next
                         End If
@@ -2320,7 +2320,7 @@ AfterRead:
                             SendHexCommand(_currentCodeGetter.Invoke(), 12)
                             _resetAction.Invoke()
                             line.Append(StringTable.egs(-1388891842) & _currentCodeGetter.Invoke() & StringTable.egs(-1388878583) & _readIntGetter.Invoke().ToString())
-                            record.iwz(String.Format(StringTable.egs(-1389011394), _readIntGetter.Invoke().ToString(StringTable.egs(-1388867321))))
+                            record.SetThirdText(String.Format(StringTable.egs(-1389011394), _readIntGetter.Invoke().ToString(StringTable.egs(-1388867321))))
                             RaiseItemReady(Me, record)
                         End If
                     Else
@@ -2351,7 +2351,7 @@ AfterRead:
                     End If
                     _rowSink.Invoke(row)
                     record = New DataRecord()
-                    record.iwt(row)
+                    record.SetRow(row)
                     If GetFinished() Then Thread.Sleep(5)
                     _sendSink.Invoke(record)
                     _itemSink.Invoke(record)
@@ -2432,7 +2432,7 @@ AfterRead:
     ''' Puts a fixed marker in front of text and converts the result with CInt. Text that does not
     ''' convert throws InvalidCastException.
     ''' </summary>
-    Public Function ParseHexByte(ByVal text As String) As Integer
+    Public Shared Function ParseHexByte(ByVal text As String) As Integer
         Return CInt(StringTable.egs(-1388889550) & text)
     End Function
 
@@ -2443,7 +2443,7 @@ AfterRead:
     ''' throws.
     ''' </summary>
     Public Sub SendHexCommand(ByVal command As String, ByVal length As Integer)
-        If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Serial Then
+        If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.UsbDirect Then
             If GetProtocol() = MainForm2.Protocol.DSM OrElse GetProtocol() = MainForm2.Protocol.OBDII Then
                 Dim byteCount As Integer = CInt(command.Length / 2)
                 Dim bytes(byteCount - 1) As Byte
@@ -2456,13 +2456,13 @@ AfterRead:
                     ' wait. Otherwise all bytes go out in one write after the loop.
                     If ScanUtilities.SampleTotal > 0 Then
                         DelayMilliseconds(ScanUtilities.SampleTotal)
-                        NativeApi.hlh = NativeApi.hmx(NativeApi.hll, bytes(CInt(i / 2)), 1, written)
-                        If NativeApi.hlh <> 0 Then Throw New ApplicationException(StringTable.egs(-1388867474) & NativeApi.hlh.ToString())
+                        NativeApi.LastStatus = NativeApi.WriteBytes(NativeApi.DeviceHandle, bytes(CInt(i / 2)), 1, written)
+                        If NativeApi.LastStatus <> 0 Then Throw New ApplicationException(StringTable.egs(-1388867474) & NativeApi.LastStatus.ToString())
                     End If
                 Next
                 If ScanUtilities.SampleTotal = 0 Then
-                    NativeApi.hlh = NativeApi.hmx(NativeApi.hll, bytes(0), byteCount, writtenAll)
-                    If NativeApi.hlh <> 0 Then Throw New ApplicationException(StringTable.egs(-1388867474) & NativeApi.hlh.ToString())
+                    NativeApi.LastStatus = NativeApi.WriteBytes(NativeApi.DeviceHandle, bytes(0), byteCount, writtenAll)
+                    If NativeApi.LastStatus <> 0 Then Throw New ApplicationException(StringTable.egs(-1388867474) & NativeApi.LastStatus.ToString())
                 End If
             Else
                 Dim byteCount As Integer = CInt(command.Length / 2)
@@ -2471,9 +2471,9 @@ AfterRead:
                 For i As Integer = 0 To command.Length - 1 Step 2
                     bytes(CInt(i / 2)) = CByte(ParseHexByte(CStr(command(i)) & CStr(command(i + 1))))
                 Next
-                NativeApi.hlh = NativeApi.hmx(NativeApi.hll, bytes(0), byteCount, written)
-                If NativeApi.hlh = 4 Then Throw New ApplicationException(StringTable.egs(-1389011422) & NativeApi.hlh.ToString() & StringTable.egs(-1388891509))
-                If NativeApi.hlh <> 0 Then Throw New ApplicationException(StringTable.egs(-1389011422) & NativeApi.hlh.ToString() & StringTable.egs(-1388891509))
+                NativeApi.LastStatus = NativeApi.WriteBytes(NativeApi.DeviceHandle, bytes(0), byteCount, written)
+                If NativeApi.LastStatus = 4 Then Throw New ApplicationException(StringTable.egs(-1389011422) & NativeApi.LastStatus.ToString() & StringTable.egs(-1388891509))
+                If NativeApi.LastStatus <> 0 Then Throw New ApplicationException(StringTable.egs(-1389011422) & NativeApi.LastStatus.ToString() & StringTable.egs(-1388891509))
             End If
         Else
             Dim inputValue As UInteger

@@ -51,7 +51,7 @@ Module PassThruApi
     '- API, op20pt32.dll, Channels (see SAEJ2534+DRAFT_10-30-2003.PDF)
     '------------------------------------------------------------------------------------------------
 
-    Declare Function PassThruOpen Lib "op20pt32.DLL" (ByRef pName As String, <Out()> ByRef pDeviceID As UInt32) As Int32
+    Declare Function PassThruOpen Lib "op20pt32.DLL" (<MarshalAs(UnmanagedType.LPStr)> ByVal pName As String, <Out()> ByRef pDeviceID As UInt32) As Int32
     Declare Function PassThruClose Lib "op20pt32.DLL" (ByVal DeviceID As UInt32) As Int32
     Declare Function PassThruConnect Lib "op20pt32.DLL" (ByVal DeviceID As UInt32, ByVal ProtocolID As UInt32, ByVal Flags As UInt32, ByVal BaudRate As UInt32, <Out()> ByRef pChannelID As UInt32) As Int32
     Declare Function PassThruDisconnect Lib "op20pt32.DLL" (ByVal ChannelID As UInt32) As Int32

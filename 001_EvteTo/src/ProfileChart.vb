@@ -182,8 +182,8 @@ Partial Friend NotInheritable Class ProfileChart
 
     Public Sub AddSeries(ByVal GasEvo As RunInfoPanel)
 
-        Dim LeftSerie As ExpressionSettings = ScanUtilities.NamedValues.fgm(DataSource.GetXColumn())
-        Dim RightSerie As ExpressionSettings = ScanUtilities.NamedValues.fgm(DataSource.GetYColumn())
+        Dim LeftSerie As ExpressionSettings = ScanUtilities.NamedValues.FindByKey(DataSource.GetXColumn())
+        Dim RightSerie As ExpressionSettings = ScanUtilities.NamedValues.FindByKey(DataSource.GetYColumn())
         Dim MySerie As Dundas.Charting.WinControl.Series = New Dundas.Charting.WinControl.Series()
         Dim MySerie2 As Dundas.Charting.WinControl.Series = New Dundas.Charting.WinControl.Series()
         Dim MySerie3 As Dundas.Charting.WinControl.Series
@@ -497,7 +497,7 @@ Partial Friend NotInheritable Class ProfileChart
             End If
         Next PidName
 
-        If DataHelpers.RunSession.Startup.ftj() Then
+        If DataHelpers.SharedCalculator.Setup.IsMetric() Then
             ' Each title's {0} placeholder is filled with a peak and its X. The secondary axis
             ' shows row 0 and the primary shows row 1.
             ChartAreas.Item(0).AxisY2.Title = String.Format(DataSource.GetSecondaryAxis().GetTitle(), StringTable.egs(-1388889366) & MaxAxisLeft & StringTable.egs(-1389014917) & NumGiriAxisLeft & StringTable.egs(-1389021115))
@@ -995,7 +995,7 @@ Partial Friend NotInheritable Class ProfileChart
             _CurrentTable = Nothing
             _CurrentViewTable = Nothing
 
-            DataHelpers.SharedCalculator.fzd()
+            DataHelpers.SharedCalculator.ResetCurves()
 
             ' -1 marks no previous value.
             _LastLeft = -1
@@ -1104,7 +1104,7 @@ Partial Friend NotInheritable Class ProfileChart
 
 
                 If (GetMode() = ChartMode.KnockCount) Then
-                    DataHelpers.SharedCalculator.fzd()
+                    DataHelpers.SharedCalculator.ResetCurves()
                 End If
             End If
 
@@ -1119,13 +1119,13 @@ Partial Friend NotInheritable Class ProfileChart
         Public Function ExtractFilteredTable(ByVal SerieName As String) As DataTable
 
             Dim dt2 As DataTable = _SeriesData.Tables.Item(SerieName).Clone
-            DataHelpers.SharedCalculator.fzd()
+            DataHelpers.SharedCalculator.ResetCurves()
             Dim dr As DataRow
 
             For Each dr In _SeriesData.Tables(SerieName).Rows
                 dt2.ImportRow(dr)
 
-                DataHelpers.SharedCalculator.fzc(dt2)
+                DataHelpers.SharedCalculator.RefreshCurves(dt2)
 
             Next dr
 
@@ -1186,7 +1186,7 @@ Partial Friend NotInheritable Class ProfileChart
             If GetMode() = ChartMode.KnockCount Then
 
                 If _SeriesData IsNot Nothing Then
-                    DataHelpers.SharedCalculator.fzc(SerieTable)
+                    DataHelpers.SharedCalculator.RefreshCurves(SerieTable)
                 End If
 
             Else
@@ -1515,7 +1515,7 @@ Partial Friend NotInheritable Class ProfileChart
                     Case ChartMode.KnockCount
 
                         If _AxisType = Dundas.Charting.WinControl.AxisType.Primary Then
-                            If DataHelpers.RunSession.Startup.ftj() Then
+                            If DataHelpers.SharedCalculator.Setup.IsMetric() Then
                                 _Title = StringTable.egs(-1389007132)
                             Else
                                 _Title = StringTable.egs(-1389007202)
@@ -1532,7 +1532,7 @@ Partial Friend NotInheritable Class ProfileChart
                             _Tick = False
                         Else
 
-                            If DataHelpers.RunSession.Startup.ftj() Then
+                            If DataHelpers.SharedCalculator.Setup.IsMetric() Then
                                 _Title = StringTable.egs(-1389007180)
                             Else
                                 _Title = StringTable.egs(-1389007199)

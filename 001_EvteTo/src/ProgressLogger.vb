@@ -63,8 +63,8 @@ Public NotInheritable Class ProgressLogger
     Public Sub SetProgressRange(ByVal minimum As Integer, ByVal maximum As Integer)
         _progressMinimum = minimum
         _progressMaximum = maximum
-        SystemUtilities.CurrentTimer.pbrLoadStatus.Minimum = _progressMinimum
-        SystemUtilities.CurrentTimer.pbrLoadStatus.Maximum = _progressMaximum
+        SystemUtilities.CurrentTimer.ProgressBar1.Minimum = _progressMinimum
+        SystemUtilities.CurrentTimer.ProgressBar1.Maximum = _progressMaximum
     End Sub
 
     ''' <summary>
@@ -72,7 +72,7 @@ Public NotInheritable Class ProgressLogger
     ''' </summary>
     Public Sub SetProgressValue(ByVal value As Integer)
         _progressValue = value
-        SystemUtilities.CurrentTimer.pbrLoadStatus.Value = value
+        SystemUtilities.CurrentTimer.ProgressBar1.Value = value
     End Sub
     ''' <summary>
     ''' Setting ProgressBar.Value outside Minimum..Maximum throws; here that error is discarded, so
@@ -81,7 +81,7 @@ Public NotInheritable Class ProgressLogger
     Public Sub IncrementProgress(ByVal amount As Integer)
         _progressValue += amount
         Try
-            SystemUtilities.CurrentTimer.pbrLoadStatus.Value = _progressValue
+            SystemUtilities.CurrentTimer.ProgressBar1.Value = _progressValue
         Catch ex As Exception
 
         End Try
@@ -89,61 +89,61 @@ Public NotInheritable Class ProgressLogger
     End Sub
 
     Public Function AppendMessage(ByVal message As String) As Boolean
-        With SystemUtilities.CurrentTimer.txtInfomation
+        With SystemUtilities.CurrentTimer.txtLog
             .Text += message + vbCrLf
         End With
         ' Collapsing the selection and moving the caret to the end makes ScrollToCaret keep the
         ' newest line visible.
-        SystemUtilities.CurrentTimer.txtInfomation.SelectionLength = 0
-        SystemUtilities.CurrentTimer.txtInfomation.SelectionStart = SystemUtilities.CurrentTimer.txtInfomation.Text.Length
-        SystemUtilities.CurrentTimer.txtInfomation.ScrollToCaret()
+        SystemUtilities.CurrentTimer.txtLog.SelectionLength = 0
+        SystemUtilities.CurrentTimer.txtLog.SelectionStart = SystemUtilities.CurrentTimer.txtLog.Text.Length
+        SystemUtilities.CurrentTimer.txtLog.ScrollToCaret()
 
-        SystemUtilities.CurrentTimer.tssLbInfoBar.Text = message
+        SystemUtilities.CurrentTimer.lblStatus.Text = message
         ' Lets the window repaint during long work on the UI thread; other queued events may also
         ' run before this returns.
         Application.DoEvents()
         Return (True)
     End Function
 
-    Public Function AppendFormatted(ByRef format As String, ByVal args() As Object) As Boolean
-        With SystemUtilities.CurrentTimer.txtInfomation
+    Public Function AppendFormatted(ByRef format As String, ByVal ParamArray args() As Object) As Boolean
+        With SystemUtilities.CurrentTimer.txtLog
             ' A bad placeholder or too few args throws FormatException before anything is
             ' appended.
             .Text += String.Format(format, args) + vbCrLf
         End With
-        SystemUtilities.CurrentTimer.txtInfomation.SelectionLength = 0
-        SystemUtilities.CurrentTimer.txtInfomation.SelectionStart = SystemUtilities.CurrentTimer.txtInfomation.Text.Length
-        SystemUtilities.CurrentTimer.txtInfomation.ScrollToCaret()
+        SystemUtilities.CurrentTimer.txtLog.SelectionLength = 0
+        SystemUtilities.CurrentTimer.txtLog.SelectionStart = SystemUtilities.CurrentTimer.txtLog.Text.Length
+        SystemUtilities.CurrentTimer.txtLog.ScrollToCaret()
 
-        SystemUtilities.CurrentTimer.tssLbInfoBar.Text = String.Format(format, args)
+        SystemUtilities.CurrentTimer.lblStatus.Text = String.Format(format, args)
         Application.DoEvents()
         Return (True)
     End Function
 
-    Public Function AppendFormattedEntry(ByVal code As MessageCode, ByRef format As String, ByVal args() As Object) As Boolean
-        With SystemUtilities.CurrentTimer.txtInfomation
+    Public Function AppendFormattedEntry(ByVal code As MessageCode, ByRef format As String, ByVal ParamArray args() As Object) As Boolean
+        With SystemUtilities.CurrentTimer.txtLog
             .Text += String.Format(format, args) + vbCrLf
         End With
-        SystemUtilities.CurrentTimer.txtInfomation.SelectionLength = 0
-        SystemUtilities.CurrentTimer.txtInfomation.SelectionStart = SystemUtilities.CurrentTimer.txtInfomation.Text.Length
-        SystemUtilities.CurrentTimer.txtInfomation.ScrollToCaret()
+        SystemUtilities.CurrentTimer.txtLog.SelectionLength = 0
+        SystemUtilities.CurrentTimer.txtLog.SelectionStart = SystemUtilities.CurrentTimer.txtLog.Text.Length
+        SystemUtilities.CurrentTimer.txtLog.ScrollToCaret()
 
-        SystemUtilities.CurrentTimer.tssLbInfoBar.Text = String.Format(format, args)
+        SystemUtilities.CurrentTimer.lblStatus.Text = String.Format(format, args)
         Application.DoEvents()
         Return (True)
     End Function
 
-    Public Function AppendTimestampedMessage(ByVal code As MessageCode, ByRef format As String, ByVal args() As Object) As Boolean
-        With SystemUtilities.CurrentTimer.txtInfomation
+    Public Function AppendTimestampedMessage(ByVal code As MessageCode, ByRef format As String, ByVal ParamArray args() As Object) As Boolean
+        With SystemUtilities.CurrentTimer.txtLog
             ' Only the log line gets the day-first, 24-hour stamp; the status bar shows the bare
             ' message.
             .Text += Microsoft.VisualBasic.Format(Now, "dd/MM/yyyy HH:mm:ss") + " : " + String.Format(format, args) + vbCrLf
         End With
-        SystemUtilities.CurrentTimer.txtInfomation.SelectionLength = 0
-        SystemUtilities.CurrentTimer.txtInfomation.SelectionStart = SystemUtilities.CurrentTimer.txtInfomation.Text.Length
-        SystemUtilities.CurrentTimer.txtInfomation.ScrollToCaret()
+        SystemUtilities.CurrentTimer.txtLog.SelectionLength = 0
+        SystemUtilities.CurrentTimer.txtLog.SelectionStart = SystemUtilities.CurrentTimer.txtLog.Text.Length
+        SystemUtilities.CurrentTimer.txtLog.ScrollToCaret()
 
-        SystemUtilities.CurrentTimer.tssLbInfoBar.Text = String.Format(format, args)
+        SystemUtilities.CurrentTimer.lblStatus.Text = String.Format(format, args)
         Application.DoEvents()
         Return (True)
     End Function

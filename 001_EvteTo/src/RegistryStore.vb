@@ -13,7 +13,7 @@ Public NotInheritable Class RegistryStore
         'Check the path in the registry
         Dim dbPath As String = [GetRegistryValue](StringTable.egs(-1389013969), String.Empty, StringTable.egs(-1389021109))
         If Not IO.File.Exists(dbPath) Then
-            dbPath = ScanUtilities.AppSettings.gvq(StringTable.egs(-1388872128), StringTable.egs(-1389013049), String.Empty)
+            dbPath = ScanUtilities.AppSettings.GetString(StringTable.egs(-1388872128), StringTable.egs(-1389013049), String.Empty)
             Return dbPath
         Else
             Return dbPath
@@ -38,7 +38,7 @@ Public NotInheritable Class RegistryStore
         'Check the path in the registry
         Dim xmlPath As String = [GetRegistryValue](StringTable.egs(-1389013004), String.Empty, StringTable.egs(-1389021109))
         If Not IO.File.Exists(xmlPath) Then
-            xmlPath = ScanUtilities.AppSettings.gvq(StringTable.egs(-1388872128), StringTable.egs(-1389013012), String.Empty)
+            xmlPath = ScanUtilities.AppSettings.GetString(StringTable.egs(-1388872128), StringTable.egs(-1389013012), String.Empty)
             If IO.File.Exists(xmlPath) Then
                 Return xmlPath
             ElseIf xmlPath = String.Empty Then

@@ -8,7 +8,7 @@ Public NotInheritable Class RunInfoPanel
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        If DataHelpers.RunSession.Startup IsNot Nothing Then
+        If DataHelpers.SharedCalculator.Setup IsNot Nothing Then
             LoadRunDetails()
             Dim fname As String
             Try
@@ -41,7 +41,7 @@ Public NotInheritable Class RunInfoPanel
             Me.CSVFileName.Text = Format(Date.Now, "hh:mm:ss.f")
             Try
                 Me.Car.Items.Clear()
-                Me.Car.Items.Add(DataHelpers.RunSession.Startup.CarName)
+                Me.Car.Items.Add(DataHelpers.SharedCalculator.Setup.ProfileName)
                 Me.Car.SelectedIndex = 0
             Catch ex As Exception
 
@@ -52,32 +52,32 @@ Public NotInheritable Class RunInfoPanel
     End Sub
 
     Friend Sub LoadRunDetails()
-        If DataHelpers.RunSession.Startup Is Nothing Then
+        If DataHelpers.SharedCalculator.Setup Is Nothing Then
             Return
         End If
         Me.Car.Items.Clear()
-        Me.Car.Items.Add(DataHelpers.RunSession.Startup.CarName)
+        Me.Car.Items.Add(DataHelpers.SharedCalculator.Setup.ProfileName)
         Me.Car.SelectedIndex = 0
-        If DataHelpers.RunSession.Startup.GearCount = 4 Then
+        If DataHelpers.SharedCalculator.Setup.SampleCount = 4 Then
             Me.Gear4.Checked = True
         Else
             Me.Gear3.Checked = True
         End If
         ' Always checks Smoothing3, so GetGearMultiplier reads that button's Text after loading.
         SelectGear(6)
-        Me.TireHt.Text = CStr(DataHelpers.RunSession.Startup.TireHeight)
-        Me.CarWeight.Text = CStr(DataHelpers.RunSession.Startup.CarWeight)
-        Me.OccWeight.Text = CStr(DataHelpers.RunSession.Startup.OccupantWeight)
+        Me.TireHt.Text = CStr(DataHelpers.SharedCalculator.Setup.GetLength())
+        Me.CarWeight.Text = CStr(DataHelpers.SharedCalculator.Setup.GetWeight())
+        Me.OccWeight.Text = CStr(DataHelpers.SharedCalculator.Setup.GetTargetWeight())
 
-        Me.Barometer.Text = CStr(DataHelpers.RunSession.Startup.Barometer)
-        Me.AirTemp.Text = CStr(DataHelpers.RunSession.Startup.AirTemperature)
-        Me.SAE.Checked = DataHelpers.RunSession.Startup.SaeCorrection
+        Me.Barometer.Text = CStr(DataHelpers.SharedCalculator.Setup.GetVolume())
+        Me.AirTemp.Text = CStr(DataHelpers.SharedCalculator.Setup.GetTemperature())
+        Me.SAE.Checked = DataHelpers.SharedCalculator.Setup.IsReversed
         ' Index is still 0 when this runs from the constructor, so every new panel reads "Run 1"
         ' until SetSelectedIndex is called.
         Me.RunNotes.Text = "Run " & (GetSelectedIndex() + 1).ToString
         ' The two branches differ only in the peak-power caption, its alignment and the
         ' air-temperature caption; the unit labels are the same in both.
-        If DataHelpers.RunSession.Startup.UseMetric Then
+        If DataHelpers.SharedCalculator.Setup.IsMetric() Then
             Me.MaxHorsePowerLabel.Text = "Former ROM Name"
             Me.MaxHorsePowerLabel.TextAlign = ContentAlignment.TopRight
             Me.MaxTorqueLabel.Text = "Torque"
@@ -158,6 +158,10 @@ Public NotInheritable Class RunInfoPanel
     End Sub
 
     Public Event Removed As RemovedHandler
+
+    Public Sub AddRemovedHandler(ByVal handler As RemovedHandler)
+        AddHandler Removed, handler
+    End Sub
 
     Private Sub DeleteRun(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblDeleteRun.Click
         RaiseRemoved()

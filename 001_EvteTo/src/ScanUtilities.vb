@@ -17,6 +17,12 @@ Partial Friend Module ScanUtilities
 
     Friend SampleTotal As Int32
 
+    Friend Enum PanelState
+        Serial
+        SerialAdapter
+        UsbDirect
+        PassThru
+    End Enum
     Friend LeftPanelState As PanelState
     Friend RightPanelState As PanelState
 

@@ -3,8 +3,8 @@ Public NotInheritable Class SettingsStep : Inherits ArchiveTask
     Public Sub New()
         _engine.bhq(ArchiveEngine.EngineMode.SingleView)
         Try
-            If AppHost.cyi().czz().__n12daa7bb467c3dcfdbe2aad4().Text.Length > 0 Then
-                _engine.bhr(CUInt(StringTable.egs(-1388889550) & AppHost.cyi().czz().__n12daa7bb467c3dcfdbe2aad4().Text))
+            If SystemUtilities.CurrentTimer.txtInitCode.Text.Length > 0 Then
+                _engine.bhr(CUInt(StringTable.egs(-1388889550) & SystemUtilities.CurrentTimer.txtInitCode.Text))
             End If
         Catch ex As Exception
             ' Error al cargar

@@ -1,5 +1,6 @@
 Imports System.Runtime.InteropServices
 Imports System.Threading
+Imports DirectShowLib
 
 Module SystemUtilities
 
@@ -231,7 +232,7 @@ Friend NotInheritable Class PinLocator
 
         Try
             While enumPins.Next(1, Pins, (System.IntPtr.Zero)) = 0
-                Dim PinInfo As FilterEntry
+                Dim PinInfo As DirectShowLib.PinInfo
                 ' PinInfo is freed on both the match path and the non-match path.
                 hr = Pins(0).QueryPinInfo(PinInfo)
                 HResultChecker.ThrowExceptionOnFailure(hr)
@@ -324,4 +325,33 @@ Friend NotInheritable Class PinLocator
         Return pin
     End Function
 
+End Class
+
+Friend Enum ConnectionMode
+    Connected
+    Disconnected
+End Enum
+
+Friend NotInheritable Class HResultChecker
+    Public Shared Sub ThrowExceptionOnFailure(ByVal hr As Integer)
+        If hr < 0 Then Marshal.ThrowExceptionForHR(hr)
+    End Sub
+End Class
+
+Friend NotInheritable Class PinInfoHelper
+    Public Shared Sub FreePinInfo(ByVal info As DirectShowLib.PinInfo)
+        If info.filter IsNot Nothing Then Marshal.ReleaseComObject(info.filter)
+    End Sub
+
+    ' The pin's category, read from the pin property set (AMPROPSETID_Pin, property 0).
+    Public Shared Function GetPinType(ByVal pin As DirectShowLib.IPin) As Guid
+        Dim data As IntPtr = Marshal.AllocCoTaskMem(16)
+        Try
+            Dim returned As Integer
+            HResultChecker.ThrowExceptionOnFailure(CType(pin, DirectShowLib.IKsPropertySet).Get(New Guid("9b00f101-1567-11d1-b3f1-00aa003761c5"), 0, IntPtr.Zero, 0, data, 16, returned))
+            Return CType(Marshal.PtrToStructure(data, GetType(Guid)), Guid)
+        Finally
+            Marshal.FreeCoTaskMem(data)
+        End Try
+    End Function
 End Class

@@ -193,8 +193,8 @@ Friend NotInheritable Class TemplateForm
 
         ' The size is stored per template name and read back when that template is selected. It is
         ' written before the mapping check, so a rejected Apply still records it.
-        ScanUtilities.AppSettings.saveSetting("FormLocations", Me.cboTemplates.Text & ".height", Me.Height)
-        ScanUtilities.AppSettings.saveSetting("FormLocations", Me.cboTemplates.Text & ".width", Me.Width)
+        ScanUtilities.AppSettings.SetValue("FormLocations", Me.cboTemplates.Text & ".height", Me.Height)
+        ScanUtilities.AppSettings.SetValue("FormLocations", Me.cboTemplates.Text & ".width", Me.Width)
 
         Dim ftm As New DocumentSession(ScanUtilities.LogFolder & "\..\Settings\" & Me.cboTemplates.Text & ".gauge", 0, 0, Me.GaugeContainer1.Height, Me.GaugeContainer1.Width, CDbl(Me.txtRefreshRate.Text))
 
@@ -374,8 +374,8 @@ Friend NotInheritable Class TemplateForm
                 Exit Sub
             End Try
             Call validateTemplateImagesPaths()
-            Me.Height = ScanUtilities.AppSettings.readSetting("FormLocations", Me.cboTemplates.Text & ".height", Me.Height)
-            Me.Width = ScanUtilities.AppSettings.readSetting("FormLocations", Me.cboTemplates.Text & ".width", Me.Width)
+            Me.Height = ScanUtilities.AppSettings.GetInt("FormLocations", Me.cboTemplates.Text & ".height", Me.Height)
+            Me.Width = ScanUtilities.AppSettings.GetInt("FormLocations", Me.cboTemplates.Text & ".width", Me.Width)
             ' These offsets keep the gauge inside the group box frame. For example, a 479 by 343
             ' box gives a 467 by 323 gauge.
             Me.GaugeContainer1.Height = Me.groupboxTemplatePreview.Height - 20

@@ -157,11 +157,11 @@ Public NotInheritable Class UpdateManager
         _cancel = False
 
         Try
-            Using writer As New ArchiveWriter(archivePath)
-                _entryCount = writer.eos().Count
-                writer.epp(New EventHandler(Of ValueItem)(AddressOf OnEntryProgress))
-                writer.ent(ReadMode.Full)
-                writer.eqf(ScanUtilities.LogFolder)
+            Using writer As New Ionic.Zip.ZipFile(archivePath)
+                _entryCount = writer.Entries.Count
+                AddHandler writer.ExtractProgress, AddressOf OnEntryProgress
+                writer.ExtractExistingFile = Ionic.Zip.ExtractExistingFileAction.OverwriteSilently
+                writer.ExtractAll(ScanUtilities.LogFolder)
             End Using
         Catch ex As Exception
             ScanUtilities.WriteErrorLog(StringTable.egs(-1389019013), ex.Message, String.Empty, String.Empty)
@@ -171,15 +171,15 @@ Public NotInheritable Class UpdateManager
         Return True
     End Function
 
-    Private Sub OnEntryProgress(ByVal sender As Object, ByVal e As ValueItem)
+    Private Sub OnEntryProgress(ByVal sender As Object, ByVal e As Ionic.Zip.ExtractProgressEventArgs)
         If _cancel Then
-            e.ito(True)
-        ElseIf e.itp() = EntryType.FileExtracted Then
+            e.Cancel = True
+        ElseIf e.EventType = Ionic.Zip.ZipProgressEventType.Extracting_AfterExtractEntry Then
             ReportProgress(e)
         End If
     End Sub
 
-    Private Sub ReportProgress(ByVal item As ValueItem)
+    Private Sub ReportProgress(ByVal item As Ionic.Zip.ExtractProgressEventArgs)
         _extractedCount += 1
         Dim listeners As UpdateStatusHandler = _statusListeners
         If Not listeners Is Nothing Then listeners.Invoke(StringTable.egs(-1389019114) & Convert.ToString(Math.Round((_extractedCount / _entryCount) * 100)) & StringTable.egs(-1389019085))
@@ -299,10 +299,10 @@ Public NotInheritable Class UpdateManager
     End Function
 
     Public Function IsOnline() As Boolean
-        Dim address As Uri = New Uri(StringTable.egs(-1389018474))
-        Dim request As WebRequest = WebRequest.Create(address)
         Dim response As WebResponse
         Try
+            Dim address As Uri = New Uri(StringTable.egs(-1389018474))
+            Dim request As WebRequest = WebRequest.Create(address)
             response = request.GetResponse
             response.Close()
             request = Nothing

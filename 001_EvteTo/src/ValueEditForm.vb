@@ -31,9 +31,9 @@ Friend NotInheritable Class ValueEditForm
 
         ' Load runs inside ShowDialog, so the owner passed to ShowEditor must be a MainForm, or
         ' this cast throws.
-        Dim currentForm As MainForm = CType(Me.Owner, MainForm)
+        Dim currentForm As MainForm = TryCast(Me.Owner, MainForm)
 
-        m_tempPeakTorque = currentForm.getConfigPeakTorque()
+        m_tempPeakTorque = If(currentForm Is Nothing, Double.NaN, currentForm.getConfigPeakTorque())
         ' A NaN peak torque leaves the box empty, so the multiplier falls back to 0%.
         If Not Double.IsNaN(m_tempPeakTorque) Then
             Me.txtCurrentAFR.Text = m_tempPeakTorque.ToString("0.##")
@@ -183,7 +183,7 @@ Friend NotInheritable Class ValueEditForm
                 ' Every lowercase "x" in the formula becomes "(value)*100", so typing 1.5 puts 150
                 ' into the formula. The result is cut to a whole Long and shown as at least two
                 ' upper-case hex digits after an "X".
-                tempvalue = CType(CType(ExpressionEvaluator.Evaluate(convertString), Single), Long)
+                tempvalue = CType(CType(ScanUtilities.Evaluator.Evaluate(convertString), Single), Long)
                 Me.txtHexValue.Text = "X" & tempvalue.ToString("X2")
             Else
                 Me.txtHexValue.Clear()
@@ -199,7 +199,7 @@ Friend NotInheritable Class ValueEditForm
                 convertString = convertString.Replace("x", tempvalue).ToString
                 ' "0#.000" gives at least two integer digits and three decimals, e.g. 1.5 shows as
                 ' "01.500".
-                txtNewValue.Text = CType(ExpressionEvaluator.Evaluate(convertString), Single).ToString("0#.000")
+                txtNewValue.Text = CType(ScanUtilities.Evaluator.Evaluate(convertString), Single).ToString("0#.000")
             Else
                 Me.txtNewValue.Clear()
             End If

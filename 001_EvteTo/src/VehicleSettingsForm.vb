@@ -102,10 +102,10 @@ Friend NotInheritable Class VehicleSettingsForm
         ' Suppresses cboPreset_SelectedIndexChanged while the saved profile name is selected, so
         ' preset values do not overwrite the saved values loaded below.
         mcPresetChanging = True
-        If DataHelpers.RunSession.Startup.ProfileName = String.Empty Then
+        If DataHelpers.SharedCalculator.Setup.ProfileName = String.Empty Then
             cboPreset.SelectedItem = "Other"
         Else
-            cboPreset.SelectedItem = DataHelpers.RunSession.Startup.ProfileName
+            cboPreset.SelectedItem = DataHelpers.SharedCalculator.Setup.ProfileName
         End If
         mcPresetChanging = False
 
@@ -115,11 +115,11 @@ Friend NotInheritable Class VehicleSettingsForm
         cboDynoType.Items.Add("Mustang")
         cboDynoType.Items.Add("Other")
 
-        If DataHelpers.RunSession.Startup Is Nothing = True Then
+        If DataHelpers.SharedCalculator.Setup Is Nothing = True Then
             MessageBox.Show("No dyno settings for current dyno")
             Exit Sub
         End If
-        Dim settings As ScanUtilities.MeasurementProfile = DataHelpers.RunSession.Startup
+        Dim settings As ScanUtilities.MeasurementProfile = DataHelpers.SharedCalculator.Setup
         optMetric.Checked = settings.IsMetric()
         optImperial.Checked = Not settings.IsMetric()
         txtGearRatio1.Text = CStr(settings.ZeroOffset)
@@ -133,7 +133,7 @@ Friend NotInheritable Class VehicleSettingsForm
         txtFrontalArea.Text = CStr(settings.GetArea())
         ' With no profile name the form shows Other, and vehicle weight, contents weight and tyre
         ' diameter are left blank.
-        If DataHelpers.RunSession.Startup.ProfileName <> String.Empty Then
+        If DataHelpers.SharedCalculator.Setup.ProfileName <> String.Empty Then
             txtVehicleWeight.Text = CStr(settings.GetWeight())
             txtContentsWeight.Text = CStr(settings.GetTargetWeight())
             txtTyreDiameter.Text = CStr(settings.GetLength())
@@ -354,13 +354,13 @@ Friend NotInheritable Class VehicleSettingsForm
         preset.ShowGraph = chkExcludeDragHorsePower.Checked
         ' The form has no fields for these, so they are carried over from the current startup
         ' profile before it is replaced.
-        preset.SampleCount = DataHelpers.RunSession.Startup.SampleCount
-        preset.DecimalPlaces = DataHelpers.RunSession.Startup.DecimalPlaces
+        preset.SampleCount = DataHelpers.SharedCalculator.Setup.SampleCount
+        preset.DecimalPlaces = DataHelpers.SharedCalculator.Setup.DecimalPlaces
         ' Startup is replaced before SaveToFile. If the file write throws, the new values are
         ' already live in memory.
-        DataHelpers.RunSession.Startup = preset
+        DataHelpers.SharedCalculator.Setup = preset
 
-        DataHelpers.RunSession.Startup.SaveToFile()
+        DataHelpers.SharedCalculator.Setup.SaveToFile()
 
     End Sub
 
@@ -412,7 +412,7 @@ Friend NotInheritable Class VehicleSettingsForm
                     If mcCustomCorrectionFactor <> String.Empty Then
                         txtCorrectionFactor.Text = mcCustomCorrectionFactor
                     Else
-                        Dim settings As ScanUtilities.MeasurementProfile = DataHelpers.RunSession.Startup
+                        Dim settings As ScanUtilities.MeasurementProfile = DataHelpers.SharedCalculator.Setup
                         txtCorrectionFactor.Text = CStr(settings.CalibrationGain)
                     End If
             End Select

@@ -233,9 +233,26 @@ namespace BrameLio
                 (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)pUnk;
         }
 
+        event _IMTSEvents_ConnectionEventEventHandler _IMTSEvents_Event.ConnectionEvent { add { add_ConnectionEvent(value); } remove { remove_ConnectionEvent(value); } }
+        event _IMTSEvents_ConnectionErrorEventHandler _IMTSEvents_Event.ConnectionError { add { add_ConnectionError(value); } remove { remove_ConnectionError(value); } }
+        event _IMTSEvents_NewDataEventHandler _IMTSEvents_Event.NewData { add { add_NewData(value); } remove { remove_NewData(value); } }
+
+        ~_IMTSEvents_EventProvider()
+        {
+            Dispose();
+        }
+
         public void Dispose()
         {
-            this.Finalize();
+            // Unadvises every sink still advised and releases the connection point; the component may be gone already.
+            try {
+            if (m_ConnectionPoint != null) {
+              foreach (_IMTSEvents_SinkHelper tmp_SinkHelper in m_aEventSinkHelpers)
+                m_ConnectionPoint.Unadvise(tmp_SinkHelper.m_dwCookie);
+              System.Runtime.InteropServices.Marshal.ReleaseComObject(m_ConnectionPoint);
+            }
+            } catch (Exception) {
+            }
             GC.SuppressFinalize(this);
         }
     }
@@ -247,10 +264,28 @@ namespace BrameLio
     public interface IMTS
     {
         // Methods
+        [DispId(0x1)] int PortCount { get; }
+        [DispId(0x2)] int CurrentPort { get; set; }
+        [DispId(0x3)] string PortName { get; }
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x4)]
         void Connect();
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x5)]
         void Disconnect();
+        [DispId(0x6)] int InputCount { get; }
+        [DispId(0x7)] int CurrentInput { get; set; }
+        [DispId(0x8)] string InputName { get; }
+        [DispId(0x9)] string InputUnit { get; }
+        [DispId(0xA)] string InputDeviceName { get; }
+        [DispId(0xB)] int InputDeviceType { get; }
+        [DispId(0xC)] int InputType { get; }
+        [DispId(0xD)] int InputDeviceChannel { get; }
+        [DispId(0xE)] float InputAFRMultiplier { get; }
+        [DispId(0xF)] float InputMinValue { get; }
+        [DispId(0x10)] float InputMaxValue { get; }
+        [DispId(0x11)] float InputMinVolt { get; }
+        [DispId(0x12)] float InputMaxVolt { get; }
+        [DispId(0x13)] int InputSample { get; }
+        [DispId(0x14)] int InputFunction { get; }
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x15)]
         void StartData();
     }
@@ -266,6 +301,9 @@ namespace BrameLio
     public class OBMENOClass : IMTS, OBMENO, _IMTSEvents_Event
     {
         // Methods
+        [DispId(0x1)] public virtual extern int PortCount { get; }
+        [DispId(0x2)] public virtual extern int CurrentPort { get; set; }
+        [DispId(0x3)] public virtual extern string PortName { get; }
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x4)]
         public virtual extern void Connect();
         /// <summary>
@@ -274,8 +312,45 @@ namespace BrameLio
         /// </summary>
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x5)]
         public virtual extern void Disconnect();
+        [DispId(0x6)] public virtual extern int InputCount { get; }
+        [DispId(0x7)] public virtual extern int CurrentInput { get; set; }
+        [DispId(0x8)] public virtual extern string InputName { get; }
+        [DispId(0x9)] public virtual extern string InputUnit { get; }
+        [DispId(0xA)] public virtual extern string InputDeviceName { get; }
+        [DispId(0xB)] public virtual extern int InputDeviceType { get; }
+        [DispId(0xC)] public virtual extern int InputType { get; }
+        [DispId(0xD)] public virtual extern int InputDeviceChannel { get; }
+        [DispId(0xE)] public virtual extern float InputAFRMultiplier { get; }
+        [DispId(0xF)] public virtual extern float InputMinValue { get; }
+        [DispId(0x10)] public virtual extern float InputMaxValue { get; }
+        [DispId(0x11)] public virtual extern float InputMinVolt { get; }
+        [DispId(0x12)] public virtual extern float InputMaxVolt { get; }
+        [DispId(0x13)] public virtual extern int InputSample { get; }
+        [DispId(0x14)] public virtual extern int InputFunction { get; }
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x15)]
         public virtual extern void StartData();
+        public virtual extern event _IMTSEvents_ConnectionEventEventHandler ConnectionEvent;
+        public virtual extern event _IMTSEvents_ConnectionErrorEventHandler ConnectionError;
+        public virtual extern event _IMTSEvents_NewDataEventHandler NewData;
+    }
+}
+
+namespace BrameLio
+{
+    [Guid("FCE3DA3F-110C-4781-B751-ABDC039BCF18"), CoClass(typeof(OBMENOClass)), ComImport]
+    public interface OBMENO : IMTS, _IMTSEvents_Event
+    {
+    }
+}
+
+namespace BrameLio
+{
+    [ComEventInterface(typeof(_IMTSEvents), typeof(_IMTSEvents_EventProvider)), TypeLibType(TypeLibTypeFlags.FHidden), ComVisible(false)]
+    public interface _IMTSEvents_Event
+    {
+        event _IMTSEvents_ConnectionEventEventHandler ConnectionEvent;
+        event _IMTSEvents_ConnectionErrorEventHandler ConnectionError;
+        event _IMTSEvents_NewDataEventHandler NewData;
     }
 }
 

@@ -1,0 +1,44 @@
+' A GPS receiver the recorder can use: a serial port, named by its port name.
+Friend Class CatalogItem
+
+    Friend ReadOnly cot As String
+
+    Friend Sub New(ByVal code As String)
+        cot = code
+    End Sub
+
+    Friend ReadOnly Property GPSString As String
+        Get
+            Return cot
+        End Get
+    End Property
+
+    Friend Shared Function cpb() As List(Of CatalogItem)
+        Dim list As New List(Of CatalogItem)
+        For Each port As String In IO.Ports.SerialPort.GetPortNames()
+            list.Add(New CatalogItem(port))
+        Next
+        Return list
+    End Function
+
+    ' A port can always be configured (GPS settings).
+    Friend Function coy() As Boolean
+        Return True
+    End Function
+
+    ' Opens the GPS settings for this port over the window with the given handle.
+    Friend Sub cpa(ByVal owner As IntPtr)
+        Dim workspace As MainForm4 = Nothing
+        For Each f As Form In Application.OpenForms
+            If TypeOf f Is MainForm4 Then workspace = CType(f, MainForm4)
+        Next
+        Using dlg As New CoordinateForm(workspace)
+            dlg.SelectPort(cot)
+            dlg.ShowDialog(Control.FromHandle(owner))
+        End Using
+    End Sub
+
+    Public Overrides Function ToString() As String
+        Return cot
+    End Function
+End Class

@@ -1,0 +1,4 @@
+Friend Enum ChartMode
+    KnockCount
+    High
+End Enum

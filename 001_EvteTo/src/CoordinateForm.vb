@@ -1,0 +1,30 @@
+' GPS settings of the video workspace: the receiver's port and baud rate, kept in the workspace's registry key.
+Partial Friend NotInheritable Class CoordinateForm
+
+    Private ReadOnly _workspace As MainForm4
+
+    Public Sub New(ByVal workspace As MainForm4)
+        InitializeComponent()
+        _workspace = workspace
+        For Each item As CatalogItem In CatalogItem.cpb()
+            cboPort.Items.Add(item.cot)
+        Next
+        If workspace IsNot Nothing Then
+            cboPort.Text = workspace.ReadRegistryValue("GPSPort", String.Empty)
+            cboBaud.SelectedItem = workspace.ReadRegistryValue("GPSBaud", "4800")
+        End If
+    End Sub
+
+    Friend Sub SelectPort(ByVal port As String)
+        cboPort.Text = port
+    End Sub
+
+    Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
+        If _workspace IsNot Nothing Then
+            _workspace.SaveRegistryValue("GPSPort", cboPort.Text)
+            _workspace.SaveRegistryValue("GPSBaud", CStr(cboBaud.SelectedItem))
+        End If
+        DialogResult = DialogResult.OK
+        Close()
+    End Sub
+End Class

@@ -1,0 +1,3 @@
+' RecordInfo.
+Friend Class RecordInfo
+End Class
