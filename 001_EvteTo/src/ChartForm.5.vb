@@ -436,9 +436,12 @@ Partial Friend NotInheritable Class ChartForm
         If Double.IsNaN(high) Then
             low = Double.MaxValue
             high = Double.MinValue
-            For Each point As DataPoint In GetChart().Series(StringTable.egs(If(run = 1, -1388874400, -1388876842))).Points
-                low = Math.Min(low, point.XValue)
-                high = Math.Max(high, point.XValue)
+            For Each chartSeries As Series In GetChart().Series
+                If chartSeries.Name <> StringTable.egs(If(run = 1, -1388874400, -1388876842)) Then Continue For
+                For Each point As DataPoint In chartSeries.Points
+                    low = Math.Min(low, point.XValue)
+                    high = Math.Max(high, point.XValue)
+                Next
             Next
             If low > high Then Return
         End If

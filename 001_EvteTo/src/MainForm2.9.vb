@@ -513,11 +513,11 @@ Partial Friend NotInheritable Class MainForm2
         Try
             ' Ensures the settings subkey exists under the parent key before reopening it for
             ' writing. Any exception is swallowed, so a failed save is silent.
-            key = Registry.CurrentUser.OpenSubKey(StringTable.GetString(-1388839305), True)
+            key = Registry.CurrentUser.CreateSubKey(StringTable.GetString(-1388839305))
             key.CreateSubKey(StringTable.GetString(-1388882966))
             key.Close()
 
-            key = Registry.CurrentUser.OpenSubKey(StringTable.GetString(-1388839322), True)
+            key = Registry.CurrentUser.CreateSubKey(StringTable.GetString(-1388839322))
             key.SetValue(name, value)
 
         Catch x As Exception
@@ -533,12 +533,12 @@ Partial Friend NotInheritable Class MainForm2
     ''' </summary>
     Public Shared Function LoadRegistrySetting(ByVal name As String, ByVal defaultValue As String) As String
 
-        Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey(StringTable.GetString(-1388839305), True)
+        Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey(StringTable.GetString(-1388839305))
         Try
             key.CreateSubKey(StringTable.GetString(-1388882966))
             key.Close()
 
-            key = Registry.CurrentUser.OpenSubKey(StringTable.GetString(-1388839322), True)
+            key = Registry.CurrentUser.CreateSubKey(StringTable.GetString(-1388839322))
             Return key.GetValue(name, defaultValue)
 
         Catch ex As Exception
