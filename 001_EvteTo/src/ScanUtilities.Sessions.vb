@@ -1,5 +1,4 @@
 ' The open gauge windows: MainForm2 saves, restores and feeds them; TemplateForm adds to the same list.
 Partial Friend Module ScanUtilities
     Friend OpenSessions As New List(Of DocumentSession)
-    Friend FrameTemplates As List(Of DocumentSession) = OpenSessions
 End Module

@@ -1,0 +1,149 @@
+Imports System.Drawing
+Imports Dundas.Charting.WinControl
+
+' The chart windows behind the registration check: a MainForm2 is built but never shown.
+Public Class ChartTests
+    Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "evteto_charts_" & Process.GetCurrentProcess().Id) & "/"
+    Private Shared Main As MainForm2
+
+    Public Sub New()
+        Directory.CreateDirectory(Folder)
+        ScanUtilities.LogFolder = Folder
+        ScanUtilities.AppSettings = New SettingsStore(Folder & "\Config\mainform.xml")
+        If Main Is Nothing Then Main = New MainForm2
+        ScanUtilities.ActiveConfig = Main
+        ScanUtilities.IsAlarmTriggered = False
+    End Sub
+
+    Private Shared Function WriteLog(ByVal name As String, ByVal header As String, ByVal rows As IEnumerable(Of String)) As String
+        File.WriteAllLines(Folder & name, {header}.Concat(rows))
+        Return Folder & name
+    End Function
+
+    Private Shared Function Ys(ByVal s As Series) As Double()
+        Return s.Points.Cast(Of DataPoint).Select(Function(p) p.YValues(0)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub LiveChartPlotsTheRowsLoggingFeedsItAndDrawsThemOnScreen()
+        Dim binding As New ExpressionSettings With {.SourceName = "Engine speed", .ElementName = "RPM", .Scale = 2}
+        ScanUtilities.NamedValues.Add(binding)
+        Try
+            ScanUtilities.ReceivedFrames.Clear()
+            Main.OpenChildWindow(0, 0, 500, 400, "1")
+            Dim chart As ChartForm = CType(ScanUtilities.ReceivedFrames(0), ChartForm)
+            chart.GetLogOneList().Items.Cast(Of ListViewItem).First(Function(i) CStr(i.Tag) = "RPM").Checked = True
+            Dim table As New DataTable
+            table.Columns.Add("RPM", GetType(Double))
+            For Each rpm As Double In {1000, 3000}
+                Dim record As New DataRecord
+                record.SetRow(table.Rows.Add(rpm))
+                Main.OnGridRecordReceived(Nothing, record)
+            Next
+            Dim series As Series = chart.GetChart().Series("Engine speed")
+            Assert.Equal({2000.0, 6000.0}, Ys(series))
+            Assert.True(series.Enabled)
+
+            ' DrawToBitmap paints only the background under Mono, so the screen itself is read.
+            series.Color = Color.Red
+            chart.BringToFront()
+            chart.Refresh()
+            Application.DoEvents()
+            Dim c As Control = chart.GetChart()
+            Dim r As Rectangle = c.RectangleToScreen(New Rectangle(0, c.Height \ 2, c.Width, c.Height \ 2))
+            Dim red As Integer = 0
+            Using shot As New Bitmap(r.Width, r.Height), g As Graphics = Graphics.FromImage(shot)
+                g.CopyFromScreen(r.Location, Point.Empty, r.Size)
+                For x As Integer = 0 To r.Width - 1
+                    For y As Integer = 0 To r.Height - 1
+                        Dim p As Color = shot.GetPixel(x, y)
+                        If p.R > 180 AndAlso p.G < 90 AndAlso p.B < 90 Then red += 1
+                    Next
+                Next
+            End Using
+            Assert.True(red > 20, "series line pixels on screen: " & red)
+        Finally
+            ScanUtilities.NamedValues.Remove(binding)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LogChartLoadsACsvLogAndPlotsTheColumnsTickedInItsList()
+        Dim path As String = WriteLog("run1.csv", StringTable.egs(-1388878899) & ",Boost,Rpm", {"1,5,1000,", "2,7,2000,", "3,9,3000,"})
+        ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388879276), path)
+        Dim chart As New ChartForm(False) With {.Owner = Main}
+        chart.Show()
+        Assert.False(ScanUtilities.IsAlarmTriggered)
+        Dim list As ListView = chart.GetLogOneList()
+        Assert.Equal({"Boost", "Rpm"}, list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        Dim boost As Series = chart.GetChart().Series("Boost")
+        Assert.Equal({5.0, 7.0, 9.0}, Ys(boost))
+        Assert.False(boost.Enabled)
+        list.Items(0).Checked = True
+        Assert.True(boost.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub DataChartFormPlotsAColumnOfTwoLogsByCrankAngleAndListsTheRisingRuns()
+        Dim header As String = "Data Log Elapsed Time (sec),Crank Angle (degrees)," & StringTable.egs(-1388879552) & ",Boost"
+        Dim first = Enumerable.Range(1, 20).Select(Function(i) String.Format("{0},{1},{0},{2},", i, i * 100, i))
+        Dim angles = Enumerable.Range(1, 15).Concat(Enumerable.Range(10, 5).Reverse()).ToArray()
+        Dim second = Enumerable.Range(1, 20).Select(Function(i) String.Format("{0},{1},{0},3,", i, angles(i - 1) * 100))
+        Dim form As New DataChartForm(False)
+        form.LoadRunFile(WriteLog("a.csv", header, first))
+        form.LoadFileSource(WriteLog("b.csv", header, second))
+        form.Show()
+        ' Averages of the rows below each 500-degree step.
+        Dim boost As Series = form.Chart1.Series("Boost")
+        Assert.Equal({500.0, 1000, 1500, 2000}, boost.Points.Cast(Of DataPoint).Select(Function(p) p.XValue))
+        Assert.Equal({2.5, 7, 12, 17}, Ys(boost))
+        Assert.True(form.Chart1.Series("BoostAll Engines").Points.Count > 0)
+        ' The second log rises for 15 rows, then falls: one run after the two fixed entries.
+        Assert.True(3 = form.cboRuns.Items.Count, String.Join("|", form.cboRuns.Items.Cast(Of Object)) & " " & String.Join("|", DataHelpers.SharedCalculator.Segments.Cast(Of SampleRecord).Select(Function(r) r.Lower & "-" & r.Upper)))
+    End Sub
+
+    <Fact>
+    Public Sub VehicleSettingsSaveAPresetThatTheCalculatorThenUses()
+        Dim form As New VehicleSettingsForm
+        form.Show()
+        form.cboPreset.SelectedItem = "Honda Civic LX 1992"
+        form.txtContentsWeight.Text = "70"
+        form.cmdApply.PerformClick()
+        Dim setup As ScanUtilities.MeasurementProfile = DataHelpers.SharedCalculator.Setup
+        Assert.Equal("Honda Civic LX 1992", setup.ProfileName)
+        Assert.Equal(4.529, setup.Tolerance)
+        ' A calculator built later reads the same profile back from the saved file.
+        Dim later As New DataHelpers.Calculator(Nothing)
+        Assert.Equal(setup.ProfileName, later.Setup.ProfileName)
+        Dim power As Double = DataHelpers.SharedCalculator.ComputeDragPower(5000, 4000, 2, 1)
+        Assert.False(Double.IsNaN(power) OrElse Double.IsInfinity(power))
+        Assert.Equal(power, later.ComputeDragPower(5000, 4000, 2, 1), 6)
+    End Sub
+
+    <Fact>
+    Public Sub LogLoaderDropsColPrefixLeavesBlanksEmptyStoresBadCellsAsZeroAndRejectsOneColumnFiles()
+        Dim chart As New ChartForm(False)
+        Dim table As DataTable = chart.LoadCsvData(WriteLog("rules.csv", "Col_Total,Boost,Rpm", {"1,,x,", ",,,"})).Tables(0)
+        Assert.True(table.Columns.Contains("Total"))
+        Assert.Equal(1, table.Rows.Count)
+        Assert.Equal(1.0, table.Rows(0)("Total"))
+        Assert.True(IsDBNull(table.Rows(0)("Boost")))
+        Assert.Equal(0.0, table.Rows(0)("Rpm"))
+        Assert.ThrowsAny(Of Exception)(Function() chart.LoadCsvData(WriteLog("bad.csv", "Boost", {"1"})))
+    End Sub
+
+    <Fact>
+    Public Sub RangeBarKeepsItsEndsInOrderAndIgnoresNaN()
+        Dim bar As New RangeBar
+        bar.fdk(50)
+        bar.fdm(80)
+        Assert.Equal(50.0F, bar.fdn())
+        bar.fdm(-10)
+        bar.fdk(Single.NaN)
+        Assert.Equal(-10.0F, bar.GetStartValue())
+        Assert.Equal(50.0F, bar.GetEndValue())
+        bar.fdk(-20)
+        Assert.Equal(-10.0F, bar.fdl())
+    End Sub
+
+End Class

@@ -1,0 +1,141 @@
+' The main window's jobs, run behind the licence gate (TestData.OpenMainWindow).
+Imports System.Reflection
+
+Public Class MainWindowTests
+
+    Private Shared Sub PressKey(ByVal form As MainForm2, ByVal key As Keys)
+        CallPrivate(form, "OnKeyDown", New KeyEventArgs(key))
+    End Sub
+
+    Private Shared Function ChooseEcu(ByVal form As MainForm2) As MainForm2
+        form.LoadFileList("Normal Collect", False, True)
+        form.ComboBoxSlot49.SelectedItem = "Normal Collect A"
+        Return form
+    End Function
+
+    <Fact>
+    Public Sub CommandLineOptionsApplyToTheWindow()
+        Dim form As MainForm2 = OpenMainWindow()
+        Dim folder As String = ScanUtilities.LogFolder
+        ' A session saved to Settings\road.xml and a one-alarm layout in Layouts\road.xml, by the program's own savers.
+        ' The session keeps its gauge file's bare name ("dash") and reopens it from the hidden folder and extension.
+        Dim gauges As New Dundas.Gauges.WinControl.GaugeContainer
+        gauges.Serializer.Save(folder & "dash.xml")
+        gauges.Serializer.Save(folder & StringTable.GetString(-1388902057) & "dash" & StringTable.GetString(-1388902389))
+        ScanUtilities.OpenSessions.Add(New DocumentSession(folder & "dash.xml", 40, 30, 200, 300, 1.5))
+        GetType(MainForm2).GetField("_currentFilePath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(form, folder & "Settings\road.xml")
+        form.OnSaveMenuClick(form, EventArgs.Empty)
+        ScanUtilities.Alarms = New AlarmCollection
+        ScanUtilities.Alarms.AddAlarm(New Alarm With {.AlarmName = "Boost"})
+        ScanUtilities.ExportAlarmsToXml(folder & "Layouts\road.xml")
+        ScanUtilities.Alarms = New AlarmCollection
+
+        ' Program.Main's option lines on this window.
+        Dim command() As String = {"-MAF0=10", "/SparkAddID:20", "-SparkAddAdv", "900", "-SparkAddRetard=600", "-DontAutoPID", "-IncludeCaro", "-ConfigFile=road.xml", "-Layout=road.xml"}
+        Dim temp As String = Nothing
+        If Program.TryGetArgument("MAF0", command, temp) Then form._savedLeft = Convert.ToInt32(temp)
+        If Program.TryGetArgument("SparkAddID", command, temp) Then form._savedTop = Convert.ToInt32(temp)
+        If Program.TryGetArgument("SparkAddAdv", command, temp) Then form._savedWidth = Convert.ToInt32(temp)
+        If Program.TryGetArgument("SparkAddRetard", command, temp) Then form._savedHeight = Convert.ToInt32(temp)
+        If Program.TryGetArgument("DontAutoPID", command, temp) Then form._showWindow = True
+        If Program.TryGetArgument("IncludeOXS", command, temp) Then form._autoConnect = True
+        If Program.TryGetArgument("IncludeCaro", command, temp) Then form._autoConnect = True
+        Do While Program.TryGetArgument("ConfigFile", command, temp)
+            form.LoadSessionFromFile(ScanUtilities.LogFolder & "Settings\" & temp & IIf(temp.Contains("."), String.Empty, "."))
+        Loop
+        Do While Program.TryGetArgument("Layout", command, temp)
+            ScanUtilities.ImportAlarmsFromXml(ScanUtilities.LogFolder & "Layouts\" & temp & IIf(temp.Contains("."), String.Empty, "."))
+        Loop
+        form.PopulateAlarmListBox()
+
+        Assert.Equal({10, 20, 900, 600}, {form._savedLeft, form._savedTop, form._savedWidth, form._savedHeight})
+        Assert.True(form._showWindow And form._autoConnect)
+        Dim session As DocumentSession = Assert.Single(ScanUtilities.OpenSessions)
+        Assert.Equal({40, 30, 1.5}, {session.Top, session.Left, session.ScaleFactor})
+        Assert.Equal({"Boost"}, form.ListBoxSlot40.Items.Cast(Of String)())
+    End Sub
+
+    <Fact>
+    Public Sub EcuListComesFromTheDataFolder()
+        Dim form As MainForm2 = OpenMainWindow()
+        form.LoadFileList("Normal Collect", False, True)
+        Assert.Equal({"Normal Collect A", "Normal Collect B"}, form.ComboBoxSlot49.Items.Cast(Of String)())
+        Assert.Equal("ecu.eml", Path.GetFileName(ScanUtilities.ResourceStrings("Normal Collect B")))
+        Assert.Equal("Normal Collect A", ScanUtilities.ResourceOverrides("MUTII"))
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingAnEcuFillsTheGridThroughLoadGrid()
+        Dim form As MainForm2 = OpenMainWindow()
+        form.DisplayOptions.Rows.Clear()
+        form.DisplayOptions.ColumnsCount = 0
+        ChooseEcu(form)
+        ' Rows need the catalog's hidden element names; the header is what LoadGrid builds here.
+        Assert.Equal(1, form.DisplayOptions.Rows.Count)
+        Assert.Equal(5, form.DisplayOptions.ColumnsCount)
+        Assert.Equal(StringTable.GetString(-1388881829), form.DisplayOptions(0, 0).Value)
+        Assert.Equal(StringTable.GetString(-1388881810), form.DisplayOptions(0, 4).Value)
+        Assert.NotNull(ScanUtilities.ActiveProfile)
+    End Sub
+
+    <Fact>
+    Public Sub WiredMenuItemsReachTheirHandlers()
+        Dim form As MainForm2 = OpenMainWindow()
+        Dim was As Boolean = form.MenuCommand35.Checked
+        form.MenuCommand35.PerformClick()
+        Assert.NotEqual(was, form.MenuCommand35.Checked)
+        form.MenuCommand08.PerformClick()
+        Assert.Equal({False, False, True}, {form.MenuCommand06.Checked, form.MenuCommand07.Checked, form.MenuCommand08.Checked})
+    End Sub
+
+    <Fact>
+    Public Sub RowKeysEditAndSelectRows()
+        Dim form As MainForm2 = ChooseEcu(OpenMainWindow())
+        form.DisplayOptions.Rows.Insert(1)
+        Dim dialogs As List(Of Form) = DismissingDialogs(Sub() PressKey(form, Keys.Control Or Keys.E))
+        Assert.IsType(Of EditRowDialog)(Assert.Single(dialogs))
+        Assert.Equal(1, form.DisplayOptions.Rows.Count)
+        PressKey(form, Keys.Control Or Keys.A)
+        Assert.False(form.DisplayOptions.Selection.IsEmpty())
+    End Sub
+
+    <Fact>
+    Public Sub RowKeysAreIgnoredWhileScanning()
+        Dim form As MainForm2 = ChooseEcu(OpenMainWindow())
+        form.ButtonSlot42.Text = StringTable.GetText(-1388891829)
+        Assert.Empty(DismissingDialogs(Sub() PressKey(form, Keys.Control Or Keys.E)))
+        PressKey(form, Keys.Control Or Keys.A)
+        Assert.True(form.DisplayOptions.Selection.IsEmpty())
+    End Sub
+
+    <Fact>
+    Public Sub EditKeyWithoutAnEcuReportsTheError()
+        Dim form As MainForm2 = OpenMainWindow()
+        Dim dialogs As List(Of Form) = DismissingDialogs(Sub() PressKey(form, Keys.Control Or Keys.E))
+        Assert.IsNotType(Of EditRowDialog)(Assert.Single(dialogs))
+        Assert.True(File.Exists(ScanUtilities.LogFolder & StringTable.egs(-1388865580)))
+    End Sub
+
+    <Fact>
+    Public Sub EcuListFailsOnAMissingOrBrokenDataFolder()
+        Dim form As MainForm2 = OpenMainWindow()
+        Dim data As String = ScanUtilities.LogFolder & "Data"
+        File.WriteAllText(data & "\broken.eml", "<map><ecu")
+        Assert.ThrowsAny(Of Xml.XmlException)(Sub() form.LoadFileList("Normal Collect", True, True))
+        Directory.Delete(data, True)
+        Assert.Throws(Of DirectoryNotFoundException)(Sub() form.LoadFileList("Normal Collect", True, True))
+    End Sub
+
+    <Fact>
+    Public Sub EcuNamesFilterByPrefixOrSubstringAndWarnOnDuplicates()
+        Dim form As MainForm2 = OpenMainWindow()
+        form.LoadFileList("Collect B", True, True)
+        Assert.Empty(form.ComboBoxSlot49.Items)
+        form.LoadFileList("Collect B", True, False)
+        Assert.Equal({"Normal Collect B"}, form.ComboBoxSlot49.Items.Cast(Of String)())
+        File.Copy(ScanUtilities.LogFolder & "Data\ecu.eml", ScanUtilities.LogFolder & "Data\copy.eml")
+        Assert.Single(DismissingDialogs(Sub() form.LoadFileList(String.Empty, True, False)))
+        Assert.Equal(2, ScanUtilities.ResourceStrings.Count)
+    End Sub
+
+End Class
