@@ -545,12 +545,6 @@ Friend NotInheritable Class DataChartForm
         cboRuns.Items.Add("Entire Data Set")
         cboRuns.Items.Add("User Selection")
 
-        If iRunsSelectedIndex = -1 Then
-            cboRuns.SelectedIndex = 0
-        Else
-            cboRuns.SelectedIndex = iRunsSelectedIndex
-        End If
-
         If Not DataHelpers.SharedCalculator.Segments Is Nothing Then
             If DataHelpers.SharedCalculator.Segments.Count > 0 Then
                 ' Runs follow the two fixed entries. Combo index 2 therefore maps to GetRecord(1)
@@ -559,6 +553,12 @@ Friend NotInheritable Class DataChartForm
                     cboRuns.Items.Add(oSampleRecord.Label)
                 Next
             End If
+        End If
+
+        If iRunsSelectedIndex = -1 Then
+            cboRuns.SelectedIndex = 0
+        Else
+            cboRuns.SelectedIndex = iRunsSelectedIndex
         End If
 
         System.Windows.Forms.Cursor.Current = Cursors.Default

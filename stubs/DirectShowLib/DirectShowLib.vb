@@ -1,4 +1,4 @@
-' Stand-in for DirectShowLib (DirectShow interop), which the project needs and no registry here serves; no graph or camera runs.
+' Stand-in for DirectShowLib (DirectShow interop), which the project needs and no registry here serves: one plain camera, no codec.
 Imports System.Runtime.InteropServices
 Imports System.Runtime.InteropServices.ComTypes
 
@@ -69,51 +69,115 @@ Namespace DirectShowLib
         Function RenderStream(ByVal PinCategory As Guid, ByVal MediaType As Guid, ByVal pSource As Object, ByVal pfCompressor As IBaseFilter, ByVal pfRenderer As IBaseFilter) As Integer
     End Interface
 
-    ' DirectShow is absent here: rendering and source filters fail with E_NOTIMPL; running and stopping an empty graph succeed.
+    ' A graph on the one stand-in camera: paints colour bars into its owner window while it runs, and on Stop writes
+    ' what it recorded to its file sink as a small text file (header, device, start, stop, frame count), no codec.
     Public Class FilterGraph
         Implements IFilterGraph2, IMediaControl, IVideoWindow
         Friend Const E_NOTIMPL As Integer = &H80004001
+        Friend Const Header As String = "DirectShowLib stand-in recording 1"
+        Friend Source As StandInFilter
+        Friend Writer As FileSink
+        Friend Rendered As Boolean
+        Private _label As String
+        Private _owner As Control
+        Private _rect As Rectangle
+        Private _start As Date
+        Private _running As Boolean
         Public Function RenderFile(ByVal f As String, ByVal p As String) As Integer Implements IGraphBuilder.RenderFile
-            Return E_NOTIMPL
+            If Not IO.File.Exists(f) Then Return &H80070002
+            Dim lines() As String = IO.File.ReadAllLines(f)
+            If lines.Length < 5 OrElse lines(0) <> Header Then Return &H80040240
+            _label = lines(1) & " " & lines(4)
+            Rendered = True
+            Return 0
         End Function
         Public Function AddSourceFilterForMoniker(ByVal m As IMoniker, ByVal c As IBindCtx, ByVal n As String, ByRef f As IBaseFilter) As Integer Implements IFilterGraph2.AddSourceFilterForMoniker
-            Return E_NOTIMPL
+            Source = New StandInFilter With {.Name = n}
+            f = Source
+            Return 0
         End Function
         Public Function Run() As Integer Implements IMediaControl.Run
+            If _running Then Return 0
+            _running = True
+            _start = Date.Now
+            If Source IsNot Nothing Then _label = Source.Name
+            If Rendered AndAlso _owner IsNot Nothing Then
+                AddHandler _owner.Paint, AddressOf PaintBars
+                _owner.Invalidate()
+            End If
             Return 0
         End Function
         Public Function [Stop]() As Integer Implements IMediaControl.Stop
+            If Not _running Then Return 0
+            _running = False
+            If _owner IsNot Nothing Then
+                RemoveHandler _owner.Paint, AddressOf PaintBars
+                _owner.Invalidate()
+            End If
+            If Writer IsNot Nothing Then IO.File.WriteAllLines(Writer.Name, {Header, "device=" & Source.Name, "start=" & _start.ToString("o"), "stop=" & Date.Now.ToString("o"), "frames=" & CLng((Date.Now - _start).TotalSeconds * 30)})
             Return 0
         End Function
+        Private Sub PaintBars(ByVal sender As Object, ByVal e As PaintEventArgs)
+            Dim bars() As Brush = {Brushes.White, Brushes.Yellow, Brushes.Cyan, Brushes.Lime, Brushes.Magenta, Brushes.Red, Brushes.Blue}
+            For i As Integer = 0 To bars.Length - 1
+                e.Graphics.FillRectangle(bars(i), _rect.X + CSng(i * _rect.Width / bars.Length), _rect.Y, CSng(_rect.Width / bars.Length), _rect.Height)
+            Next
+            e.Graphics.DrawString(_label, SystemFonts.DefaultFont, Brushes.Black, _rect.X + 4, _rect.Y + 4)
+        End Sub
         Public Function put_Owner(ByVal o As IntPtr) As Integer Implements IVideoWindow.put_Owner
+            _owner = If(o = IntPtr.Zero, Nothing, Control.FromHandle(o))
             Return 0
         End Function
         Public Function put_WindowStyle(ByVal s As WindowStyle) As Integer Implements IVideoWindow.put_WindowStyle
             Return 0
         End Function
         Public Function SetWindowPosition(ByVal l As Integer, ByVal t As Integer, ByVal w As Integer, ByVal h As Integer) As Integer Implements IVideoWindow.SetWindowPosition
+            _rect = New Rectangle(l, t, w, h)
+            If _running AndAlso _owner IsNot Nothing Then _owner.Invalidate()
             Return 0
         End Function
     End Class
 
+    ' Builds on a FilterGraph: the capture stream goes to a file sink, any other stream to the graph's window.
     Public Class CaptureGraphBuilder2
         Implements ICaptureGraphBuilder2
+        Private _graph As FilterGraph
         Public Function SetFiltergraph(ByVal g As IGraphBuilder) As Integer Implements ICaptureGraphBuilder2.SetFiltergraph
+            _graph = g
             Return 0
         End Function
         Public Function SetOutputFileName(ByVal t As Guid, ByVal f As String, ByRef b As IBaseFilter, ByRef s As IFileSinkFilter) As Integer Implements ICaptureGraphBuilder2.SetOutputFileName
-            Return FilterGraph.E_NOTIMPL
+            Dim sink As New FileSink With {.Name = f}
+            b = sink
+            s = sink
+            Return 0
         End Function
         Public Function RenderStream(ByVal c As Guid, ByVal m As Guid, ByVal s As Object, ByVal x As IBaseFilter, ByVal r As IBaseFilter) As Integer Implements ICaptureGraphBuilder2.RenderStream
+            If TypeOf r Is FileSink Then _graph.Writer = r Else _graph.Rendered = True
+            Return 0
+        End Function
+    End Class
+
+    ' A filter of the stand-in graph, named after its device or file; it exposes no pins.
+    Public Class StandInFilter
+        Implements IBaseFilter
+        Public Name As String
+        Public Function EnumPins(ByRef e As IEnumPins) As Integer Implements IBaseFilter.EnumPins
             Return FilterGraph.E_NOTIMPL
         End Function
     End Class
 
-    ' A capture device; with no DirectShow device enumerator here, no category lists any device.
+    Public Class FileSink
+        Inherits StandInFilter
+        Implements IFileSinkFilter
+    End Class
+
+    ' The one stand-in camera; it has no COM moniker, so a graph binds any moniker to it.
     Public Class DsDevice
-        Public ReadOnly Property Name As String
+        Public ReadOnly Property Name As String = "Stand-in camera"
         Public ReadOnly Property Mon As IMoniker
         Public Shared Function GetDevicesOfCat(ByVal category As Guid) As DsDevice()
+            If category = FilterCategory.VideoInputDevice Then Return {New DsDevice}
             Return New DsDevice() {}
         End Function
     End Class

@@ -69,7 +69,9 @@ Public Class ChartTests
 
     <Fact>
     Public Sub LogChartLoadsACsvLogAndPlotsTheColumnsTickedInItsList()
-        Dim path As String = WriteLog("run1.csv", StringTable.egs(-1388878899) & ",Boost,Rpm", {"1,5,1000,", "2,7,2000,", "3,9,3000,"})
+        ' The loader leaves the first column empty; in the logger's files it is the sample counter.
+        Dim header As String = StringTable.egs(-1388879524) & "," & StringTable.egs(-1388878899) & ",Boost,Rpm"
+        Dim path As String = WriteLog("run1.csv", header, {"1,0.5,5,1000,", "2,1,7,2000,", "3,1.5,9,3000,"})
         ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388879276), path)
         Dim chart As New ChartForm(False) With {.Owner = Main}
         chart.Show()
@@ -77,6 +79,7 @@ Public Class ChartTests
         Dim list As ListView = chart.GetLogOneList()
         Assert.Equal({"Boost", "Rpm"}, list.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
         Dim boost As Series = chart.GetChart().Series("Boost")
+        Assert.Equal({0.5, 1, 1.5}, boost.Points.Cast(Of DataPoint).Select(Function(p) p.XValue))
         Assert.Equal({5.0, 7.0, 9.0}, Ys(boost))
         Assert.False(boost.Enabled)
         list.Items(0).Checked = True
@@ -99,7 +102,7 @@ Public Class ChartTests
         Assert.Equal({2.5, 7, 12, 17}, Ys(boost))
         Assert.True(form.Chart1.Series("BoostAll Engines").Points.Count > 0)
         ' The second log rises for 15 rows, then falls: one run after the two fixed entries.
-        Assert.True(3 = form.cboRuns.Items.Count, String.Join("|", form.cboRuns.Items.Cast(Of Object)) & " " & String.Join("|", DataHelpers.SharedCalculator.Segments.Cast(Of SampleRecord).Select(Function(r) r.Lower & "-" & r.Upper)))
+        Assert.Equal(3, form.cboRuns.Items.Count)
     End Sub
 
     <Fact>
@@ -123,12 +126,12 @@ Public Class ChartTests
     <Fact>
     Public Sub LogLoaderDropsColPrefixLeavesBlanksEmptyStoresBadCellsAsZeroAndRejectsOneColumnFiles()
         Dim chart As New ChartForm(False)
-        Dim table As DataTable = chart.LoadCsvData(WriteLog("rules.csv", "Col_Total,Boost,Rpm", {"1,,x,", ",,,"})).Tables(0)
+        Dim table As DataTable = chart.LoadCsvData(WriteLog("rules.csv", "n,Col_Total,Boost,Rpm", {"1,2,,x,", ",,,,"})).Tables(0)
         Assert.True(table.Columns.Contains("Total"))
         Assert.Equal(1, table.Rows.Count)
-        Assert.Equal(1.0, table.Rows(0)("Total"))
+        Assert.Equal(2.0, CDbl(table.Rows(0)("Total")))
         Assert.True(IsDBNull(table.Rows(0)("Boost")))
-        Assert.Equal(0.0, table.Rows(0)("Rpm"))
+        Assert.Equal(0.0, CDbl(table.Rows(0)("Rpm")))
         Assert.ThrowsAny(Of Exception)(Function() chart.LoadCsvData(WriteLog("bad.csv", "Boost", {"1"})))
     End Sub
 

@@ -3,9 +3,20 @@ Imports System.Reflection
 
 Public Class MainWindowTests
 
-    Private Shared Sub PressKey(ByVal form As MainForm2, ByVal key As Keys)
-        CallPrivate(form, "OnKeyDown", New KeyEventArgs(key))
-    End Sub
+    ' Presses Ctrl+key on the window (its KeyDown) and returns the grid row then selected (-1: none).
+    Private Shared Function Press(ByVal form As MainForm2, ByVal key As Keys) As Integer
+        CallPrivate(form, "OnKeyDown", New KeyEventArgs(Keys.Control Or key))
+        Return CInt(CallPrivate(form, "GetSelectedRowIndex"))
+    End Function
+
+    ' Data rows as LoadGrid builds them from a readable catalog (the hidden element names leave it none here).
+    Private Shared Function WithRows(ByVal form As MainForm2, ByVal count As Integer) As MainForm2
+        For i As Integer = 0 To count - 1
+            ScanUtilities.NamedValues.Add(New ExpressionSettings With {.Index = i, .ElementName = "e" & i, .Unit = "u" & i})
+            form.DisplayOptions.Rows.Insert(i + 1)
+        Next
+        Return form
+    End Function
 
     Private Shared Function ChooseEcu(ByVal form As MainForm2) As MainForm2
         form.LoadFileList("Normal Collect", False, True)
@@ -89,29 +100,30 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub RowKeysEditAndSelectRows()
-        Dim form As MainForm2 = ChooseEcu(OpenMainWindow())
-        form.DisplayOptions.Rows.Insert(1)
-        Dim dialogs As List(Of Form) = DismissingDialogs(Sub() PressKey(form, Keys.Control Or Keys.E))
-        Assert.IsType(Of EditRowDialog)(Assert.Single(dialogs))
+    Public Sub RowMoveKeysMoveTheSelectedRow()
+        Dim form As MainForm2 = WithRows(ChooseEcu(OpenMainWindow()), 3)
+        Assert.Equal({1, 1, 2, 3, 3}, {Press(form, Keys.A), Press(form, Keys.U), Press(form, Keys.D), Press(form, Keys.D), Press(form, Keys.Down)})
+    End Sub
+
+    <Fact>
+    Public Sub RowEditKeyOpensTheRowEditorThenReloadsTheGrid()
+        Dim form As MainForm2 = WithRows(ChooseEcu(OpenMainWindow()), 2)
+        Assert.IsType(Of EditRowDialog)(Assert.Single(DismissingDialogs(Sub() Press(form, Keys.E))))
         Assert.Equal(1, form.DisplayOptions.Rows.Count)
-        PressKey(form, Keys.Control Or Keys.A)
-        Assert.False(form.DisplayOptions.Selection.IsEmpty())
     End Sub
 
     <Fact>
     Public Sub RowKeysAreIgnoredWhileScanning()
-        Dim form As MainForm2 = ChooseEcu(OpenMainWindow())
+        Dim form As MainForm2 = WithRows(ChooseEcu(OpenMainWindow()), 2)
         form.ButtonSlot42.Text = StringTable.GetText(-1388891829)
-        Assert.Empty(DismissingDialogs(Sub() PressKey(form, Keys.Control Or Keys.E)))
-        PressKey(form, Keys.Control Or Keys.A)
-        Assert.True(form.DisplayOptions.Selection.IsEmpty())
+        Assert.Equal(-1, Press(form, Keys.A))
+        Assert.Empty(DismissingDialogs(Sub() Press(form, Keys.E)))
     End Sub
 
     <Fact>
     Public Sub EditKeyWithoutAnEcuReportsTheError()
         Dim form As MainForm2 = OpenMainWindow()
-        Dim dialogs As List(Of Form) = DismissingDialogs(Sub() PressKey(form, Keys.Control Or Keys.E))
+        Dim dialogs As List(Of Form) = DismissingDialogs(Sub() Press(form, Keys.E))
         Assert.IsNotType(Of EditRowDialog)(Assert.Single(dialogs))
         Assert.True(File.Exists(ScanUtilities.LogFolder & StringTable.egs(-1388865580)))
     End Sub

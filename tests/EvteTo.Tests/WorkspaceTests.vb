@@ -1,0 +1,82 @@
+' The video/GPS workspace's jobs (MainForm4): a video window recorded and its recording listed, a gauge from a template.
+Imports Dundas.Gauges.WinControl
+Imports EvteTo.Globals
+
+Public Class WorkspaceTests
+
+    ' Clicks item while a timer OKs the recorder's dialog and closes any other modal one (an error box); returns those.
+    Private Shared Function Click(ByVal item As ToolStripItem) As List(Of Form)
+        Dim errors As New List(Of Form)
+        Using timer As New Timer With {.Interval = 200}
+            AddHandler timer.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                           If TypeOf f Is ExportDialog Then CType(f, ExportDialog).ButtonOK.PerformClick() Else errors.Add(f) : f.Close()
+                                       Next
+                                   End Sub
+            timer.Start()
+            item.PerformClick()
+        End Using
+        Return errors
+    End Function
+
+    <Fact>
+    Public Sub VideoWindowIsRecordedAndTheRecordingListedAndPlayed()
+        NewDataFolder()
+        Dim form As New MainForm4
+        form.Show()
+        Assert.Empty(Click(form.AddVideoWindowToolStripMenuItem))
+        Dim video As ChildWindowForm = form.MdiChildren.OfType(Of ChildWindowForm)().Single()
+        Assert.Equal("Video1", video.FilePath)
+
+        Assert.Empty(Click(form.RecordToolStripMenuItem))
+        Assert.False(form.AddVideoWindowToolStripMenuItem.Enabled)
+        Assert.Empty(Click(form.RecordToolStripMenuItem))
+
+        ' The stop lists one recording holding the window's file, under LogFolder\Recordings\<time>\.
+        Dim item As ToolStripItem = form.RecordingsToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem)().Single()
+        Dim file As String = CType(item.Tag, WorkspaceSession).fileList.Single()
+        Assert.StartsWith(ScanUtilities.LogFolder & "Recordings\", file)
+        Assert.EndsWith("\Video1.ASF", file)
+        Assert.True(IO.File.Exists(file))
+
+        ' The listed recording opens a viewer that plays the file in the window it came from.
+        Assert.Empty(Click(item))
+        Dim viewer As SessionViewerForm = form.MdiChildren.OfType(Of SessionViewerForm)().Single()
+        viewer.cmdPlay.PerformClick()
+        viewer.cmdStop.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub GaugeIsAddedFromATemplateWithOneMappedPointer()
+        Dim folder As String = NewDataFolder()
+        ' TemplateForm reads its templates from LogFolder\..\Settings.
+        Directory.CreateDirectory(folder & "\Logs")
+        ScanUtilities.LogFolder = folder & "\Logs\"
+        ScanUtilities.AppSettings = New SettingsStore(folder & "\Config\mainform.xml")
+        ScanUtilities.NamedValues = New EntryCollection
+        ScanUtilities.NamedValues.Add(New ExpressionSettings With {.SourceName = "Speed", .ElementName = "speed", .Minimum = 0, .Maximum = 240})
+        Dim dash As New GaugeContainer
+        Dim speedo As New CircularGauge With {.Name = "Speedo"}
+        speedo.Pointers.Add(New CircularPointer With {.Name = "Needle"})
+        speedo.Scales.Add(New GaugeScale)
+        dash.CircularGauges.Add(speedo)
+        dash.Serializer.Save(folder & "\Settings\Dash.gauge")
+
+        Dim form As New MainForm4
+        form.Show()
+        form.AddGaugeToolStripMenuItem.PerformClick()
+        Dim template As TemplateForm = Application.OpenForms.OfType(Of TemplateForm)().Last()
+        template.SelectTemplate("Dash")
+        Dim mapping As MenuItem = template.ContextMenu1.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text.EndsWith("Speedo.Needle"))
+        mapping.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text = "Speed").PerformClick()
+        template.cmdAdd.PerformClick()
+
+        Dim gauge As DocumentSession = form.MdiChildren.OfType(Of DocumentSession)().Single()
+        Assert.Equal("Dash", gauge.Text)
+        Dim data As GaugeDataItem = gauge.GaugeData.Cast(Of GaugeDataItem)().Single()
+        Assert.Equal({"Speedo", "Needle", "speed"}, {data.GaugeName, data.GaugePointerName, data.DataKey})
+        Assert.Equal(240, gauge.GaugeContainer1.CircularGauges("Speedo").Scales(0).Maximum)
+        Assert.Contains(gauge, ScanUtilities.OpenSessions)
+    End Sub
+
+End Class
