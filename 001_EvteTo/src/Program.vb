@@ -26,11 +26,6 @@ Friend NotInheritable Class Program
     <STAThread()> _
     Public Shared Sub Main(ByVal Command() As String)
         Dim mainForm As MainForm2 = Nothing
-        Dim temp As String = Nothing
-        Dim message1 As String
-        Dim i As Integer
-        Dim good As Integer
-        Dim row, column, dx, dy, statText As Integer
         Try
             Application.EnableVisualStyles()
             Try
@@ -46,62 +41,7 @@ Friend NotInheritable Class Program
                 AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf OnUnhandledException
 
                 mainForm = New MainForm2
-                'tell the user if they are using self-builds
-                If TryGetArgument("SAB", Command, temp) Or TryGetArgument("SelfBuild", Command, temp) Then
-                    message1 = "EvteTo was started with the following option: SelfBuild - ."
-                    MsgBox(message1)
-                End If
-                ' Non-numeric text makes Convert.ToInt32 throw. The Catch below then starts a
-                ' fresh MainForm2, dropping every option applied so far.
-                If TryGetArgument("MAF0", Command, temp) Then mainForm._savedLeft = Convert.ToInt32(temp)
-                If TryGetArgument("SparkAddID", Command, temp) Then mainForm._savedTop = Convert.ToInt32(temp)
-                If TryGetArgument("SparkAddAdv", Command, temp) Then mainForm._savedWidth = Convert.ToInt32(temp)
-                If TryGetArgument("SparkAddRetard", Command, temp) Then mainForm._savedHeight = Convert.ToInt32(temp)
-                If TryGetArgument("DontAutoPID", Command, temp) Then mainForm._showWindow = True
-                If TryGetArgument("IncludeOXS", Command, temp) Then mainForm._autoConnect = True
-                If TryGetArgument("IncludeCaro", Command, temp) Then mainForm._autoConnect = True
-                ' Because each match is stripped, this loop takes every ConfigFile option once, in
-                ' command-line order.
-                Do While TryGetArgument("ConfigFile", Command, temp)
-                    mainForm.LoadSessionFromFile(ScanUtilities.LogFolder & "Settings\" & temp & IIf(temp.Contains("."), String.Empty, "."))
-                Loop
-                Do While TryGetArgument("Layout", Command, temp)
-                    ScanUtilities.ImportAlarmsFromXml(ScanUtilities.LogFolder & "Layouts\" & temp & IIf(temp.Contains("."), String.Empty, "."))
-                Loop
-
-                ' Groups are read from Stat1 upward and each needs all five parts, e.g.
-                ' -Stat1Row=2 -Stat1Column=3 -Stat1Dx=100 -Stat1Dy=50 -Stat1Text=7. The first
-                ' number with no parts ends the loop, so a gap in the numbering hides later
-                ' groups.
-                i = 0
-                Do
-                    i += 1
-                    good = 0
-                    If TryGetArgument("Stat" & i.ToString & "Row", Command, temp) Then
-                        good += 1
-                        row = Convert.ToInt32(temp)
-                    End If
-                    If TryGetArgument("Stat" & i.ToString & "Column", Command, temp) Then
-                        good += 1
-                        column = Convert.ToInt32(temp)
-                    End If
-                    If TryGetArgument("Stat" & i.ToString & "Dx", Command, temp) Then
-                        good += 1
-                        dx = Convert.ToInt32(temp)
-                    End If
-                    If TryGetArgument("Stat" & i.ToString & "Dy", Command, temp) Then
-                        good += 1
-                        dy = Convert.ToInt32(temp)
-                    End If
-                    If TryGetArgument("Stat" & i.ToString & "Text", Command, temp) Then
-                        good += 1
-                        statText = Convert.ToInt32(temp)
-                    End If
-                    If good = 5 Then mainForm.OpenChildWindow(row, column, dx, dy, CStr(statText))
-                Loop While good = 5
-                ' Only a group with one to four parts gets here. The Catch then replaces mainForm,
-                ' discarding windows already opened.
-                If good <> 0 Then Throw New Exception("Desired configuration required Row, Column, Dx, Dy, and Text for the parameter Stat" & i.ToString)
+                ApplyCommandLine(mainForm, Command)
             Catch ex As Exception
                 MsgBox(ex.Message)
                 mainForm = New MainForm2
@@ -136,6 +76,71 @@ Friend NotInheritable Class Program
 
             End Try
         End Try
+    End Sub
+
+    ''' <summary>Applies Main's command-line options to the main window before it is shown.</summary>
+    Friend Shared Sub ApplyCommandLine(ByVal mainForm As MainForm2, ByVal Command() As String)
+        Dim temp As String = Nothing
+        Dim message1 As String
+        Dim i As Integer
+        Dim good As Integer
+        Dim row, column, dx, dy, statText As Integer
+        'tell the user if they are using self-builds
+        If TryGetArgument("SAB", Command, temp) Or TryGetArgument("SelfBuild", Command, temp) Then
+            message1 = "EvteTo was started with the following option: SelfBuild - ."
+            MsgBox(message1)
+        End If
+        ' Non-numeric text makes Convert.ToInt32 throw. The Catch below then starts a
+        ' fresh MainForm2 (in Main), dropping every option applied so far.
+        If TryGetArgument("MAF0", Command, temp) Then mainForm._savedLeft = Convert.ToInt32(temp)
+        If TryGetArgument("SparkAddID", Command, temp) Then mainForm._savedTop = Convert.ToInt32(temp)
+        If TryGetArgument("SparkAddAdv", Command, temp) Then mainForm._savedWidth = Convert.ToInt32(temp)
+        If TryGetArgument("SparkAddRetard", Command, temp) Then mainForm._savedHeight = Convert.ToInt32(temp)
+        If TryGetArgument("DontAutoPID", Command, temp) Then mainForm._showWindow = True
+        If TryGetArgument("IncludeOXS", Command, temp) Then mainForm._autoConnect = True
+        If TryGetArgument("IncludeCaro", Command, temp) Then mainForm._autoConnect = True
+        ' Because each match is stripped, this loop takes every ConfigFile option once, in
+        ' command-line order.
+        Do While TryGetArgument("ConfigFile", Command, temp)
+            mainForm.LoadSessionFromFile(ScanUtilities.LogFolder & "Settings\" & temp & IIf(temp.Contains("."), String.Empty, "."))
+        Loop
+        Do While TryGetArgument("Layout", Command, temp)
+            ScanUtilities.ImportAlarmsFromXml(ScanUtilities.LogFolder & "Layouts\" & temp & IIf(temp.Contains("."), String.Empty, "."))
+        Loop
+
+        ' Groups are read from Stat1 upward and each needs all five parts, e.g.
+        ' -Stat1Row=2 -Stat1Column=3 -Stat1Dx=100 -Stat1Dy=50 -Stat1Text=7. The first
+        ' number with no parts ends the loop, so a gap in the numbering hides later
+        ' groups.
+        i = 0
+        Do
+            i += 1
+            good = 0
+            If TryGetArgument("Stat" & i.ToString & "Row", Command, temp) Then
+                good += 1
+                row = Convert.ToInt32(temp)
+            End If
+            If TryGetArgument("Stat" & i.ToString & "Column", Command, temp) Then
+                good += 1
+                column = Convert.ToInt32(temp)
+            End If
+            If TryGetArgument("Stat" & i.ToString & "Dx", Command, temp) Then
+                good += 1
+                dx = Convert.ToInt32(temp)
+            End If
+            If TryGetArgument("Stat" & i.ToString & "Dy", Command, temp) Then
+                good += 1
+                dy = Convert.ToInt32(temp)
+            End If
+            If TryGetArgument("Stat" & i.ToString & "Text", Command, temp) Then
+                good += 1
+                statText = Convert.ToInt32(temp)
+            End If
+            If good = 5 Then mainForm.OpenChildWindow(row, column, dx, dy, CStr(statText))
+        Loop While good = 5
+        ' Only a group with one to four parts gets here. Main's Catch then replaces mainForm,
+        ' discarding windows already opened.
+        If good <> 0 Then Throw New Exception("Desired configuration required Row, Column, Dx, Dy, and Text for the parameter Stat" & i.ToString)
     End Sub
 
     Public Shared Sub OnThreadException(ByVal sender As Object, ByVal e As System.Threading.ThreadExceptionEventArgs)

@@ -33,6 +33,7 @@ Public Class MainWindowTests
         Dim gauges As New Dundas.Gauges.WinControl.GaugeContainer
         gauges.Serializer.Save(folder & "dash.xml")
         gauges.Serializer.Save(folder & StringTable.GetString(-1388902057) & "dash" & StringTable.GetString(-1388902389))
+        ScanUtilities.OpenSessions.Clear()
         ScanUtilities.OpenSessions.Add(New DocumentSession(folder & "dash.xml", 40, 30, 200, 300, 1.5))
         GetType(MainForm2).GetField("_currentFilePath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(form, folder & "Settings\road.xml")
         form.OnSaveMenuClick(form, EventArgs.Empty)
@@ -41,22 +42,8 @@ Public Class MainWindowTests
         ScanUtilities.ExportAlarmsToXml(folder & "Layouts\road.xml")
         ScanUtilities.Alarms = New AlarmCollection
 
-        ' Program.Main's option lines on this window.
         Dim command() As String = {"-MAF0=10", "/SparkAddID:20", "-SparkAddAdv", "900", "-SparkAddRetard=600", "-DontAutoPID", "-IncludeCaro", "-ConfigFile=road.xml", "-Layout=road.xml"}
-        Dim temp As String = Nothing
-        If Program.TryGetArgument("MAF0", command, temp) Then form._savedLeft = Convert.ToInt32(temp)
-        If Program.TryGetArgument("SparkAddID", command, temp) Then form._savedTop = Convert.ToInt32(temp)
-        If Program.TryGetArgument("SparkAddAdv", command, temp) Then form._savedWidth = Convert.ToInt32(temp)
-        If Program.TryGetArgument("SparkAddRetard", command, temp) Then form._savedHeight = Convert.ToInt32(temp)
-        If Program.TryGetArgument("DontAutoPID", command, temp) Then form._showWindow = True
-        If Program.TryGetArgument("IncludeOXS", command, temp) Then form._autoConnect = True
-        If Program.TryGetArgument("IncludeCaro", command, temp) Then form._autoConnect = True
-        Do While Program.TryGetArgument("ConfigFile", command, temp)
-            form.LoadSessionFromFile(ScanUtilities.LogFolder & "Settings\" & temp & IIf(temp.Contains("."), String.Empty, "."))
-        Loop
-        Do While Program.TryGetArgument("Layout", command, temp)
-            ScanUtilities.ImportAlarmsFromXml(ScanUtilities.LogFolder & "Layouts\" & temp & IIf(temp.Contains("."), String.Empty, "."))
-        Loop
+        Program.ApplyCommandLine(form, command)
         form.PopulateAlarmListBox()
 
         Assert.Equal({10, 20, 900, 600}, {form._savedLeft, form._savedTop, form._savedWidth, form._savedHeight})

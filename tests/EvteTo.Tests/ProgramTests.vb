@@ -32,4 +32,10 @@ Public Class ProgramTests
         Assert.Throws(Of Exception)(Function() Program.TryGetArgument("Layout", New String() {"-Layout="}, value))
     End Sub
 
+    <Fact>
+    Public Sub AnIncompleteStatGroupIsRefused()
+        Dim ex As Exception = Assert.Throws(Of Exception)(Sub() Program.ApplyCommandLine(New MainForm2, New String() {"-Stat1Row=2", "-Stat1Column=3"}))
+        Assert.Contains("Stat1", ex.Message)
+    End Sub
+
 End Class

@@ -53,8 +53,8 @@ Public Class WorkspaceTests
         Directory.CreateDirectory(folder & "\Logs")
         ScanUtilities.LogFolder = folder & "\Logs\"
         ScanUtilities.AppSettings = New SettingsStore(folder & "\Config\mainform.xml")
-        ScanUtilities.NamedValues = New EntryCollection
-        ScanUtilities.NamedValues.Add(New ExpressionSettings With {.SourceName = "Speed", .ElementName = "speed", .Minimum = 0, .Maximum = 240})
+        Dim speed As New ExpressionSettings With {.SourceName = "Speed", .ElementName = "speed", .Minimum = 0, .Maximum = 240}
+        ScanUtilities.NamedValues.Add(speed)
         Dim dash As New GaugeContainer
         Dim speedo As New CircularGauge With {.Name = "Speedo"}
         speedo.Pointers.Add(New CircularPointer With {.Name = "Needle"})
@@ -63,20 +63,25 @@ Public Class WorkspaceTests
         dash.Serializer.Save(folder & "\Settings\Dash.gauge")
 
         Dim form As New MainForm4
-        form.Show()
-        form.AddGaugeToolStripMenuItem.PerformClick()
-        Dim template As TemplateForm = Application.OpenForms.OfType(Of TemplateForm)().Last()
-        template.SelectTemplate("Dash")
-        Dim mapping As MenuItem = template.ContextMenu1.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text.EndsWith("Speedo.Needle"))
-        mapping.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text = "Speed").PerformClick()
-        template.cmdAdd.PerformClick()
+        Try
+            form.Show()
+            form.AddGaugeToolStripMenuItem.PerformClick()
+            Dim template As TemplateForm = Application.OpenForms.OfType(Of TemplateForm)().Last()
+            template.SelectTemplate("Dash")
+            Dim mapping As MenuItem = template.ContextMenu1.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text.EndsWith("Speedo.Needle"))
+            mapping.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text = "Speed").PerformClick()
+            Assert.Empty(DismissingDialogs(Sub() template.cmdAdd.PerformClick()))
 
-        Dim gauge As DocumentSession = form.MdiChildren.OfType(Of DocumentSession)().Single()
-        Assert.Equal("Dash", gauge.Text)
-        Dim data As GaugeDataItem = gauge.GaugeData.Cast(Of GaugeDataItem)().Single()
-        Assert.Equal({"Speedo", "Needle", "speed"}, {data.GaugeName, data.GaugePointerName, data.DataKey})
-        Assert.Equal(240, gauge.GaugeContainer1.CircularGauges("Speedo").Scales(0).Maximum)
-        Assert.Contains(gauge, ScanUtilities.OpenSessions)
+            Dim gauge As DocumentSession = form.MdiChildren.OfType(Of DocumentSession)().Single()
+            Assert.Equal("Dash", gauge.Text)
+            Dim data As GaugeDataItem = gauge.GaugeData.Cast(Of GaugeDataItem)().Single()
+            Assert.Equal({"Speedo", "Needle", "speed"}, {data.GaugeName, data.GaugePointerName, data.DataKey})
+            Assert.Equal(240, gauge.GaugeContainer1.CircularGauges("Speedo").Scales(0).Maximum)
+            Assert.Contains(gauge, ScanUtilities.OpenSessions)
+        Finally
+            ScanUtilities.NamedValues.Remove(speed)
+            ScanUtilities.OpenSessions.RemoveAll(Function(x) x.MdiParent Is form)
+        End Try
     End Sub
 
 End Class
