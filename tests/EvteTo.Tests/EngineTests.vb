@@ -9,12 +9,19 @@ Public Class EngineTests
         CallPrivate(button, "OnClick", EventArgs.Empty)
     End Sub
 
-    ' A window with an ECU chosen (LoadGrid builds the data set) in direct mode, where connect and scan
-    ' run on this thread; Invoke needs the window's handle.
-    Private Shared Function ReadyWindow() As MainForm2
-        Dim form As MainForm2 = OpenMainWindow()
+    ' Choosing an ECU runs LoadGrid, which builds the data set a scan fills.
+    Private Shared Function ChooseEcu(ByVal form As MainForm2) As MainForm2
         form.LoadFileList("Normal Collect", False, True)
         form.ComboBoxSlot49.SelectedItem = "Normal Collect A"
+        Return form
+    End Function
+
+    ' Direct mode runs connect and scan on this thread; Invoke needs the window's handle. Protocol boxes are
+    ' told apart by hidden control names, so the protocol is set as their handler would: Holden's connect
+    ' reader needs no hidden command (CAN's stops at the hidden prefix ParseHexByte puts before the hex).
+    Private Shared Function ReadyWindow() As MainForm2
+        Dim form As MainForm2 = ChooseEcu(OpenMainWindow())
+        form.SetProtocol(MainForm2.Protocol.Holden)
         form.MenuEntry03.Checked = True
         Dim handle As IntPtr = form.Handle
         Return form
@@ -45,9 +52,7 @@ Public Class EngineTests
     Public Sub ScanButtonLogsOverThePassThruAdapterUntilStopped()
         Dim form As MainForm2 = ReadyWindow()
         form.RadioButtonSlot8.Checked = True
-        ' Protocol boxes are told apart by hidden control names, so the protocol is set as their handler
-        ' would; Holden's connect reader needs no hidden command. The timeout box's designer text is hidden too.
-        form.SetProtocol(MainForm2.Protocol.Holden)
+        ' The timeout box's designer text is hidden; the connect parses it as a number.
         form.SearchBox.Text = "100"
         ' The catalog's items need hidden element names: one item and its data column, as LoadGrid adds them.
         ScanUtilities.NamedValues.Add(New ExpressionSettings With {.ElementName = "Boost", .IsEnabled = True})
@@ -131,9 +136,7 @@ Public Class EngineTests
 
     <Fact>
     Public Sub RecordsClearSetOrLeaveEachFieldAndAreQueuedAsCopies()
-        Dim form As MainForm2 = OpenMainWindow()
-        form.LoadFileList("Normal Collect", False, True)
-        form.ComboBoxSlot49.SelectedItem = "Normal Collect A"
+        Dim form As MainForm2 = ChooseEcu(OpenMainWindow())
         form.LabelSlot47.Text = "status"
         form.TextBoxSlot64.Text = "code"
         Dim item As New ExpressionSettings
@@ -174,11 +177,9 @@ Public Class EngineTests
         Dim clock As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
         Dim released As New List(Of Long)
         AddHandler ScanUtilities.AlarmDataSet.Tables(0).RowChanged, Sub(s, e) released.Add(clock.ElapsedMilliseconds)
-        AddHandler form.StatusText.TextChanged, Sub() IO.File.AppendAllText("/work/scratch/engine_probe/pb2.txt", "status: " & form.StatusText.Text & vbLf)
         form.WriteStopRequested(True)
         form.StartSession(Now, MainForm2.MessageStyle.PlayBack, 0, False)
 
-        IO.File.WriteAllText("/work/scratch/engine_probe/pb.txt", ScanUtilities.AlarmDataSet.Tables(0).Rows.Count & " " & form.StatusText.Text & " " & String.Join(";", data.Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray))))
         Assert.Equal(3, released.Count)
         Assert.True(released(1) >= 245 And released(2) >= 495 And released(2) < 1500, String.Join(",", released))
         Assert.Equal({"0", "0.25", "0.5"}, ScanUtilities.AlarmDataSet.Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(StringTable.egs(-1388879552)))))
@@ -207,7 +208,8 @@ Public Class EngineTests
     End Sub
 
     <Fact>
-    Public Sub PowerTableGetsPastTheTorqueFactorOnceAVehicleIsSet()
+    Public Sub PowerTableNoLongerDividesByZeroOnceAVehicleIsSet()
+        NewDataFolder()
         Dim calculator As New DataHelpers.Calculator(Nothing)
         calculator.Setup.LengthInches = 24
         calculator.Setup.Tolerance = 4.5
@@ -219,7 +221,7 @@ Public Class EngineTests
         table.Columns.Add(StringTable.egs(-1388878899), GetType(Double))
         table.Rows.Add(3000, True, 1)
         Dim result As String = calculator.BuildPowerTable("Rpm", table, 0, 10000, 1, 0, False)
-        ' Past the factor (it divided by zero before), the working columns are made; a hidden type name stops it next.
+        ' Past the divisor (zero before the mend), the working columns are made; a hidden type name stops it next.
         Assert.NotEqual(New OverflowException().Message, result)
         Assert.True(table.Columns.Contains(StringTable.egs(-1388877089)), result)
     End Sub
