@@ -19,7 +19,7 @@ Friend Module FileListHelpers
         di = New System.IO.DirectoryInfo(ScanUtilities.LogFolder + StringTable.egs(-1388872052))
 
 
-        For Each val As System.IO.FileInfo In If(di.Exists, di.GetFiles(), New System.IO.FileInfo() {})
+        For Each val As System.IO.FileInfo In di.GetFiles()
             Dim ctrlType = System.IO.Path.GetFileNameWithoutExtension(val.FullName)
             ' Items.Add returns the new item's index. If no file name matches, SelectedIndex stays
             ' -1 after the Clear.

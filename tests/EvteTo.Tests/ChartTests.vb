@@ -3,7 +3,7 @@ Imports Dundas.Charting.WinControl
 
 ' The chart windows behind the registration check: a MainForm2 is built but never shown.
 Public Class ChartTests
-    Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "evteto_charts_" & Process.GetCurrentProcess().Id) & "/"
+    Private Shared ReadOnly Folder As String = TestData.NewDataFolder() & "/"
     Private Shared Main As MainForm2
 
     Public Sub New()
