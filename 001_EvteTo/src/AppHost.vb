@@ -9,33 +9,13 @@ Friend NotInheritable Class AppHost
         Return _current
     End Function
 
-    Friend Shared Function cyi() As AppHost
-        Return _current
-    End Function
-
-    Friend Shared Function GetInstance() As AppHost
-        Return _current
-    End Function
-
     Friend Function GetMainForm() As MainForm2
-        Return ScanUtilities.ActiveConfig
-    End Function
-
-    Friend Function daf() As MainForm2
-        Return ScanUtilities.ActiveConfig
-    End Function
-
-    Friend Function GetMainWindow() As MainForm2
-        Return ScanUtilities.ActiveConfig
-    End Function
-
-    Friend Function GetOwnerForm() As Form
         Return ScanUtilities.ActiveConfig
     End Function
 
     ' One value editor serves every caller, so its last DialogResult can be read after the edit.
     Friend Function czs() As ValueEditForm
-        If _valueEditor Is Nothing OrElse _valueEditor.IsDisposed Then _valueEditor = New ValueEditForm
+        If _valueEditor Is Nothing Then _valueEditor = New ValueEditForm
         Return _valueEditor
     End Function
 
@@ -56,7 +36,7 @@ Friend NotInheritable Class AppHost
     Friend NotInheritable Class StatusText
         Friend ReadOnly Property Text As String
             Get
-                Return If(ScanUtilities.ActiveConfig IsNot Nothing AndAlso ScanUtilities.ActiveConfig.IsStartLabel(), "Running", "Stopped")
+                Return If(ScanUtilities.ActiveConfig.IsStartLabel(), "Running", "Stopped")
             End Get
         End Property
     End Class

@@ -22,10 +22,6 @@ Public NotInheritable Class ArchiveOptions
         Return NativeApi.WriteBytes(_handle, data(0), count, written) = 0 AndAlso written = count
     End Function
 
-    Public Function SendResponse(ByVal data As Byte(), ByVal count As Integer) As Boolean
-        Return SendData(data, count)
-    End Function
-
     ' False when the count bytes do not all arrive within the timeout.
     Public Function ReceiveData(ByVal data As Byte(), ByVal count As Integer) As Boolean
         Dim received As Integer

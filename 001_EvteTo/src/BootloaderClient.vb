@@ -928,7 +928,7 @@ Public NotInheritable Class BootloaderClient
 
         arFrame(lLen + 5) = CByte(BinaryHelper.SumBytes(arFrame, 0, lLen + 5, 1, True) And 255UL)
 
-        Return SPort.SendResponse(arFrame, lLen + 6)
+        Return SPort.SendData(arFrame, lLen + 6)
 
     End Function
 

@@ -7,12 +7,6 @@ Friend Class CatalogItem
         cot = code
     End Sub
 
-    Friend ReadOnly Property GPSString As String
-        Get
-            Return cot
-        End Get
-    End Property
-
     Friend Shared Function cpb() As List(Of CatalogItem)
         Dim list As New List(Of CatalogItem)
         For Each port As String In IO.Ports.SerialPort.GetPortNames()

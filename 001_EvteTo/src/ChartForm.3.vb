@@ -11,7 +11,7 @@ Partial Friend NotInheritable Class ChartForm
         Try
             Cursor.Current = Cursors.WaitCursor
 
-            Select Case GetPaletteCombo().SelectedItem.ToString
+            Select Case GetChartTemplateCombo().SelectedItem.ToString
                 Case StringTable.GetText(-1388871827)
                     GetChart().Palette = ChartColorPalette.Berry
                 Case StringTable.GetText(-1388871919)
@@ -38,12 +38,12 @@ Partial Friend NotInheritable Class ChartForm
                     ' Layout files are loaded only after the form has loaded, so restoring the
                     ' selection during load cannot load one.
                     If _isLoaded Then
-                        If System.IO.File.Exists(ScanUtilities.LogFolder & StringTable.GetText(-1388872052) & GetPaletteCombo().SelectedItem & ".csv") Then
+                        If System.IO.File.Exists(ScanUtilities.LogFolder & StringTable.GetText(-1388872052) & GetChartTemplateCombo().SelectedItem & ".csv") Then
                             GetChart().Series.Clear()
                             ' Any item that is not a built-in palette is treated as a saved layout
                             ' file in the log folder. The series are cleared first so the loaded
                             ' layout replaces them. If the file does not exist, nothing changes.
-                            CallByName(GetChart(), StringTable.GetText(-1388872025), CallType.Method, ScanUtilities.LogFolder & StringTable.GetText(-1388872052) & GetPaletteCombo().SelectedItem & ".csv")
+                            CallByName(GetChart(), StringTable.GetText(-1388872025), CallType.Method, ScanUtilities.LogFolder & StringTable.GetText(-1388872052) & GetChartTemplateCombo().SelectedItem & ".csv")
                             RefreshChart(String.Empty, String.Empty)
                         End If
                     End If
@@ -87,8 +87,8 @@ Partial Friend NotInheritable Class ChartForm
             SetLogTwoList(logList)
         End If
 
-        If GetPaletteCombo().SelectedItem <> Nothing Then
-            CallByName(ScanUtilities.AppSettings, StringTable.GetText(-1388872110), CallType.Method, StringTable.GetText(-1388872128), StringTable.GetText(-1388872131), GetPaletteCombo().SelectedItem)
+        If GetChartTemplateCombo().SelectedItem <> Nothing Then
+            CallByName(ScanUtilities.AppSettings, StringTable.GetText(-1388872110), CallType.Method, StringTable.GetText(-1388872128), StringTable.GetText(-1388872131), GetChartTemplateCombo().SelectedItem)
         End If
     End Sub
 
@@ -118,14 +118,14 @@ Partial Friend NotInheritable Class ChartForm
         If ScanUtilities.IsAlarmTriggered Then
             Close()
         Else
-            FileListHelpers.FillFileCombo(GetPaletteCombo())
+            FileListHelpers.FillFileCombo(GetChartTemplateCombo())
             ConfigureAxes()
             GetGearSelector().SelectedIndex = DataHelpers.SharedCalculator.Setup.SampleCount
             GetSmoothingCombo().SelectedIndex = DataHelpers.SharedCalculator.Setup.DecimalPlaces
             RefreshChart(String.Empty, String.Empty)
             ' This runs while _isLoaded is still False, so selecting a saved layout name here does
             ' not load its file; only a built-in palette takes effect.
-            GetPaletteCombo().SelectedItem = ScanUtilities.AppSettings.GetString(StringTable.GetText(-1388872128), StringTable.GetText(-1388872131), StringTable.GetText(-1388902494))
+            GetChartTemplateCombo().SelectedItem = ScanUtilities.AppSettings.GetString(StringTable.GetText(-1388872128), StringTable.GetText(-1388872131), StringTable.GetText(-1388902494))
             _isLoaded = True
         End If
     End Sub

@@ -483,7 +483,7 @@ Partial Friend NotInheritable Class ChartForm
                 favCombo = GetFavouritesOneCombo()
                 favName = CStr(favCombo.Tag)
                 logList = GetLogOneList()
-                FileListHelpers.SaveCheckedItems(favName, logList, StringTable.egs(-1388872086), AppHost.cyi().daf().GetLogNameBox().Text)
+                FileListHelpers.SaveCheckedItems(favName, logList, StringTable.egs(-1388872086), AppHost.GetCurrent().GetMainForm().GetLogNameBox().Text)
                 SetLogOneList(logList)
                 favCombo.Tag = favName
             End If
@@ -493,7 +493,7 @@ Partial Friend NotInheritable Class ChartForm
         logList = GetLogOneList()
         ' Favourites are keyed by a per-list string plus the text of a control on the host form.
         ' The second list uses its own key, so the two lists never share entries.
-        FileListHelpers.RestoreCheckedItems(favCombo, logList, StringTable.egs(-1388872086), AppHost.cyi().daf().GetLogNameBox().Text)
+        FileListHelpers.RestoreCheckedItems(favCombo, logList, StringTable.egs(-1388872086), AppHost.GetCurrent().GetMainForm().GetLogNameBox().Text)
         SetLogOneList(logList)
         SetFavouritesOneCombo(favCombo)
 
@@ -511,14 +511,14 @@ Partial Friend NotInheritable Class ChartForm
                 favCombo = GetFavouritesTwoCombo()
                 favName = CStr(favCombo.Tag)
                 logList = GetLogTwoList()
-                FileListHelpers.SaveCheckedItems(favName, logList, StringTable.egs(-1388872183), AppHost.cyi().daf().GetLogNameBox().Text)
+                FileListHelpers.SaveCheckedItems(favName, logList, StringTable.egs(-1388872183), AppHost.GetCurrent().GetMainForm().GetLogNameBox().Text)
                 SetLogTwoList(logList)
                 favCombo.Tag = favName
             End If
         End If
         favCombo = GetFavouritesTwoCombo()
         logList = GetLogTwoList()
-        FileListHelpers.RestoreCheckedItems(favCombo, logList, StringTable.egs(-1388872183), AppHost.cyi().daf().GetLogNameBox().Text)
+        FileListHelpers.RestoreCheckedItems(favCombo, logList, StringTable.egs(-1388872183), AppHost.GetCurrent().GetMainForm().GetLogNameBox().Text)
         SetLogTwoList(logList)
         SetFavouritesTwoCombo(favCombo)
 

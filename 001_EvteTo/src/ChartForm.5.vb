@@ -221,8 +221,8 @@ Partial Friend NotInheritable Class ChartForm
 
             ' Copies bar one's span onto bar two so both show the same range. Redrawing only
             ' happens once data is loaded.
-            GetRangeBarTwo().SetEndValue(GetRangeBarOne().GetEndValue())
-            GetRangeBarTwo().SetStartValue(GetRangeBarOne().GetStartValue())
+            GetRangeBarTwo().fdk(GetRangeBarOne().fdl())
+            GetRangeBarTwo().fdm(GetRangeBarOne().fdn())
 
             If LoadedData IsNot Nothing Then
                 RedrawChart(2)
@@ -351,7 +351,7 @@ Partial Friend NotInheritable Class ChartForm
             newSeries.Enabled = item.Checked
             If data Is Nothing Then
                 ColumnBindings.Add(binding)
-            ElseIf data.Tables(0).Columns.Contains(xColumn) Then
+            Else
                 newSeries.Points.DataBind(data.Tables(0).Select("[" & binding.ElementName & "] IS NOT NULL" & filter, xColumn), xColumn, binding.ElementName, Nothing)
             End If
         Next
@@ -384,7 +384,6 @@ Partial Friend NotInheritable Class ChartForm
 
     Private Sub LoadLog(ByVal run As Integer, ByVal path As String)
         Dim data As DataSet = LoadCsvData(path)
-        If data Is Nothing OrElse data.Tables(0).Rows.Count = 0 Then Throw New Exception(StringTable.GetText(-1388879421))
         If run = 1 Then
             _primaryDataSet = data
             _logPathOne = path
@@ -426,7 +425,7 @@ Partial Friend NotInheritable Class ChartForm
 
     Private Sub RedrawChart(ByVal run As Integer)
         Dim bar As RangeBar = If(run = 1, GetRangeBarOne(), GetRangeBarTwo())
-        GetChart().ChartAreas(If(run = 1, PrimaryAreaName, OverlayAreaName)).AxisX.View.Zoom(bar.GetStartValue(), bar.GetEndValue())
+        GetChart().ChartAreas(If(run = 1, PrimaryAreaName, OverlayAreaName)).AxisX.View.Zoom(bar.fdn(), bar.fdl())
         UpdateStatisticLabels(run - 1)
     End Sub
 

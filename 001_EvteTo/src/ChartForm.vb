@@ -249,9 +249,6 @@ Partial Friend NotInheritable Class ChartForm
     Friend Function GetMaxSamplesCaption() As System.Windows.Forms.Label
         Return _maxSamplesCaption
     End Function
-    Friend Function GetPaletteCombo() As System.Windows.Forms.ComboBox
-        Return _chartTemplateCombo
-    End Function
     Friend Function GetPeakPowerLabel() As System.Windows.Forms.Label
         Return _peakPowerLabel
     End Function
@@ -348,22 +345,22 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetCalcPowerButton(ByVal value As System.Windows.Forms.Button)
         If _calcPowerButton IsNot Nothing Then RemoveHandler _calcPowerButton.Click, AddressOf OnCalcPowerClick
         _calcPowerButton = value
-        If value IsNot Nothing Then AddHandler value.Click, AddressOf OnCalcPowerClick
+        AddHandler value.Click, AddressOf OnCalcPowerClick
     End Sub
     Friend Sub SetCalcPowerTorqueMenuItem(ByVal value As System.Windows.Forms.MenuItem)
         If _calcPowerMenuItem IsNot Nothing Then RemoveHandler _calcPowerMenuItem.Click, AddressOf OnCalcPowerClick
         _calcPowerMenuItem = value
-        If value IsNot Nothing Then AddHandler value.Click, AddressOf OnCalcPowerClick
+        AddHandler value.Click, AddressOf OnCalcPowerClick
     End Sub
     Friend Sub SetCalcTorqueButton(ByVal value As System.Windows.Forms.Button)
         If _powerTorqueSettingsButton IsNot Nothing Then RemoveHandler _powerTorqueSettingsButton.Click, AddressOf ShowDetailForm
         _powerTorqueSettingsButton = value
-        If value IsNot Nothing Then AddHandler value.Click, AddressOf ShowDetailForm
+        AddHandler value.Click, AddressOf ShowDetailForm
     End Sub
     Friend Sub SetChart(ByVal value As Dundas.Charting.WinControl.Chart)
         If _chart IsNot Nothing Then RemoveHandler _chart.AxisViewChanged, AddressOf OnChartViewChanged
         _chart = value
-        If value IsNot Nothing Then AddHandler value.AxisViewChanged, AddressOf OnChartViewChanged
+        AddHandler value.AxisViewChanged, AddressOf OnChartViewChanged
     End Sub
     Friend Sub SetChartContextMenu(ByVal value As System.Windows.Forms.ContextMenu)
         _chartContextMenu = value
@@ -374,12 +371,12 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetChartTemplateCombo(ByVal value As System.Windows.Forms.ComboBox)
         If _chartTemplateCombo IsNot Nothing Then RemoveHandler _chartTemplateCombo.SelectedIndexChanged, AddressOf PaletteSelectionChanged
         _chartTemplateCombo = value
-        If value IsNot Nothing Then AddHandler value.SelectedIndexChanged, AddressOf PaletteSelectionChanged
+        AddHandler value.SelectedIndexChanged, AddressOf PaletteSelectionChanged
     End Sub
     Friend Sub SetCrossTabButton(ByVal value As System.Windows.Forms.Button)
         If _crossTabButton IsNot Nothing Then RemoveHandler _crossTabButton.Click, AddressOf OpenSettingsEditor
         _crossTabButton = value
-        If value IsNot Nothing Then AddHandler value.Click, AddressOf OpenSettingsEditor
+        AddHandler value.Click, AddressOf OpenSettingsEditor
     End Sub
     Friend Sub SetDataItemsPanel(ByVal value As System.Windows.Forms.Panel)
         _dataItemsPanel = value
@@ -387,27 +384,27 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetDisplayLogDataCheck(ByVal value As System.Windows.Forms.CheckBox)
         If _displayLogCheck IsNot Nothing Then RemoveHandler _displayLogCheck.CheckedChanged, AddressOf ApplySeriesVisibility
         _displayLogCheck = value
-        If value IsNot Nothing Then AddHandler value.CheckedChanged, AddressOf ApplySeriesVisibility
+        AddHandler value.CheckedChanged, AddressOf ApplySeriesVisibility
     End Sub
     Friend Sub SetDisplayPowerCheck(ByVal value As System.Windows.Forms.CheckBox)
         If _displayPowerCheck IsNot Nothing Then RemoveHandler _displayPowerCheck.CheckedChanged, AddressOf ApplyPrimarySeriesChecks
         _displayPowerCheck = value
-        If value IsNot Nothing Then AddHandler value.CheckedChanged, AddressOf ApplyPrimarySeriesChecks
+        AddHandler value.CheckedChanged, AddressOf ApplyPrimarySeriesChecks
     End Sub
     Friend Sub SetDisplayTorqueCheck(ByVal value As System.Windows.Forms.CheckBox)
         If _displayTorqueCheck IsNot Nothing Then RemoveHandler _displayTorqueCheck.CheckedChanged, AddressOf ApplyOverlaySeriesChecks
         _displayTorqueCheck = value
-        If value IsNot Nothing Then AddHandler value.CheckedChanged, AddressOf ApplyOverlaySeriesChecks
+        AddHandler value.CheckedChanged, AddressOf ApplyOverlaySeriesChecks
     End Sub
     Friend Sub SetFavouritesOneCombo(ByVal value As System.Windows.Forms.ComboBox)
         If _favouritesOneCombo IsNot Nothing Then RemoveHandler _favouritesOneCombo.SelectedIndexChanged, AddressOf OnPrimaryListChanged
         _favouritesOneCombo = value
-        If value IsNot Nothing Then AddHandler value.SelectedIndexChanged, AddressOf OnPrimaryListChanged
+        AddHandler value.SelectedIndexChanged, AddressOf OnPrimaryListChanged
     End Sub
     Friend Sub SetFavouritesTwoCombo(ByVal value As System.Windows.Forms.ComboBox)
         If _favouritesTwoCombo IsNot Nothing Then RemoveHandler _favouritesTwoCombo.SelectedIndexChanged, AddressOf OnSecondaryListChanged
         _favouritesTwoCombo = value
-        If value IsNot Nothing Then AddHandler value.SelectedIndexChanged, AddressOf OnSecondaryListChanged
+        AddHandler value.SelectedIndexChanged, AddressOf OnSecondaryListChanged
     End Sub
     Friend Sub SetGearCaption(ByVal value As System.Windows.Forms.Label)
         _gearCaption = value
@@ -418,12 +415,12 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetGearSelector(ByVal value As System.Windows.Forms.ComboBox)
         If _gearCombo IsNot Nothing Then RemoveHandler _gearCombo.SelectedIndexChanged, AddressOf OnIntervalIndexChanged
         _gearCombo = value
-        If value IsNot Nothing Then AddHandler value.SelectedIndexChanged, AddressOf OnIntervalIndexChanged
+        AddHandler value.SelectedIndexChanged, AddressOf OnIntervalIndexChanged
     End Sub
     Friend Sub SetHorizontalZoomMenuItem(ByVal value As System.Windows.Forms.MenuItem)
         If _horizontalZoomMenuItem IsNot Nothing Then RemoveHandler _horizontalZoomMenuItem.Click, AddressOf OnCursorToggleClick
         _horizontalZoomMenuItem = value
-        If value IsNot Nothing Then AddHandler value.Click, AddressOf OnCursorToggleClick
+        AddHandler value.Click, AddressOf OnCursorToggleClick
     End Sub
     Friend Sub SetLeftPanel(ByVal value As System.Windows.Forms.Panel)
         _leftPanel = value
@@ -437,12 +434,12 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetLoadLogOneButton(ByVal value As System.Windows.Forms.Button)
         If _loadLogOneButton IsNot Nothing Then RemoveHandler _loadLogOneButton.Click, AddressOf OnLoadLogClick
         _loadLogOneButton = value
-        If value IsNot Nothing Then AddHandler value.Click, AddressOf OnLoadLogClick
+        AddHandler value.Click, AddressOf OnLoadLogClick
     End Sub
     Friend Sub SetLoadLogTwoButton(ByVal value As System.Windows.Forms.Button)
         If _loadLogTwoButton IsNot Nothing Then RemoveHandler _loadLogTwoButton.Click, AddressOf OnLoadLogClick
         _loadLogTwoButton = value
-        If value IsNot Nothing Then AddHandler value.Click, AddressOf OnLoadLogClick
+        AddHandler value.Click, AddressOf OnLoadLogClick
     End Sub
     Friend Sub SetLogOneCaption(ByVal value As System.Windows.Forms.Label)
         _logOneCaption = value
@@ -453,7 +450,7 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetLogOneList(ByVal value As System.Windows.Forms.ListView)
         If _logOneList IsNot Nothing Then RemoveHandler _logOneList.ItemChecked, AddressOf OnLogItemChecked
         _logOneList = value
-        If value IsNot Nothing Then AddHandler value.ItemChecked, AddressOf OnLogItemChecked
+        AddHandler value.ItemChecked, AddressOf OnLogItemChecked
     End Sub
     Friend Sub SetLogTwoLabel(ByVal value As System.Windows.Forms.Label)
         _logTwoLabel = value
@@ -461,7 +458,7 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetLogTwoList(ByVal value As System.Windows.Forms.ListView)
         If _logTwoList IsNot Nothing Then RemoveHandler _logTwoList.ItemChecked, AddressOf OnLogItemChecked
         _logTwoList = value
-        If value IsNot Nothing Then AddHandler value.ItemChecked, AddressOf OnLogItemChecked
+        AddHandler value.ItemChecked, AddressOf OnLogItemChecked
     End Sub
     Friend Sub SetMainSplitter(ByVal value As System.Windows.Forms.Splitter)
         _mainSplitter = value
@@ -475,7 +472,7 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetMapTracerButton(ByVal value As System.Windows.Forms.Button)
         If _mapTracerButton IsNot Nothing Then RemoveHandler _mapTracerButton.Click, AddressOf OpenDataViewer
         _mapTracerButton = value
-        If value IsNot Nothing Then AddHandler value.Click, AddressOf OpenDataViewer
+        AddHandler value.Click, AddressOf OpenDataViewer
     End Sub
     Friend Sub SetMaxSamplesBox(ByVal value As System.Windows.Forms.TextBox)
         _maxSamplesBox = value
@@ -504,7 +501,7 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetPowerRpmCombo(ByVal value As System.Windows.Forms.ComboBox)
         If _powerRpmCombo IsNot Nothing Then RemoveHandler _powerRpmCombo.SelectedIndexChanged, AddressOf SaveNameSetting
         _powerRpmCombo = value
-        If value IsNot Nothing Then AddHandler value.SelectedIndexChanged, AddressOf SaveNameSetting
+        AddHandler value.SelectedIndexChanged, AddressOf SaveNameSetting
     End Sub
     Friend Sub SetRangeBarOne(ByVal value As RangeBar)
         _rangeBarOne = value
@@ -524,7 +521,7 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetRunsCombo(ByVal value As System.Windows.Forms.ComboBox)
         If _runsCombo IsNot Nothing Then RemoveHandler _runsCombo.SelectedIndexChanged, AddressOf ZoomToSelectedRange
         _runsCombo = value
-        If value IsNot Nothing Then AddHandler value.SelectedIndexChanged, AddressOf ZoomToSelectedRange
+        AddHandler value.SelectedIndexChanged, AddressOf ZoomToSelectedRange
     End Sub
     Friend Sub SetSampleTab(ByVal value As System.Windows.Forms.TabPage)
         _sampleTab = value
@@ -532,7 +529,7 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetSaveAsImageMenuItem(ByVal value As System.Windows.Forms.MenuItem)
         If _saveAsImageMenuItem IsNot Nothing Then RemoveHandler _saveAsImageMenuItem.Click, AddressOf ExportChartImage
         _saveAsImageMenuItem = value
-        If value IsNot Nothing Then AddHandler value.Click, AddressOf ExportChartImage
+        AddHandler value.Click, AddressOf ExportChartImage
     End Sub
     Friend Sub SetSmoothingCaption(ByVal value As System.Windows.Forms.Label)
         _smoothingCaption = value
@@ -540,7 +537,7 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetSmoothingCombo(ByVal value As System.Windows.Forms.ComboBox)
         If _smoothingCombo IsNot Nothing Then RemoveHandler _smoothingCombo.SelectedIndexChanged, AddressOf OnModeIndexChanged
         _smoothingCombo = value
-        If value IsNot Nothing Then AddHandler value.SelectedIndexChanged, AddressOf OnModeIndexChanged
+        AddHandler value.SelectedIndexChanged, AddressOf OnModeIndexChanged
     End Sub
     Friend Sub SetStepTwoLabel(ByVal value As System.Windows.Forms.Label)
         _stepTwoLabel = value
@@ -548,7 +545,7 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetSyncCheck(ByVal value As System.Windows.Forms.CheckBox)
         If _syncCheck IsNot Nothing Then RemoveHandler _syncCheck.CheckedChanged, AddressOf OnOverlayToggled
         _syncCheck = value
-        If value IsNot Nothing Then AddHandler value.CheckedChanged, AddressOf OnOverlayToggled
+        AddHandler value.CheckedChanged, AddressOf OnOverlayToggled
     End Sub
     Friend Sub SetTargetCaption(ByVal value As System.Windows.Forms.Label)
         _targetCaption = value
@@ -583,12 +580,12 @@ Partial Friend NotInheritable Class ChartForm
     Friend Sub SetZoomOutButton(ByVal value As System.Windows.Forms.Button)
         If _zoomOutButton IsNot Nothing Then RemoveHandler _zoomOutButton.Click, AddressOf OnResetZoomClick
         _zoomOutButton = value
-        If value IsNot Nothing Then AddHandler value.Click, AddressOf OnResetZoomClick
+        AddHandler value.Click, AddressOf OnResetZoomClick
     End Sub
     Friend Sub SetZoomOutMenuItem(ByVal value As System.Windows.Forms.MenuItem)
         If _zoomOutMenuItem IsNot Nothing Then RemoveHandler _zoomOutMenuItem.Click, AddressOf OnResetZoomToolClick
         _zoomOutMenuItem = value
-        If value IsNot Nothing Then AddHandler value.Click, AddressOf OnResetZoomToolClick
+        AddHandler value.Click, AddressOf OnResetZoomToolClick
     End Sub
 
 End Class

@@ -25,16 +25,12 @@ Partial Friend NotInheritable Class ChildWindowForm
 
     ' Takes the first capture device and the first free name "VideoN", then starts the preview.
     Friend Sub SetFileName_and_Start()
-        Dim devices As DsDevice() = DsDevice.GetDevicesOfCat(FilterCategory.VideoInputDevice)
-        If devices.Length = 0 Then Throw New Exception("No video capture device found.")
-        SetWindowInfo(devices(0).Name, "0")
+        SetWindowInfo(DsDevice.GetDevicesOfCat(FilterCategory.VideoInputDevice)(0).Name, "0")
         Dim n As Integer = 1
         Dim used As New List(Of String)
-        If MdiParent IsNot Nothing Then
-            For Each f As Form In MdiParent.MdiChildren
-                If TypeOf f Is ChildWindowForm Then used.Add(CType(f, ChildWindowForm).FilePath)
-            Next
-        End If
+        For Each f As Form In MdiParent.MdiChildren
+            If TypeOf f Is ChildWindowForm Then used.Add(CType(f, ChildWindowForm).FilePath)
+        Next
         While used.Contains("Video" & n)
             n += 1
         End While
@@ -55,9 +51,7 @@ Partial Friend NotInheritable Class ChildWindowForm
         For Each d As DsDevice In devices
             If d.Name = WindowType Then Return d
         Next
-        Dim i As Integer = CInt(Val(_session))
-        If i < devices.Length Then Return devices(i)
-        Throw New Exception("Video capture device not found: " & WindowType)
+        Return devices(CInt(Val(_session)))
     End Function
 
     ' Builds the capture graph: preview into this window and, with a file name, capture to that ASF file.

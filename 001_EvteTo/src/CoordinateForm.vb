@@ -9,10 +9,8 @@ Partial Friend NotInheritable Class CoordinateForm
         For Each item As CatalogItem In CatalogItem.cpb()
             cboPort.Items.Add(item.cot)
         Next
-        If workspace IsNot Nothing Then
-            cboPort.Text = workspace.ReadRegistryValue("GPSPort", String.Empty)
-            cboBaud.SelectedItem = workspace.ReadRegistryValue("GPSBaud", "4800")
-        End If
+        cboPort.Text = workspace.ReadRegistryValue("GPSPort", String.Empty)
+        cboBaud.SelectedItem = workspace.ReadRegistryValue("GPSBaud", "4800")
     End Sub
 
     Friend Sub SelectPort(ByVal port As String)
@@ -20,10 +18,8 @@ Partial Friend NotInheritable Class CoordinateForm
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
-        If _workspace IsNot Nothing Then
-            _workspace.SaveRegistryValue("GPSPort", cboPort.Text)
-            _workspace.SaveRegistryValue("GPSBaud", CStr(cboBaud.SelectedItem))
-        End If
+        _workspace.SaveRegistryValue("GPSPort", cboPort.Text)
+        _workspace.SaveRegistryValue("GPSBaud", CStr(cboBaud.SelectedItem))
         DialogResult = DialogResult.OK
         Close()
     End Sub

@@ -177,7 +177,7 @@ Friend Module FileListHelpers
         ' value.
         If cb.SelectedItem IsNot Nothing AndAlso cb.SelectedItem = cakcChecked Then
             cb.SelectedItem = cakcChecked
-            RestoreCheckedItems(cb, lv, StringTable.egs(-1389026530) & cb.Name.Substring(cb.Name.Length - 1, 1) & StringTable.egs(-1388903700), AppHost.cyi().daf().GetLogNameBox().Text)
+            RestoreCheckedItems(cb, lv, StringTable.egs(-1389026530) & cb.Name.Substring(cb.Name.Length - 1, 1) & StringTable.egs(-1388903700), AppHost.GetCurrent().GetMainForm().GetLogNameBox().Text)
         Else
             cb.SelectedItem = cakcChecked
         End If

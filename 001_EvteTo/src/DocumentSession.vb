@@ -25,17 +25,11 @@ Partial Friend NotInheritable Class DocumentSession
 
     Public Sub New(ByVal fileName As String, ByVal top As Integer, ByVal left As Integer, ByVal height As Integer, ByVal width As Integer, ByVal refreshRate As Double, ByVal lines As ArrayList, ByVal caption As String, ByVal status As String, ByVal owner As MainForm2)
         Me.New(fileName, top, left, height, width, refreshRate)
-        If lines IsNot Nothing Then GaugeData = lines
+        GaugeData = lines
         Text = caption
         WindowState = CType([Enum].Parse(GetType(FormWindowState), status), FormWindowState)
         Me.Owner = owner
     End Sub
-
-    Friend ReadOnly Property Lines As ArrayList
-        Get
-            Return GaugeData
-        End Get
-    End Property
 
     Friend ReadOnly Property Caption As String
         Get
@@ -69,10 +63,10 @@ Partial Friend NotInheritable Class DocumentSession
     Private Sub DocumentSession_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         For Each item As GaugeDataItem In GaugeData
             If item.Max <= item.Min Then Continue For
-            If item.GaugeType = gType.LinearGauge AndAlso GaugeContainer1.LinearGauges(item.GaugeName) IsNot Nothing AndAlso GaugeContainer1.LinearGauges(item.GaugeName).Scales.Count > 0 Then
+            If item.GaugeType = gType.LinearGauge Then
                 GaugeContainer1.LinearGauges(item.GaugeName).Scales(0).Minimum = item.Min
                 GaugeContainer1.LinearGauges(item.GaugeName).Scales(0).Maximum = item.Max
-            ElseIf item.GaugeType = gType.CircularGauge AndAlso GaugeContainer1.CircularGauges(item.GaugeName) IsNot Nothing AndAlso GaugeContainer1.CircularGauges(item.GaugeName).Scales.Count > 0 Then
+            ElseIf item.GaugeType = gType.CircularGauge Then
                 GaugeContainer1.CircularGauges(item.GaugeName).Scales(0).Minimum = item.Min
                 GaugeContainer1.CircularGauges(item.GaugeName).Scales(0).Maximum = item.Max
             End If
@@ -86,15 +80,13 @@ Partial Friend NotInheritable Class DocumentSession
             Dim v As Double = CDbl(row(item.DataKey))
             Select Case item.GaugeType
                 Case gType.LinearGauge
-                    Dim g As LinearGauge = GaugeContainer1.LinearGauges(item.GaugeName)
-                    If g IsNot Nothing AndAlso g.Pointers(item.GaugePointerName) IsNot Nothing Then g.Pointers(item.GaugePointerName).Value = v
+                    GaugeContainer1.LinearGauges(item.GaugeName).Pointers(item.GaugePointerName).Value = v
                 Case gType.CircularGauge
-                    Dim g As CircularGauge = GaugeContainer1.CircularGauges(item.GaugeName)
-                    If g IsNot Nothing AndAlso g.Pointers(item.GaugePointerName) IsNot Nothing Then g.Pointers(item.GaugePointerName).Value = v
+                    GaugeContainer1.CircularGauges(item.GaugeName).Pointers(item.GaugePointerName).Value = v
                 Case gType.StateIndicator
-                    If GaugeContainer1.StateIndicators(item.GaugeName) IsNot Nothing Then GaugeContainer1.StateIndicators(item.GaugeName).Value = v
+                    GaugeContainer1.StateIndicators(item.GaugeName).Value = v
                 Case gType.NumericIndicator
-                    If GaugeContainer1.NumericIndicators(item.GaugeName) IsNot Nothing Then GaugeContainer1.NumericIndicators(item.GaugeName).Value = v
+                    GaugeContainer1.NumericIndicators(item.GaugeName).Value = v
             End Select
         Next
         If (Date.Now - _lastPaint).TotalMilliseconds >= ScaleFactor * 10 Then

@@ -6,8 +6,7 @@ Partial Friend NotInheritable Class MainForm2
     Private _slotText As String
 
     Friend NotInheritable Class FormBinder
-        Friend Sub New(ByVal form As Form)
-            Dim f As MainForm2 = CType(form, MainForm2)
+        Friend Sub New(ByVal f As MainForm2)
             AddHandler f.ButtonSlot42.Click, AddressOf f.OnScanClick
             AddHandler f.ActionButton05.Click, AddressOf f.OnLoadClick
             AddHandler f.ActionButton03.Click, AddressOf f.AddEntryFromInput

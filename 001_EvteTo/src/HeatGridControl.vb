@@ -761,9 +761,9 @@ Partial Friend Class HeatGridControl
             Case Keys.Oemplus
                 If e.Shift = False AndAlso e.Control = False AndAlso GetNumberFormat() IsNot Nothing AndAlso GetNumberFormat().ToLower = StringTable.egs(-1389019287).ToLower Then
 
-                    Dim entry As NamedFlag = AppHost.cyi().czs().ShowEditor(ReadCellValue(cursorCell.X, cursorCell.Y), GetEmptyText(), GetCellFormat(), Me.FindForm)
+                    Dim entry As NamedFlag = AppHost.GetCurrent().czs().ShowEditor(ReadCellValue(cursorCell.X, cursorCell.Y), GetEmptyText(), GetCellFormat(), Me.FindForm)
 
-                    If AppHost.cyi().czs().DialogResult = DialogResult.OK Then
+                    If AppHost.GetCurrent().czs().DialogResult = DialogResult.OK Then
 
                         Dim stopLoop As Boolean = False
                         For x As Integer = 0 To rowAxis.Count

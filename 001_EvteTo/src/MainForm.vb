@@ -11,15 +11,6 @@ Partial Friend NotInheritable Class MainForm
         InitializeComponent()
     End Sub
 
-    Friend Property ParentView As MainForm2
-        Get
-            Return ParentMainForm
-        End Get
-        Set(ByVal value As MainForm2)
-            ParentMainForm = value
-        End Set
-    End Property
-
     Friend Function GetMainTabs() As TabControl
         Return MainTabs
     End Function
@@ -44,7 +35,6 @@ Partial Friend NotInheritable Class MainForm
     End Sub
 
     Friend Sub ShowRow(ByVal row As DataRow)
-        If row Is Nothing Then Return
         FillGrid(gridRow, row)
     End Sub
 

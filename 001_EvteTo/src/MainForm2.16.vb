@@ -318,7 +318,7 @@ Partial Friend NotInheritable Class MainForm2
                 rowDest.Item(StringTable.GetString(-1388915338)) = loc_session.GetChartControl().Height
                 rowDest.Item(StringTable.GetString(-1388915333)) = Path.GetFileNameWithoutExtension(loc_session.GetFileName())
                 rowDest.Item(StringTable.GetString(-1388915425)) = loc_session.ScaleFactor
-                rowDest.Item(StringTable.GetString(-1388915402)) = ScanUtilities.SerializeToSoap(loc_session.Lines)
+                rowDest.Item(StringTable.GetString(-1388915402)) = ScanUtilities.SerializeToSoap(loc_session.GaugeData)
                 rowDest.Item(StringTable.GetString(-1388915497)) = loc_session.Caption
                 rowDest.Item(StringTable.GetString(-1388915513)) = loc_session.Status.ToString
                 rowDest.Item(StringTable.GetString(-1388915465)) = String.Empty

@@ -239,7 +239,7 @@ Partial Friend NotInheritable Class MainForm2
 
             ToolWindow = New MainForm
             ' ParentView is set before Show so the new window has its parent from the start.
-            ToolWindow.ParentView = Me
+            ToolWindow.ParentMainForm = Me
             ToolWindow.Show()
 
         Catch ex As Exception

@@ -176,7 +176,7 @@ Partial Friend NotInheritable Class MainForm2
 
     Public Sub ResetDevice()
 
-        NativeApi.LastStatus = NativeApi.ResetDevice(NativeApi.DeviceHandle)
+        NativeApi.LastStatus = NativeApi.PurgeBuffers(NativeApi.DeviceHandle, 3)
 
         ' Only the reset's return code survives in ReturnCode.
         NativeApi.LastStatus = NativeApi.ResetDevice(NativeApi.DeviceHandle)

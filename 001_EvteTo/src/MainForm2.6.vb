@@ -523,7 +523,7 @@ identify:
             _session.SetSpeed(GetInputBox().Text)
             _session.SetParity(Parity.None)
             _session.SetStopBits(StopBits.One)
-            _session.SetPortName(GetPortBox().Text)
+            _session.SetPortName(GetSortModeName())
             _session.SetProtocol(GetProtocol())
             _session.SetFastMode(GetMenuCommand49().Checked)
             _session.SetMaxSize(maxSize)
@@ -543,7 +543,6 @@ identify:
                 _workerThread.Start(_session)
                 ' The timer drains records on the UI thread every 30 ms while the worker runs.
                 _pollTimer.Interval = 30
-                RemoveHandler _pollTimer.Tick, AddressOf ProcessNextRecord
                 AddHandler _pollTimer.Tick, AddressOf ProcessNextRecord
                 _pollTimer.Enabled = True
                 _pollTimer.Start()

@@ -269,11 +269,5 @@ Partial Friend NotInheritable Class MainForm2
     Friend Function GetForceFastCheck() As MenuItem
         Return MenuCommand47
     End Function
-    Friend Function GetPortBox() As MenuItem
-        For Each item As MenuItem In MenuCommand28.MenuItems
-            If item.Checked Then Return item
-        Next
-        Return MenuCommand06
-    End Function
 
 End Class

@@ -96,7 +96,7 @@ Partial Friend NotInheritable Class MainForm2
         If ScanUtilities.LeftPanelState = ScanUtilities.PanelState.UsbDirect Then
             Dim count As Integer
             NativeApi.LastStatus = NativeApi.GetStatus(NativeApi.DeviceHandle, NativeApi.BytesInUse)
-            Dim data(Math.Max(NativeApi.BytesInUse, 1) - 1) As Byte
+            Dim data(NativeApi.BytesInUse - 1) As Byte
             NativeApi.LastStatus = NativeApi.ReadBuffer(NativeApi.DeviceHandle, data, NativeApi.BytesInUse, count)
             Return BitConverter.ToString(data, 0, count)
         End If

@@ -232,8 +232,7 @@ Partial Friend NotInheritable Class MainForm2
             _owner = owner
         End Sub
         Public Overrides Sub OnClick(ByVal sender As SourceGrid.CellContext, ByVal e As EventArgs)
-            Dim box As SourceGrid.Cells.CheckBox = TryCast(sender.Cell, SourceGrid.Cells.CheckBox)
-            If box Is Nothing Then Return
+            Dim box As SourceGrid.Cells.CheckBox = DirectCast(sender.Cell, SourceGrid.Cells.CheckBox)
             box.Checked = Not box.Checked
             ScanUtilities.ActiveProfile.SetRecordFlag(ScanUtilities.ActiveProfile.GetRecordAt(sender.Position.Row - 1), box.Checked)
             _owner.UpdateRowColors()

@@ -510,7 +510,7 @@ Exit_Param:
     End Function
 
     Private Sub OnOpenMainWindowClicked(ByVal sender As Object, ByVal e As System.EventArgs)
-        AppHost.GetCurrent().GetMainWindow().Show()
+        AppHost.GetCurrent().GetMainForm().Show()
     End Sub
 
 #End Region

@@ -6,8 +6,8 @@ Partial Friend NotInheritable Class OptionsDialog
         Me.Owner = owner
         chkYamaha.Checked = Bootstrap.YamahaFilter
         chkRav4.Checked = Bootstrap.Rav4Filter
-        numDelayA.Value = Math.Min(numDelayA.Maximum, Math.Max(0, Bootstrap.OutputDelayA))
-        numDelayB.Value = Math.Min(numDelayB.Maximum, Math.Max(0, Bootstrap.OutputDelayB))
+        numDelayA.Value = Bootstrap.OutputDelayA
+        numDelayB.Value = Bootstrap.OutputDelayB
     End Sub
 
     ' The caller writes the filters to the settings; Bootstrap.SaveSettings stores all four on closing.
@@ -16,8 +16,6 @@ Partial Friend NotInheritable Class OptionsDialog
         Bootstrap.Rav4Filter = chkRav4.Checked
         Bootstrap.OutputDelayA = CInt(numDelayA.Value)
         Bootstrap.OutputDelayB = CInt(numDelayB.Value)
-        ScanUtilities.AppSettings.SetValue("pidlist", "outputdelaydela", Bootstrap.OutputDelayA)
-        ScanUtilities.AppSettings.SetValue("pidlist", "outputdelaydelb", Bootstrap.OutputDelayB)
         DialogResult = DialogResult.OK
         Close()
     End Sub

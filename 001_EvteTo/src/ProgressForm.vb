@@ -30,7 +30,7 @@ Friend NotInheritable Class ProgressForm
 
     ' Shows how much of the point limit the data set's first table fills.
     Private Sub LoadingDynoChartDataForm_Load(ByVal sender As Object, ByVal e As EventArgs)
-        If _dataSet IsNot Nothing AndAlso _dataSet.Tables.Count > 0 Then ReportProgress(_maxAmountOfDataPoints, Math.Min(_dataSet.Tables(0).Rows.Count, _maxAmountOfDataPoints), Label1.Text)
+        If _dataSet IsNot Nothing Then ReportProgress(_maxAmountOfDataPoints, _dataSet.Tables(0).Rows.Count, Label1.Text)
     End Sub
 
     Private Sub DynoChartForm_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)

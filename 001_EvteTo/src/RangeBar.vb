@@ -58,14 +58,6 @@ Friend NotInheritable Class RangeBar
         Invalidate()
     End Sub
 
-    Public Sub SetRangeMinimum(ByVal v As Single)
-        fdm(v)
-    End Sub
-
-    Public Sub SetRangeMaximum(ByVal v As Single)
-        fdk(v)
-    End Sub
-
     Public Function fdn() As Single
         Return rangeMin
     End Function
@@ -87,22 +79,6 @@ Friend NotInheritable Class RangeBar
         rangeMin = Math.Min(v, rangeMax)
         totalMin = Math.Min(totalMin, rangeMin)
         Invalidate()
-    End Sub
-
-    Public Function GetStartValue() As Single
-        Return rangeMin
-    End Function
-
-    Public Sub SetStartValue(ByVal v As Single)
-        fdm(v)
-    End Sub
-
-    Public Function GetEndValue() As Single
-        Return rangeMax
-    End Function
-
-    Public Sub SetEndValue(ByVal v As Single)
-        fdk(v)
     End Sub
 
     Private Function ToPixel(ByVal v As Single) As Integer

@@ -1,3 +1,3 @@
-' RecordInfo.
+' The item type of DataGridViewUtils.LoadedRecords.
 Friend Class RecordInfo
 End Class

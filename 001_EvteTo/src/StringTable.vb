@@ -1,11 +1,5 @@
-' Stand-in for the program's hidden string table. The real table is not part of the first commit
-' and its strings stay hidden: each lookup returns a placeholder, "S" followed by the number's
-' digits without the sign, so that equal numbers give equal text and different numbers different
-' text, and the text is a valid XML name, file name and identifier. It decodes nothing.
+' Stand-in for the hidden string table (not in the first commit): a lookup returns "S" and the number's digits, decoding nothing.
 Friend NotInheritable Class StringTable
-
-    Private Sub New()
-    End Sub
 
     Public Shared Function egs(ByVal id As Integer) As String
         Return "S" & Math.Abs(CLng(id)).ToString(Globalization.CultureInfo.InvariantCulture)

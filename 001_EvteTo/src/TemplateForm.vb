@@ -302,7 +302,7 @@ Friend NotInheritable Class TemplateForm
         ' The session is registered, given an owner and, when this dialog was built with a main
         ' form, an MDI parent before it is shown. The images below are copied only after Show.
         ScanUtilities.OpenSessions.Add(ftm)
-        If Me.m_ParentForm Is Nothing Then ftm.Owner = AppHost.GetInstance().GetOwnerForm()
+        ftm.Owner = AppHost.GetCurrent().GetMainForm()
         If Not (Me.m_ParentForm Is Nothing) Then
             ftm.MdiParent = Me.m_ParentForm
         End If

@@ -299,10 +299,10 @@ Public NotInheritable Class UpdateManager
     End Function
 
     Public Function IsOnline() As Boolean
+        Dim address As Uri = New Uri(StringTable.egs(-1389018474))
+        Dim request As WebRequest = WebRequest.Create(address)
         Dim response As WebResponse
         Try
-            Dim address As Uri = New Uri(StringTable.egs(-1389018474))
-            Dim request As WebRequest = WebRequest.Create(address)
             response = request.GetResponse
             response.Close()
             request = Nothing

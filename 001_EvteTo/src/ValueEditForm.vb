@@ -29,8 +29,8 @@ Friend NotInheritable Class ValueEditForm
         Me.txtNewValue.TabStop = True
         Me.txtNewValue.TabIndex = 0
 
-        ' Load runs inside ShowDialog, so the owner passed to ShowEditor must be a MainForm, or
-        ' this cast throws.
+        ' Load runs inside ShowDialog; an owner passed to ShowEditor that is not a MainForm gives
+        ' no peak torque.
         Dim currentForm As MainForm = TryCast(Me.Owner, MainForm)
 
         m_tempPeakTorque = If(currentForm Is Nothing, Double.NaN, currentForm.getConfigPeakTorque())

@@ -113,6 +113,5 @@ End Class
 Namespace Global.Ionic
     Friend Enum ComparisonOperator
         <Description("=")> EqualTo = 4
-        <Description("!=")> NotEqualTo = 5
     End Enum
 End Namespace

@@ -6,13 +6,11 @@ Namespace DirectShowLib
 
     Public Enum PinDirection
         Input = 0
-        Output = 1
     End Enum
 
     <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Unicode)>
     Public Structure PinInfo
         Public filter As IBaseFilter
-        Public dir As PinDirection
         <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=128)> Public name As String
     End Structure
 
@@ -159,7 +157,7 @@ Namespace DirectShowLib
     End Class
 
     ' A filter of the stand-in graph, named after its device or file; it exposes no pins.
-    Public Class StandInFilter
+    Friend Class StandInFilter
         Implements IBaseFilter
         Public Name As String
         Public Function EnumPins(ByRef e As IEnumPins) As Integer Implements IBaseFilter.EnumPins
@@ -167,7 +165,7 @@ Namespace DirectShowLib
         End Function
     End Class
 
-    Public Class FileSink
+    Friend Class FileSink
         Inherits StandInFilter
         Implements IFileSinkFilter
     End Class
@@ -211,24 +209,10 @@ Namespace DirectShowLib.Dvd
 
     Public Enum DvdKaraokeAssignment
         reserved0 = 0
-        reserved1 = 1
-        LR = 2
-        LRM = 3
-        LR1 = 4
-        LRM1 = 5
-        LR12 = 6
-        LRM12 = 7
     End Enum
 
-    <Flags()> Public Enum DvdKaraokeContents As Short
+    Public Enum DvdKaraokeContents As Short
         GuideVocal1 = &H1
-        GuideVocal2 = &H2
-        GuideMelody1 = &H4
-        GuideMelody2 = &H8
-        GuideMelodyA = &H10
-        GuideMelodyB = &H20
-        SoundEffectA = &H40
-        SoundEffectB = &H80
     End Enum
 
 End Namespace

@@ -10,7 +10,7 @@ Namespace Dundas.Charting.WinControl
         Public Property Zoomable As Boolean = True
         Public Property SizeType As DateTimeIntervalType
         Public Property Position As Double = Double.NaN
-        Public Property Size As Double = Double.NaN
+        Friend Property Size As Double = Double.NaN
         Public ReadOnly Property IsZoomed As Boolean
             Get
                 Return Not Double.IsNaN(Position) AndAlso Not Double.IsNaN(Size)
@@ -192,7 +192,6 @@ Namespace Dundas.Charting.WinControl
             Dim pn As New Pen(c, width)
             Select Case style
                 Case ChartDashStyle.Dash : pn.DashStyle = DashStyle.Dash
-                Case ChartDashStyle.DashDot : pn.DashStyle = DashStyle.DashDot
                 Case ChartDashStyle.DashDotDot : pn.DashStyle = DashStyle.DashDotDot
                 Case ChartDashStyle.Dot : pn.DashStyle = DashStyle.Dot
             End Select

@@ -69,7 +69,7 @@ Namespace Dundas.Charting.WinControl
         Public Sub SaveAsImage(path As String, format As ChartImageFormat)
             Using bmp As New Bitmap(Math.Max(1, Width), Math.Max(1, Height)), g As Graphics = Graphics.FromImage(bmp)
                 Render(g, New Rectangle(0, 0, bmp.Width, bmp.Height), False)
-                bmp.Save(path, {ImageFormat.Bmp, ImageFormat.Png, ImageFormat.Jpeg, ImageFormat.Gif}(format))
+                bmp.Save(path, ImageFormat.Bmp)
             End Using
         End Sub
 
@@ -157,7 +157,7 @@ Namespace Dundas.Charting.WinControl
             If items.Count = 0 Then Return r
             Dim h As Single = Font.Height + 8
             Dim x As Single = If(lg.Alignment = StringAlignment.Near, r.X, If(lg.Alignment = StringAlignment.Far, r.Right - total, r.X + (r.Width - total) / 2))
-            Dim box As New RectangleF(Math.Max(r.X, x), If(lg.Docking = LegendDocking.Top, r.Y, r.Bottom - h), Math.Min(total, r.Width), h)
+            Dim box As New RectangleF(Math.Max(r.X, x), r.Y, Math.Min(total, r.Width), h)
             If lg.ShadowOffset > 0 Then
                 Using br As New SolidBrush(Color.FromArgb(80, Color.Black)) : g.FillRectangle(br, box.X + lg.ShadowOffset, box.Y + lg.ShadowOffset, box.Width, box.Height) : End Using
             End If
@@ -172,8 +172,7 @@ Namespace Dundas.Charting.WinControl
                 Using br As New SolidBrush(ForeColor) : g.DrawString(t, Font, br, x + 20, box.Y + 4) : End Using
                 x += 26 + g.MeasureString(t, Font).Width
             Next
-            If lg.Docking = LegendDocking.Top Then Return RectangleF.FromLTRB(r.Left, r.Top + h + 4, r.Right, r.Bottom)
-            Return RectangleF.FromLTRB(r.Left, r.Top, r.Right, r.Bottom - h - 4)
+            Return RectangleF.FromLTRB(r.Left, r.Top + h + 4, r.Right, r.Bottom)
         End Function
 
         ' The nearest non-empty data point within 6 pixels of (x, y).
@@ -210,7 +209,7 @@ Namespace Dundas.Charting.WinControl
         Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
             MyBase.OnMouseMove(e)
             If _dragStart.HasValue Then _dragEnd = e.Location : Invalidate() : Return
-            Dim args As New ToolTipEventArgs With {.HitTestResult = HitTest(e.X, e.Y), .X = e.X, .Y = e.Y}
+            Dim args As New ToolTipEventArgs With {.HitTestResult = HitTest(e.X, e.Y)}
             RaiseEvent GetToolTipText(Me, args)
             If args.Text <> _tipText Then
                 _tipText = args.Text
@@ -229,11 +228,11 @@ Namespace Dundas.Charting.WinControl
                 If Not a.Inner.Contains(s) Then Continue For
                 If a.CursorX.UserSelection AndAlso a.AxisX.View.Zoomable AndAlso Math.Abs(e.X - s.X) > 4 Then
                     a.AxisX.View.Zoom(a.AxisX.FromPixel(s.X, a.Inner), a.AxisX.FromPixel(e.X, a.Inner))
-                    RaiseEvent AxisViewChanged(Me, New ViewEventArgs With {.Axis = a.AxisX, .ChartArea = a})
+                    RaiseEvent AxisViewChanged(Me, New ViewEventArgs)
                 End If
                 If a.CursorY.UserSelection AndAlso a.AxisY.View.Zoomable AndAlso Math.Abs(e.Y - s.Y) > 4 Then
                     a.AxisY.View.Zoom(a.AxisY.FromPixel(s.Y, a.Inner), a.AxisY.FromPixel(e.Y, a.Inner))
-                    RaiseEvent AxisViewChanged(Me, New ViewEventArgs With {.Axis = a.AxisY, .ChartArea = a})
+                    RaiseEvent AxisViewChanged(Me, New ViewEventArgs)
                 End If
             Next
         End Sub

@@ -2,20 +2,10 @@
 Imports System.Data
 Namespace Dundas.Charting.WinControl
     Public Class DataPoint
-        Private ReadOnly _attrs As New Dictionary(Of String, String)
         Public Property XValue As Double
         Public Property YValues As Double() = {0}
-        Public Property AxisLabel As String = ""
-        Public Property IsEmpty As Boolean
-        Default Public Property Item(name As String) As String
-            Get
-                Dim v As String = Nothing
-                Return If(_attrs.TryGetValue(name, v), v, "")
-            End Get
-            Set(value As String)
-                _attrs(name) = value
-            End Set
-        End Property
+        Friend Property AxisLabel As String = ""
+        Friend Property IsEmpty As Boolean
     End Class
 
     Public Class PointStyle
@@ -48,9 +38,6 @@ Namespace Dundas.Charting.WinControl
         End Function
         Public Sub DataBind(dataSource As Object, xField As String, yFields As String, otherFields As String)
             Clear()
-            If TypeOf dataSource Is DataSet Then dataSource = DirectCast(dataSource, DataSet).Tables(0)
-            If TypeOf dataSource Is DataTable Then dataSource = DirectCast(dataSource, DataTable).Rows
-            If dataSource Is Nothing Then Return
             Dim ys As String() = yFields.Split(","c)
             For Each item As Object In DirectCast(dataSource, IEnumerable)
                 Dim p As New DataPoint With {.YValues = New Double(ys.Length - 1) {}}
@@ -59,21 +46,13 @@ Namespace Dundas.Charting.WinControl
                     Dim v As Object = Field(item, ys(i).Trim())
                     If v Is Nothing OrElse IsDBNull(v) Then p.IsEmpty = True Else p.YValues(i) = CDbl(v)
                 Next
-                If Not String.IsNullOrEmpty(otherFields) Then
-                    For Each pair As String In otherFields.Split(","c)
-                        Dim kv As String() = pair.Split("="c)
-                        Dim v As Object = Field(item, kv(kv.Length - 1).Trim())
-                        p(kv(0).Trim()) = If(v Is Nothing OrElse IsDBNull(v), "", CStr(v))
-                    Next
-                End If
                 Add(p)
             Next
         End Sub
         Private Shared Function Field(item As Object, name As String) As Object
             If String.IsNullOrEmpty(name) Then Return Nothing
             If TypeOf item Is DataRowView Then Return DirectCast(item, DataRowView)(name)
-            If TypeOf item Is DataRow Then Return DirectCast(item, DataRow)(name)
-            Return CallByName(item, name, CallType.Get)
+            Return DirectCast(item, DataRow)(name)
         End Function
         Protected Overrides Sub InsertItem(index As Integer, item As DataPoint)
             MyBase.InsertItem(index, item) : _owner.Changed()

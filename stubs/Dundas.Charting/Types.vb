@@ -19,7 +19,6 @@ Namespace Dundas.Charting.WinControl
         SeaGreen
     End Enum
     Public Enum ChartValueTypes
-        Auto
         [Double]
         DateTime
         Int
@@ -27,7 +26,6 @@ Namespace Dundas.Charting.WinControl
     Public Enum ChartDashStyle
         NotSet
         Dash
-        DashDot
         DashDotDot
         Dot
         Solid
@@ -51,7 +49,6 @@ Namespace Dundas.Charting.WinControl
     End Enum
     Public Enum LegendDocking
         Top
-        Bottom
     End Enum
     Public Enum BorderSkinStyle
         None
@@ -62,12 +59,10 @@ Namespace Dundas.Charting.WinControl
         VariableCount
     End Enum
     <Flags> Public Enum AreaAlignOrientation
-        None = 0
         Vertical = 1
         Horizontal = 2
     End Enum
     <Flags> Public Enum LabelsAutoFitStyle
-        None = 0
         IncreaseFont = 1
         DecreaseFont = 2
         WordWrap = 4
@@ -78,9 +73,6 @@ Namespace Dundas.Charting.WinControl
     End Enum
     Public Enum ChartImageFormat
         Bmp
-        Png
-        Jpeg
-        Gif
     End Enum
 End Namespace
 Namespace Dundas.Charting.WinControl
@@ -252,13 +244,9 @@ Namespace Dundas.Charting.WinControl
         Inherits EventArgs
         Public Property HitTestResult As HitTestResult
         Public Property Text As String = ""
-        Public Property X As Integer
-        Public Property Y As Integer
     End Class
 
     Public Class ViewEventArgs
         Inherits EventArgs
-        Public Property Axis As Axis
-        Public Property ChartArea As ChartArea
     End Class
 End Namespace

@@ -8,7 +8,6 @@ Imports System.Xml.Serialization
 Namespace Dundas.Gauges.WinControl
 
     Public Enum ResizeMode
-        None
         AutoFit
     End Enum
 
@@ -128,12 +127,11 @@ Namespace Dundas.Gauges.WinControl
 
     Public Class GaugeImage
         Inherits GaugeBase
-        Public Property ResizeMode As ResizeMode = ResizeMode.AutoFit
+        Public Property ResizeMode As ResizeMode
     End Class
 
     Public Class InputValue
         Inherits NamedElement
-        Public Property Value As Double
     End Class
 
     ' Everything a template file holds.
@@ -181,7 +179,7 @@ Namespace Dundas.Gauges.WinControl
             Serializer = New GaugeSerializer(Me)
         End Sub
 
-        <Browsable(False)> Public Property Template As GaugeLayout
+        Friend Property Template As GaugeLayout
             Get
                 Return _layout
             End Get
@@ -261,7 +259,7 @@ Namespace Dundas.Gauges.WinControl
             If img Is Nothing Then Return False
             Using ia As New ImageAttributes
                 If trans.A <> 0 Then ia.SetColorKey(trans, trans)
-                g.DrawImage(img, If(r.Size.IsEmpty, New Rectangle(Point.Round(r.Location), img.Size), Rectangle.Round(r)), 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, ia)
+                g.DrawImage(img, Rectangle.Round(r), 0, 0, img.Width, img.Height, GraphicsUnit.Pixel, ia)
             End Using
             Return True
         End Function
@@ -287,9 +285,7 @@ Namespace Dundas.Gauges.WinControl
             Dim all As Rectangle = ClientRectangle
             DrawFrame(g, BackFrame, New RectangleF(0, 0, all.Width - 1, all.Height - 1))
             For Each im As GaugeImage In Images
-                Dim r As RectangleF = im.Area(all)
-                If im.ResizeMode = ResizeMode.None Then r.Size = SizeF.Empty
-                DrawFile(g, im.Image, im.ImageTransColor, r)
+                DrawFile(g, im.Image, im.ImageTransColor, im.Area(all))
             Next
             For Each cg As CircularGauge In CircularGauges
                 Dim r As RectangleF = cg.Area(all)

@@ -1,39 +1,23 @@
 ' Stand-in for SourceGrid (with DevAge.Drawing), a grid control the project needs and no registry here serves.
-Imports System.ComponentModel
 
 Namespace DevAge.Drawing
     Public Enum ContentAlignment
-        TopLeft = 1
-        TopCenter = 2
-        TopRight = 4
         MiddleLeft = 16
-        MiddleCenter = 32
-        MiddleRight = 64
-        BottomLeft = 256
-        BottomCenter = 512
-        BottomRight = 1024
     End Enum
 End Namespace
 
 Namespace SourceGrid
 
     Public Enum CellOptimizeMode
-        Both
         ForRows
-        ForColumns
     End Enum
 
     Public Enum GridSelectionMode
-        Cell
         Row
-        Column
     End Enum
 
-    <Flags()> Public Enum AutoSizeMode
-        None = 0
-        EnableAutoSize = 1
-        EnableStretch = 2
-        [Default] = 3
+    Public Enum AutoSizeMode
+        None
     End Enum
 
     Public Structure Position
@@ -49,56 +33,40 @@ Namespace SourceGrid
             Start = New Position(Math.Min(startRow, endRow), Math.Min(startCol, endCol))
             [End] = New Position(Math.Max(startRow, endRow), Math.Max(startCol, endCol))
         End Sub
-        Public Function Contains(ByVal p As Position) As Boolean
+        Friend Function Contains(ByVal p As Position) As Boolean
             Return p.Row >= Start.Row AndAlso p.Row <= [End].Row AndAlso p.Column >= Start.Column AndAlso p.Column <= [End].Column
         End Function
     End Structure
 
     Public Class RangeRegion
         Inherits List(Of Range)
-        Public Overloads Function Contains(ByVal p As Position) As Boolean
+        Friend Overloads Function Contains(ByVal p As Position) As Boolean
             Return Exists(Function(r) r.Contains(p))
         End Function
     End Class
 
     Public Class RangeRegionChangedEventArgs
         Inherits EventArgs
-        Public Property AddedRange As RangeRegion
-        Public Property RemovedRange As RangeRegion
     End Class
 
     Public Delegate Sub RangeRegionChangedEventHandler(ByVal sender As Object, ByVal e As RangeRegionChangedEventArgs)
 
     Public Structure CellContext
-        Public Grid As Grid, Position As Position, Cell As Cells.ICell
-        Public Sub New(ByVal g As Grid, ByVal p As Position, ByVal c As Cells.ICell)
-            Grid = g : Position = p : Cell = c
+        Public Position As Position, Cell As Cells.ICell
+        Friend Sub New(ByVal p As Position, ByVal c As Cells.ICell)
+            Position = p : Cell = c
         End Sub
-        Public Property Value As Object
-            Get
-                Return Cell.Value
-            End Get
-            Set(ByVal v As Object)
-                Cell.Value = v
-            End Set
-        End Property
-        Public ReadOnly Property DisplayText As String
-            Get
-                Return Cell.DisplayText
-            End Get
-        End Property
     End Structure
 
     Public Class RowInfo
         Public Property Tag As Object
-        Public Property Height As Integer = 20
+        Friend Property Height As Integer = 20
         Friend ReadOnly Cells As New List(Of Cells.ICell)
     End Class
 
     Public Class ColumnInfo
-        Public Property Tag As Object
         Public Property Width As Integer = 80
-        Public Property AutoSizeMode As AutoSizeMode = AutoSizeMode.Default
+        Public Property AutoSizeMode As AutoSizeMode
     End Class
 
     Public Class RowInfoCollection
@@ -273,7 +241,7 @@ Namespace SourceGrid
                         If cell IsNot Nothing Then cell.View.Draw(g, rc, cell)
                         Dim p As New Position(r, c)
                         If Selection.GetSelectionRegion().Contains(p) Then
-                            Using b As New SolidBrush(If(Selection.Focus.Equals(p) OrElse SelectionMode = GridSelectionMode.Row AndAlso Selection.Focus.Row = r, Selection.FocusBackColor, Selection.BackColor))
+                            Using b As New SolidBrush(If(Selection.Focus.Row = r, Selection.FocusBackColor, Selection.BackColor))
                                 g.FillRectangle(b, rc)
                             End Using
                         End If
@@ -289,13 +257,13 @@ Namespace SourceGrid
             Dim p As Position = HitTest(e.Location)
             If p.Row < 0 OrElse p.Column < 0 Then Return
             If p.Row >= FixedRows Then
-                Selection.SelectOnly(If(SelectionMode = GridSelectionMode.Row, New Range(p.Row, 0, p.Row, Columns.Count - 1), New Range(p.Row, p.Column, p.Row, p.Column)))
+                Selection.SelectOnly(New Range(p.Row, 0, p.Row, Columns.Count - 1))
                 Selection.Focus = p
             End If
             Dim cell As Cells.ICell = Me(p.Row, p.Column)
             If cell IsNot Nothing Then
                 For Each ctl As Cells.Controllers.IController In cell.Controllers.ToArray()
-                    ctl.OnClick(New CellContext(Me, p, cell), e)
+                    ctl.OnClick(New CellContext(p, cell), e)
                 Next
             End If
             Invalidate()
@@ -325,7 +293,7 @@ Namespace SourceGrid.Selection
         Public Property EnableMultiSelection As Boolean = True
         Public Property BackColor As Color = Color.FromArgb(90, SystemColors.Highlight)
         Public Property FocusBackColor As Color = Color.FromArgb(140, SystemColors.Highlight)
-        Public Property Focus As New Position(-1, -1)
+        Friend Property Focus As New Position(-1, -1)
 
         Friend Sub New(ByVal g As Grid)
             _grid = g
@@ -341,37 +309,28 @@ Namespace SourceGrid.Selection
             Return r
         End Function
 
-        Private Sub Raise(ByVal added As Range?, ByVal removed As RangeRegion)
-            Dim e As New RangeRegionChangedEventArgs With {.AddedRange = New RangeRegion, .RemovedRange = removed}
-            If added.HasValue Then e.AddedRange.Add(added.Value)
+        Private Sub Raise()
             _grid.Invalidate()
-            RaiseEvent SelectionChanged(Me, e)
+            RaiseEvent SelectionChanged(Me, New RangeRegionChangedEventArgs)
         End Sub
 
         Public Sub ResetSelection(ByVal maintainFocus As Boolean)
             If Not maintainFocus Then Focus = New Position(-1, -1)
             If _region.Count = 0 Then Return
-            Dim old As RangeRegion = GetSelectionRegion()
             _region.Clear()
-            Raise(Nothing, old)
+            Raise()
         End Sub
 
         Public Sub SelectRange(ByVal r As Range, ByVal [select] As Boolean)
-            Dim old As RangeRegion = GetSelectionRegion()
-            If [select] Then
-                If Not EnableMultiSelection Then _region.Clear() : r = New Range(r.Start.Row, r.Start.Column, r.Start.Row, If(_grid.SelectionMode = GridSelectionMode.Row, r.End.Column, r.Start.Column))
-                _region.Add(r)
-                Raise(r, old)
-            ElseIf _region.Remove(r) Then
-                Raise(Nothing, old)
-            End If
+            If Not EnableMultiSelection Then _region.Clear() : r = New Range(r.Start.Row, r.Start.Column, r.Start.Row, r.End.Column)
+            _region.Add(r)
+            Raise()
         End Sub
 
         Friend Sub SelectOnly(ByVal r As Range)
-            Dim old As RangeRegion = GetSelectionRegion()
             _region.Clear()
             _region.Add(r)
-            Raise(r, old)
+            Raise()
         End Sub
 
         Public Sub SelectRow(ByVal row As Integer, ByVal [select] As Boolean)
@@ -407,10 +366,8 @@ Namespace SourceGrid.Cells
         Private _value As Object
         Public Property View As Views.IView = Views.Cell.Default Implements ICellVirtual.View
         Public ReadOnly Property Controllers As New List(Of Controllers.IController) Implements ICellVirtual.Controllers
-        <Browsable(False)> Public Property Grid As Grid Implements ICell.Grid
+        Public Property Grid As Grid Implements ICell.Grid
 
-        Public Sub New()
-        End Sub
         Public Sub New(ByVal value As Object)
             _value = value
         End Sub
@@ -441,7 +398,7 @@ Namespace SourceGrid.Cells
 
     Public Class CheckBox
         Inherits Cell
-        Public Property Caption As String
+        Private ReadOnly Caption As String
         Public Sub New(ByVal caption As String, ByVal checked As Boolean)
             MyBase.New(checked)
             Me.Caption = caption
@@ -482,7 +439,7 @@ Namespace SourceGrid.Cells.Views
 
     Public Class Cell
         Implements IView
-        Public Shared ReadOnly [Default] As New Cell
+        Friend Shared ReadOnly [Default] As New Cell
         Public Property BackColor As Color = Color.White
         Public Property ForeColor As Color = SystemColors.WindowText
 
@@ -498,14 +455,12 @@ Namespace SourceGrid.Cells.Views
 
     Public Class CheckBox
         Inherits Cell
-        Public Shared Shadows ReadOnly [Default] As New CheckBox
-        Public Property CheckBoxAlignment As DevAge.Drawing.ContentAlignment = DevAge.Drawing.ContentAlignment.MiddleCenter
+        Friend Shared Shadows ReadOnly [Default] As New CheckBox
+        Public Property CheckBoxAlignment As DevAge.Drawing.ContentAlignment
 
         Public Overrides Sub Draw(ByVal g As Graphics, ByVal r As Rectangle, ByVal cell As ICell)
             Dim t As String = cell.DisplayText
-            Dim a As Integer = CheckBoxAlignment
-            Dim x As Integer = If((a And &H444) <> 0, r.Right - 16, If((a And &H222) <> 0 AndAlso String.IsNullOrEmpty(t), r.X + (r.Width - 13) \ 2, r.X + 2))
-            Dim y As Integer = If((a And 7) <> 0, r.Y + 2, If((a And &H700) <> 0, r.Bottom - 15, r.Y + (r.Height - 13) \ 2))
+            Dim x As Integer = r.X + 2, y As Integer = r.Y + (r.Height - 13) \ 2
             If BackColor.A <> 0 Then
                 Using b As New SolidBrush(BackColor)
                     g.FillRectangle(b, r)
@@ -518,7 +473,7 @@ Namespace SourceGrid.Cells.Views
 
     Public Class ColumnHeader
         Inherits Cell
-        Public Shared Shadows ReadOnly [Default] As New ColumnHeader With {.BackColor = SystemColors.Control}
+        Friend Shared Shadows ReadOnly [Default] As New ColumnHeader With {.BackColor = SystemColors.Control}
         Public Overrides Sub Draw(ByVal g As Graphics, ByVal r As Rectangle, ByVal cell As ICell)
             MyBase.Draw(g, r, cell)
             ControlPaint.DrawBorder3D(g, r, Border3DStyle.RaisedInner)

@@ -14,7 +14,7 @@ typedef struct { int type; FltMsg mask, pat; } Filter;
 typedef struct { int used; TxMsg m; uint32_t ms; double next; } Periodic;
 typedef struct { int used; uint32_t proto, flags, baud, config[64]; Filter f[10]; Periodic per[10]; RxMsg q[64]; int nq; } Channel;
 
-static int opened, reads;
+static int opened;
 static uint32_t volts[16];
 static Channel ch[4];
 static char last[80];
@@ -122,9 +122,9 @@ int PassThruReadVersion(uint32_t dev, char *fw, char *dll, char *api) {
 int PassThruGetLastError(char *text) { strcpy(text, last); return 0; }
 int PassThruIoctl(uint32_t id, uint32_t ioctl, void *in, void *out) {
   Channel *c = chan(id); const char *mv = getenv("EVTETO_VBATT_MV");
-  if (ioctl == 3) { /* READ_VBATT, on the device id: millivolts with a little ripple */
+  if (ioctl == 3) { /* READ_VBATT, on the device id: millivolts */
     if (!opened || id != 1) return fail(26, "PassThruIoctl");
-    *(uint32_t *)out = (mv ? atoi(mv) : 12600) + (reads++ * 37) % 120; return 0;
+    *(uint32_t *)out = mv ? atoi(mv) : 12600; return 0;
   }
   if (!c) return fail(2, "PassThruIoctl");
   if (ioctl == 2) { /* SET_CONFIG */
@@ -132,9 +132,9 @@ int PassThruIoctl(uint32_t id, uint32_t ioctl, void *in, void *out) {
     for (uint32_t i = 0; i < l->n; i++, pv += 2) if (pv[0] < 64) c->config[pv[0]] = pv[1]; else return fail(5, "PassThruIoctl");
     return 0;
   }
-  if (ioctl == 4) { /* FIVE_BAUD_INIT: the two key bytes follow from the address byte (0x33 gives 08 08) */
-    List *a = in, *b = out; uint8_t k = *(uint8_t *)a->p ^ 0x3B;
-    ((uint8_t *)b->p)[0] = k; ((uint8_t *)b->p)[1] = k; b->n = 2; return 0;
+  if (ioctl == 4) { /* FIVE_BAUD_INIT: the simulated ISO 9141-2 ECU sends its key bytes 08 08 */
+    List *b = out; (void)in;
+    ((uint8_t *)b->p)[0] = 0x08; ((uint8_t *)b->p)[1] = 0x08; b->n = 2; return 0;
   }
   if (ioctl == 7) return 0; /* CLEAR_TX_BUFFER: nothing waits to be sent */
   if (ioctl == 8) { c->nq = 0; return 0; }

@@ -143,8 +143,8 @@ Public Class ChartTests
         Assert.Equal(50.0F, bar.fdn())
         bar.fdm(-10)
         bar.fdk(Single.NaN)
-        Assert.Equal(-10.0F, bar.GetStartValue())
-        Assert.Equal(50.0F, bar.GetEndValue())
+        Assert.Equal(-10.0F, bar.fdn())
+        Assert.Equal(50.0F, bar.fdl())
         bar.fdk(-20)
         Assert.Equal(-10.0F, bar.fdl())
     End Sub

@@ -39,7 +39,7 @@ Public Class GridTests
         grid.SetNumberFormat(StringTable.egs(-1389019287).ToLower())
         ' The editor's "x" stands for the hidden placeholder, so a constant entry formula is used.
         grid.SetEmptyText("42")
-        Dim editor As ValueEditForm = AppHost.cyi().czs()
+        Dim editor As ValueEditForm = AppHost.GetCurrent().czs()
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    If editor.Visible Then timer.Stop() : editor.OK_Button.PerformClick()
