@@ -211,11 +211,11 @@ Partial Friend NotInheritable Class MainForm2
         Next
     End Sub
 
-    ' The ECU in use: its definition file, and the log file saved last.
+    ' The ECU in use: its definition file, and the log the dyno chart loaded last.
     Friend ReadOnly Property Rom As RomInfo
         Get
             Dim ecu As String = GetComboBoxSlot49().Text
-            Return New RomInfo With {.IdFile = If(ScanUtilities.ResourceStrings.ContainsKey(ecu), ScanUtilities.ResourceStrings(ecu), String.Empty), .FilePath = ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388879198), "LastSavedFile", String.Empty)}
+            Return New RomInfo With {.IdFile = If(ScanUtilities.ResourceStrings.ContainsKey(ecu), ScanUtilities.ResourceStrings(ecu), String.Empty), .FilePath = ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty)}
         End Get
     End Property
 
