@@ -333,8 +333,10 @@ Partial Friend NotInheritable Class ChartForm
             If GetLogOneList().Items.Count = 0 Then FileListHelpers.FillListView(GetLogOneList())
             AddListSeries(GetLogOneList(), Nothing, filterOne, String.Empty)
         Else
-            If _primaryDataSet IsNot Nothing Then AddListSeries(GetLogOneList(), _primaryDataSet, filterOne, String.Empty)
-            If LoadedData IsNot Nothing Then AddListSeries(GetLogTwoList(), LoadedData, filterTwo, SeriesNameSuffix)
+            ' A log's path is stored only once the log has loaded into the chart, so the next Load
+            ' reloads only a log it can show.
+            If _primaryDataSet IsNot Nothing Then AddListSeries(GetLogOneList(), _primaryDataSet, filterOne, String.Empty) : ScanUtilities.AppSettings.SetValue(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), _logPathOne)
+            If LoadedData IsNot Nothing Then AddListSeries(GetLogTwoList(), LoadedData, filterTwo, SeriesNameSuffix) : ScanUtilities.AppSettings.SetValue(StringTable.GetString(-1388879198), StringTable.GetString(-1388878396), _logPathTwo)
         End If
         Cursor.Current = Cursors.Default
     End Sub
@@ -403,7 +405,6 @@ Partial Friend NotInheritable Class ChartForm
             GetRangeBarTwo().Visible = True
             FileListHelpers.FillFromDataSet(GetFavouritesTwoCombo(), GetLogTwoList(), data, String.Empty)
         End If
-        ScanUtilities.AppSettings.SetValue(StringTable.GetString(-1388879198), StringTable.GetString(If(run = 1, -1388879276, -1388878396)), path)
     End Sub
 
     Private Sub OnLoadLogClick(ByVal sender As Object, ByVal e As EventArgs)

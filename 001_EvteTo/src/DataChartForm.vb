@@ -547,7 +547,7 @@ Friend NotInheritable Class DataChartForm
 
         If Not DataHelpers.SharedCalculator.Segments Is Nothing Then
             If DataHelpers.SharedCalculator.Segments.Count > 0 Then
-                ' Runs follow the two fixed entries. Combo index 2 therefore maps to GetRecord(1)
+                ' Runs follow the two fixed entries. Combo index 2 therefore maps to GetItem(0)
                 ' in cboRuns_SelectedIndexChanged.
                 For Each oSampleRecord As SampleRecord In DataHelpers.SharedCalculator.Segments
                     cboRuns.Items.Add(oSampleRecord.Label)
@@ -758,11 +758,10 @@ Friend NotInheritable Class DataChartForm
             If Chart1.Series.Count > 0 Then
                 ' A series with no points can't be ticked. Setting NewValue vetoes the check
                 ' before it is applied.
-                If Chart1.Series(e.Index).Points.Count = 0 Then e.NewValue = CheckState.Unchecked : Exit Sub
-                ' Series are addressed by position, so this matches only while ListView1 items and
-                ' chart series are in the same order. A CheckState converts to Boolean as
+                If Chart1.Series(ListView1.Items(e.Index).SubItems(0).Text).Points.Count = 0 Then e.NewValue = CheckState.Unchecked : Exit Sub
+                ' The series is found by the item's name. A CheckState converts to Boolean as
                 ' Unchecked False and anything else True.
-                Chart1.Series(e.Index).Enabled = e.NewValue
+                Chart1.Series(ListView1.Items(e.Index).SubItems(0).Text).Enabled = e.NewValue
             End If
 
             If bChartForStaticData = True Then
@@ -1161,8 +1160,8 @@ Friend NotInheritable Class DataChartForm
                 ' Builds a filter that RefreshChart appends to each Select. For example, Lower
                 ' 12.5 and Upper 30 give " and ([Data Log Elapsed Time (sec)]>=12.50 and [Data Log
                 ' Elapsed Time (sec)]<=30.00)".
-                Me.sDatasetFilter = " and ([Data Log Elapsed Time (sec)]>=" & DataHelpers.SharedCalculator.Segments.GetItem(cboRuns.SelectedIndex - 1).Lower.ToString("0.00") & _
-                                    " and [Data Log Elapsed Time (sec)]<=" & DataHelpers.SharedCalculator.Segments.GetItem(cboRuns.SelectedIndex - 1).Upper.ToString("0.00") & ")"
+                Me.sDatasetFilter = " and ([Data Log Elapsed Time (sec)]>=" & DataHelpers.SharedCalculator.Segments.GetItem(cboRuns.SelectedIndex - 2).Lower.ToString("0.00") & _
+                                    " and [Data Log Elapsed Time (sec)]<=" & DataHelpers.SharedCalculator.Segments.GetItem(cboRuns.SelectedIndex - 2).Upper.ToString("0.00") & ")"
             End If
             RefreshChart(String.Empty, String.Empty)
         Catch ex As Exception

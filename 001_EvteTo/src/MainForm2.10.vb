@@ -445,7 +445,7 @@ Partial Friend NotInheritable Class MainForm2
         Try
             ' This runs on Shown, after the load has finished. ShowDialog blocks until the dialog
             ' closes, and the setting defaults to True.
-            If ScanUtilities.AppSettings.GetBool("pidlist", "autostartlog", True) Then
+            If ScanUtilities.AppSettings.GetBool("Tips", "showontopup", True) Then
                 Dim donation As New DonationForm
                 donation.ShowDialog()
             End If

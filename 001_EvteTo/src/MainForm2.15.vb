@@ -450,6 +450,7 @@ Partial Friend NotInheritable Class MainForm2
 
     Public Sub OpenChildWindow(ByVal left As Integer, ByVal top As Integer, ByVal width As Integer, ByVal height As Integer, ByVal logName As String)
         Dim chart As New ChartForm(True)
+        chart.StartPosition = FormStartPosition.Manual
         chart.Left = left
         chart.Top = top
         chart.Width = width

@@ -274,6 +274,8 @@ Partial Friend NotInheritable Class MainForm2
 
         Try
             LoadCatalogFiles(sourceName, useAlternate)
+            ' The items are new, so the alarms are linked to them again.
+            ScanUtilities.LinkAlarmsToLogs()
         Catch ex As Exception
             ScanUtilities.WriteErrorLog(StringTable.GetString(-1388839139), StringTable.GetString(-1388839113) & sourceName & StringTable.GetString(-1388839211) & If(useAlternate = False, StringTable.GetString(-1388897564), StringTable.GetString(-1388897589)) & StringTable.GetString(-1388890586) & ex.Message & StringTable.GetString(-1388890586) & ex.StackTrace, ex.Message, StringTable.GetString(-1388839113) & sourceName & StringTable.GetString(-1388839211) & If(useAlternate = False, StringTable.GetString(-1388897564), StringTable.GetString(-1388897589)))
         End Try

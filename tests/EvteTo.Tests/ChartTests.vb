@@ -84,6 +84,13 @@ Public Class ChartTests
         Assert.False(boost.Enabled)
         list.Items(0).Checked = True
         Assert.True(boost.Enabled)
+
+        ' A log without the time column cannot be charted; the chart still opens on the last good log.
+        CallPrivate(chart, "LoadLog", 1, WriteLog("notime.csv", "n,Boost", {"1,5,"}))
+        Assert.ThrowsAny(Of Exception)(Sub() chart.RefreshChart(String.Empty, String.Empty))
+        Dim again As New ChartForm(False) With {.Owner = Main}
+        again.Show()
+        Assert.Equal({5.0, 7.0, 9.0}, Ys(again.GetChart().Series("Boost")))
     End Sub
 
     <Fact>
@@ -103,6 +110,26 @@ Public Class ChartTests
         Assert.True(form.Chart1.Series("BoostAll Engines").Points.Count > 0)
         ' The second log rises for 15 rows, then falls: one run after the two fixed entries.
         Assert.Equal(3, form.cboRuns.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub DataChartFormTicksTheItemsOwnLineAndNarrowsToTheChosenRun()
+        ' The filter cannot name the first column, so it gets no line: list and series positions differ.
+        Dim header As String = "AFR [lambda],Data Log Elapsed Time (sec),Crank Angle (degrees)," & StringTable.egs(-1388879552) & ",Boost,OilTemp"
+        Dim rows = Enumerable.Range(1, 20).Select(Function(i) String.Format("14,{0},{1},{0},{0},90,", i, If(i < 15, i, 30 - i) * 100))
+        Dim form As New DataChartForm(False)
+        form.LoadRunFile(WriteLog("c.csv", header, rows))
+        form.LoadFileSource(WriteLog("d.csv", header, rows))
+        form.Show()
+        form.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Boost").Checked = True
+        Assert.True(form.Chart1.Series("Boost").Enabled)
+        Assert.False(form.Chart1.Series("OilTemp").Enabled)
+        ' Averages per 500 degrees of all 20 rows, then of the seconds of the one run, which follows the two
+        ' fixed entries: rows 2 to 16.
+        Assert.Equal({2.5, 7, 15}, Ys(form.Chart1.Series("Boost")))
+        Assert.Equal(3, form.cboRuns.Items.Count)
+        form.cboRuns.SelectedIndex = 2
+        Assert.Equal({3, 7, 76 / 6}, Ys(form.Chart1.Series("Boost")))
     End Sub
 
     <Fact>

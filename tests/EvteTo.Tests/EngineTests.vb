@@ -116,9 +116,9 @@ Public Class EngineTests
         Dim file As String = ScanUtilities.LogFolder & "\Config\alarms.xml"
         ScanUtilities.ExportAlarmsToXml(file)
         ScanUtilities.Alarms = New AlarmCollection
-        Dim boost As New ExpressionSettings With {.ElementName = "Boost"}
-        Dim rpm As New ExpressionSettings With {.ElementName = "Rpm"}
-        Dim speed As New ExpressionSettings With {.ElementName = "Speed"}
+        Dim boost As New ExpressionSettings With {.SourceName = "Boost", .ElementName = "Boost"}
+        Dim rpm As New ExpressionSettings With {.SourceName = "Rpm", .ElementName = "Rpm"}
+        Dim speed As New ExpressionSettings With {.SourceName = "Speed", .ElementName = "Speed"}
         ScanUtilities.NamedValues = New EntryCollection
         For Each item As ExpressionSettings In {boost, rpm, speed}
             ScanUtilities.NamedValues.Add(item)
@@ -132,6 +132,8 @@ Public Class EngineTests
         Assert.Equal({0, 2}, boost.Indices)
         Assert.Equal({1}, rpm.Indices)
         Assert.Null(speed.Indices)
+        ' The alarm editor lists the shipped sounds.
+        Assert.Equal({"alarm.wav"}, New AlarmEditForm(form).cboSoundFile.Items.Cast(Of String)())
     End Sub
 
     <Fact>

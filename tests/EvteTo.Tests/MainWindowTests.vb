@@ -42,7 +42,9 @@ Public Class MainWindowTests
         ScanUtilities.ExportAlarmsToXml(folder & "Layouts\road.xml")
         ScanUtilities.Alarms = New AlarmCollection
 
-        Dim command() As String = {"-MAF0=10", "/SparkAddID:20", "-SparkAddAdv", "900", "-SparkAddRetard=600", "-DontAutoPID", "-IncludeCaro", "-ConfigFile=road.xml", "-Layout=road.xml"}
+        ScanUtilities.ReceivedFrames.Clear()
+
+        Dim command() As String = {"-MAF0=10", "/SparkAddID:20", "-SparkAddAdv", "900", "-SparkAddRetard=600", "-DontAutoPID", "-IncludeCaro", "-ConfigFile=road.xml", "-Layout=road.xml", "-Stat1Row=30", "-Stat1Column=40", "-Stat1Dx=300", "-Stat1Dy=200", "-Stat1Text=1"}
         Program.ApplyCommandLine(form, command)
         form.PopulateAlarmListBox()
 
@@ -51,6 +53,8 @@ Public Class MainWindowTests
         Dim session As DocumentSession = Assert.Single(ScanUtilities.OpenSessions)
         Assert.Equal({40, 30, 1.5}, {session.Top, session.Left, session.ScaleFactor})
         Assert.Equal({"Boost"}, form.ListBoxSlot40.Items.Cast(Of String)())
+        Dim chart As ChartForm = Assert.IsType(Of ChartForm)(Assert.Single(ScanUtilities.ReceivedFrames))
+        Assert.Equal(New Drawing.Point(30, 40), chart.Location)
     End Sub
 
     <Fact>

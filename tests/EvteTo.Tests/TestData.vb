@@ -3,14 +3,22 @@ Imports System.Reflection
 
 Friend Module TestData
 
-    ' Copies 001_EvteTo/data into a new temp folder, makes it ScanUtilities.LogFolder, returns it.
+    ' Copies 001_EvteTo/data into a new temp folder, with 001_EvteTo/Settings beside it (the workspace's gauge
+    ' templates, read from LogFolder\..\Settings), makes the copy ScanUtilities.LogFolder, returns it.
     Friend Function NewDataFolder() As String
         Dim source As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until Directory.Exists(Path.Combine(source, "001_EvteTo", "data"))
             source = Path.GetDirectoryName(source.TrimEnd(Path.DirectorySeparatorChar))
         Loop
-        source = Path.Combine(source, "001_EvteTo", "data")
-        Dim target As String = Path.Combine(Path.GetTempPath(), "evteto-" & Guid.NewGuid().ToString("N"))
+        Dim root As String = Path.Combine(Path.GetTempPath(), "evteto-" & Guid.NewGuid().ToString("N"))
+        CopyFolder(Path.Combine(source, "001_EvteTo", "Settings"), Path.Combine(root, "Settings"))
+        Dim target As String = Path.Combine(root, "data")
+        CopyFolder(Path.Combine(source, "001_EvteTo", "data"), target)
+        ScanUtilities.LogFolder = target & "\"
+        Return target
+    End Function
+
+    Private Sub CopyFolder(ByVal source As String, ByVal target As String)
         For Each dir As String In Directory.GetDirectories(source, "*", SearchOption.AllDirectories)
             Directory.CreateDirectory(target & dir.Substring(source.Length))
         Next
@@ -18,9 +26,7 @@ Friend Module TestData
         For Each file As String In Directory.GetFiles(source, "*", SearchOption.AllDirectories)
             IO.File.Copy(file, target & file.Substring(source.Length))
         Next
-        ScanUtilities.LogFolder = target & "\"
-        Return target
-    End Function
+    End Sub
 
     ' Builds MainForm2 on a fresh data folder (unless given one) and runs, in order, what HandleFormLoad runs
     ' after the licence gate, with the defaults an empty Config\mainform.xml gives.

@@ -114,6 +114,16 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub UntickingShowTipsKeepsTheTipsDialogFromOpeningAtTheNextStart()
+        Dim form As MainForm2 = OpenMainWindow()
+        Dim tips As New DonationForm
+        tips.Show()
+        tips.CheckBox1.Checked = False
+        tips.Close()
+        Assert.Empty(DismissingDialogs(Sub() CallPrivate(form, "HandleOptionsClick", form, EventArgs.Empty)))
+    End Sub
+
+    <Fact>
     Public Sub TipsDialogCopesWithAnEmptyOrTiplessFile()
         Dim form As MainForm2 = OpenMainWindow()
         Dim file As String = ScanUtilities.LogFolder & "tips.xml"

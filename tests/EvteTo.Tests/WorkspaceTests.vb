@@ -1,5 +1,4 @@
 ' The video/GPS workspace's jobs (MainForm4): a video window recorded and its recording listed, a gauge from a template.
-Imports Dundas.Gauges.WinControl
 Imports EvteTo.Globals
 
 Public Class WorkspaceTests
@@ -49,34 +48,27 @@ Public Class WorkspaceTests
     <Fact>
     Public Sub GaugeIsAddedFromATemplateWithOneMappedPointer()
         Dim folder As String = NewDataFolder()
-        ' TemplateForm reads its templates from LogFolder\..\Settings.
-        Directory.CreateDirectory(folder & "\Logs")
-        ScanUtilities.LogFolder = folder & "\Logs\"
         ScanUtilities.AppSettings = New SettingsStore(folder & "\Config\mainform.xml")
         Dim speed As New ExpressionSettings With {.SourceName = "Speed", .ElementName = "speed", .Minimum = 0, .Maximum = 240}
         ScanUtilities.NamedValues.Add(speed)
-        Dim dash As New GaugeContainer
-        Dim speedo As New CircularGauge With {.Name = "Speedo"}
-        speedo.Pointers.Add(New CircularPointer With {.Name = "Needle"})
-        speedo.Scales.Add(New GaugeScale)
-        dash.CircularGauges.Add(speedo)
-        dash.Serializer.Save(folder & "\Settings\Dash.gauge")
 
         Dim form As New MainForm4
         Try
             form.Show()
             form.AddGaugeToolStripMenuItem.PerformClick()
+            ' The template shipped in LogFolder\..\Settings is listed.
             Dim template As TemplateForm = Application.OpenForms.OfType(Of TemplateForm)().Last()
-            template.SelectTemplate("Dash")
-            Dim mapping As MenuItem = template.ContextMenu1.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text.EndsWith("Speedo.Needle"))
+            Assert.Equal({"Dial"}, template.cboTemplates.Items.Cast(Of String)())
+            template.SelectTemplate("Dial")
+            Dim mapping As MenuItem = template.ContextMenu1.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text.EndsWith("Dial.Pointer"))
             mapping.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text = "Speed").PerformClick()
             Assert.Empty(DismissingDialogs(Sub() template.cmdAdd.PerformClick()))
 
             Dim gauge As DocumentSession = form.MdiChildren.OfType(Of DocumentSession)().Single()
-            Assert.Equal("Dash", gauge.Text)
+            Assert.Equal("Dial", gauge.Text)
             Dim data As GaugeDataItem = gauge.GaugeData.Cast(Of GaugeDataItem)().Single()
-            Assert.Equal({"Speedo", "Needle", "speed"}, {data.GaugeName, data.GaugePointerName, data.DataKey})
-            Assert.Equal(240, gauge.GaugeContainer1.CircularGauges("Speedo").Scales(0).Maximum)
+            Assert.Equal({"Dial", "Pointer", "speed"}, {data.GaugeName, data.GaugePointerName, data.DataKey})
+            Assert.Equal(240, gauge.GaugeContainer1.CircularGauges("Dial").Scales(0).Maximum)
             Assert.Contains(gauge, ScanUtilities.OpenSessions)
         Finally
             ScanUtilities.NamedValues.Remove(speed)
