@@ -225,6 +225,11 @@ Friend Class AlarmEditForm
     ''' nothing to replace. Example: "&lt;RPM&gt; = 3000" becomes "&lt;RPM&gt;=3000".
     ''' </summary>
     Private Sub txtCustomAlarm_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtCustomAlarm.TextChanged
-        txtCustomAlarm.Text = Replace(Replace(txtCustomAlarm.Text, "] = ", "]="), "> = ", ">=")
+        Dim strNew As String = Replace(Replace(txtCustomAlarm.Text, "] = ", "]="), "> = ", ">=")
+        If strNew <> txtCustomAlarm.Text Then
+            Dim intCaret As Integer = txtCustomAlarm.SelectionStart - (txtCustomAlarm.Text.Length - strNew.Length)
+            txtCustomAlarm.Text = strNew
+            txtCustomAlarm.SelectionStart = Math.Min(strNew.Length, Math.Max(0, intCaret))
+        End If
     End Sub
 End Class
