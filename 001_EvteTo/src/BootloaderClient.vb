@@ -35,7 +35,7 @@ Public NotInheritable Class BootloaderClient
         New CommandEntry(34, -1), New CommandEntry(162, 0), _
         New CommandEntry(36, 8), New CommandEntry(164, 2), _
         New CommandEntry(35, 4), New CommandEntry(163, 0), _
-        New CommandEntry(37, 3), New CommandEntry(165, 2)}
+        New CommandEntry(37, 4), New CommandEntry(165, 2)}
 
 #End Region
 
@@ -240,7 +240,7 @@ Public NotInheritable Class BootloaderClient
         If (ReceiveReply(165, arData, 2) = False) Then
             objLog.AppendTimestampedMessage(MessageCode.Bootloader, StringTable.GetString(-1388888266), lAddress)
             SPort.NiceWait(2000)
-            Return True
+            Return False
         End If
 
         SPort.NiceWait(2000)
@@ -353,8 +353,8 @@ Public NotInheritable Class BootloaderClient
                 objLog.AppendFormattedEntry(MessageCode.Bootloader, StringTable.GetString(-1388895810))
                 ' ASCII encodes one byte per character, so the string length equals the byte count
                 ' sent.
-                arStreamBuffer = ToAsciiBytes(sVersion)
-                SendReply(129, arStreamBuffer, Fix(sVersion.Length))
+                arData = ToAsciiBytes(sVersion)
+                SendReply(129, arData, Fix(sVersion.Length))
 
             Case 129
                 objLog.AppendTimestampedMessage(MessageCode.Bootloader, StringTable.GetString(-1388895920), arStreamBuffer)
@@ -438,6 +438,7 @@ Public NotInheritable Class BootloaderClient
                 Else
                     arData = New Byte(4095) {}
                     FMemory.CopyData(arData, lAddress, 4096, False)
+                    Dim bRefused As Boolean = False
                     For lIndex As Integer = 0 To 4095
                         ' This emulates flash programming, where bits can only go from 1 to 0. A
                         ' byte that would need a 0-to-1 change, or any byte when not in program
@@ -445,17 +446,20 @@ Public NotInheritable Class BootloaderClient
                         arData(lIndex) = arData(lIndex) And arShadowBuffer(lIndex)
                         If arData(lIndex) <> arShadowBuffer(lIndex) OrElse Not bProgramMode Then
                             If Not bSilent Then SendReply(242, Nothing, 0)
+                            bRefused = True
                             Exit For
                         End If
                     Next
-                    FMemory.SetData(arData, lAddress, 4096)
-                    If Not bSilent Then
-                        ' The pause before the reply stands in for the time the device takes to
-                        ' commit the page.
-                        SystemUtilities.SpinWaitMilliseconds(330)
-                        arStreamBuffer(0) = 0
-                        arStreamBuffer(1) = 1
-                        SendReply(164, arStreamBuffer, 2)
+                    If Not bRefused Then
+                        FMemory.SetData(arData, lAddress, 4096)
+                        If Not bSilent Then
+                            ' The pause before the reply stands in for the time the device takes to
+                            ' commit the page.
+                            SystemUtilities.SpinWaitMilliseconds(330)
+                            arStreamBuffer(0) = 0
+                            arStreamBuffer(1) = 1
+                            SendReply(164, arStreamBuffer, 2)
+                        End If
                     End If
                 End If
 
@@ -741,21 +745,29 @@ Public NotInheritable Class BootloaderClient
             SystemUtilities.SpinWaitMilliseconds(300)
             If (ReadVoltage(dVoltage) = False) Then
                 objLog.AppendFormattedEntry(MessageCode.Bootloader, StringTable.GetString(-1388894331))
+                SPort.SetPower(False)
                 Return False
             End If
             objLog.AppendFormattedEntry(MessageCode.Bootloader, StringTable.GetString(-1388894293), dVoltage)
             ' An out-of-range voltage stops only a flash run. A non-flash run logs it and goes on.
             If (IsVoltageInRange(dVoltage) = False) Then
                 objLog.AppendFormattedEntry(MessageCode.Bootloader, StringTable.GetString(-1388894352))
-                If bFlash Then Return False
+                If bFlash Then
+                    SPort.SetPower(False)
+                    Return False
+                End If
             End If
         End If
 
         ' A non-flash run leaves program mode instead of entering it, and ProgramPage then uses
         ' the compare-only command 35.
         If bFlash Then
-            If (EnterProgramMode() = False) Then Return False
+            If (EnterProgramMode() = False) Then
+                If bCheckVoltage Then SPort.SetPower(False)
+                Return False
+            End If
         ElseIf (ExitProgramMode() = False) Then
+            If bCheckVoltage Then SPort.SetPower(False)
             Return False
         End If
 
@@ -831,12 +843,13 @@ Public NotInheritable Class BootloaderClient
 
         ' GetManifestResourceStream returns Nothing for an unknown resource name, which makes the
         ' next line throw.
-        Dim objStream As System.IO.Stream = Me.GetType().Assembly.GetManifestResourceStream(StringTable.GetString(-1388894566) & sName)
+        Using objStream As System.IO.Stream = Me.GetType().Assembly.GetManifestResourceStream(StringTable.GetString(-1388894566) & sName)
 
-        ImageLength = objStream.Length
-        ReDim ImageData(ImageLength - 1)
-        ' A single Read call is used, relying on it to return the whole resource at once.
-        objStream.Read(ImageData, 0, objStream.Length)
+            ImageLength = objStream.Length
+            ReDim ImageData(ImageLength - 1)
+            ' A single Read call is used, relying on it to return the whole resource at once.
+            objStream.Read(ImageData, 0, objStream.Length)
+        End Using
 
         Return True
 
@@ -999,10 +1012,9 @@ Public NotInheritable Class BootloaderClient
         ' recursion, so the caller gets the frame that follows it.
         If bCode = 176 Then
             lSavedLen = lLen
-            ReDim arSaved(lSavedLen - 1)
-            SystemUtilities.CopyRange(arSaved, 0, arValues, 0, lLen - 1)
+            arSaved = arValues
             lLen = arLarge.Length
-            SystemUtilities.CopyRange(arValues, 0, arLarge, 0, lLen - 1)
+            arValues = arLarge
         End If
 
         ' The length field counts the code byte plus the payload, so the payload length is one
@@ -1010,17 +1022,20 @@ Public NotInheritable Class BootloaderClient
         lFrameLen = lFrameLen - 1
         If lFrameLen > lLen Then
             objLog.AppendFormattedEntry(MessageCode.Bootloader, StringTable.GetString(-1388893775))
+            If bCode = 176 Then arValues = arSaved
             Return False
         End If
 
         lLen = lFrameLen
         If lLen > 0 AndAlso Not SPort.ReceiveData(arValues, lLen) Then
             objLog.AppendFormattedEntry(MessageCode.Bootloader, StringTable.GetString(-1388893876), lLen)
+            If bCode = 176 Then arValues = arSaved
             Return False
         End If
 
         If (SPort.ReceiveData(arChecksum, 1) = False) Then
             objLog.AppendFormattedEntry(MessageCode.Bootloader, StringTable.GetString(-1388893927))
+            If bCode = 176 Then arValues = arSaved
             Return False
         End If
 
@@ -1028,6 +1043,7 @@ Public NotInheritable Class BootloaderClient
         ' payload. It matches the byte that SendCommand and SendReply append.
         If arChecksum(0) <> ((BinaryHelper.SumBytes(arHeader, 0, 5, 1, True) + BinaryHelper.SumBytes(arValues, 0, lLen, 1, True)) And 255UL) Then
             objLog.AppendFormattedEntry(MessageCode.Bootloader, StringTable.GetString(-1388893895))
+            If bCode = 176 Then arValues = arSaved
             Return False
         End If
 
@@ -1035,8 +1051,7 @@ Public NotInheritable Class BootloaderClient
 
         If bCode = 176 Then
             lLen = lSavedLen
-            ReDim arSaved(lLen - 1)
-            SystemUtilities.CopyRange(arValues, 0, arSaved, 0, lLen - 1)
+            arValues = arSaved
             Return ReceiveFrame(bCode, arValues, lLen)
         End If
 
