@@ -140,7 +140,7 @@ Partial Friend NotInheritable Class ChartForm
     ''' can be read.
     ''' </summary>
     Public Function LoadCsvData(ByVal pArquivo As String) As System.Data.DataSet
-        Dim fileStream As New System.IO.StreamReader(System.IO.File.Open(pArquivo, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
+        Using fileStream As New System.IO.StreamReader(System.IO.File.Open(pArquivo, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite))
         Dim line As String = fileStream.ReadLine
 
         If line Is Nothing Then
@@ -148,7 +148,7 @@ Partial Friend NotInheritable Class ChartForm
         End If
 
         Dim vHeaders() As String = line.Split(CChar(","))
-        Dim DefiningString As Integer
+        Dim DefiningString As Integer = -1
 
         ' A header with no comma gives one field and is rejected, since it cannot be a
         ' comma-separated log.
@@ -238,6 +238,7 @@ Partial Friend NotInheritable Class ChartForm
         Dim vDataSet As New DataSet
         vDataSet.Tables.Add(vTable)
         Return vDataSet
+        End Using
     End Function
 
     Private Sub ConfigureAxes()

@@ -69,7 +69,7 @@ Public Class ChartTests
 
     <Fact>
     Public Sub LogChartLoadsACsvLogAndPlotsTheColumnsTickedInItsList()
-        ' The loader leaves the first column empty; in the logger's files it is the sample counter.
+        ' In the logger's files the first column is the sample counter.
         Dim header As String = StringTable.egs(-1388879524) & "," & StringTable.egs(-1388878899) & ",Boost,Rpm"
         Dim path As String = WriteLog("run1.csv", header, {"1,0.5,5,1000,", "2,1,7,2000,", "3,1.5,9,3000,"})
         ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388879276), path)
@@ -156,6 +156,7 @@ Public Class ChartTests
         Dim table As DataTable = chart.LoadCsvData(WriteLog("rules.csv", "n,Col_Total,Boost,Rpm", {"1,2,,x,", ",,,,"})).Tables(0)
         Assert.True(table.Columns.Contains("Total"))
         Assert.Equal(1, table.Rows.Count)
+        Assert.Equal(1.0, CDbl(table.Rows(0)("n")))
         Assert.Equal(2.0, CDbl(table.Rows(0)("Total")))
         Assert.True(IsDBNull(table.Rows(0)("Boost")))
         Assert.Equal(0.0, CDbl(table.Rows(0)("Rpm")))
