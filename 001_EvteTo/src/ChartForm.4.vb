@@ -4,14 +4,13 @@ Partial Friend NotInheritable Class ChartForm
     Inherits System.Windows.Forms.Form
 
     Private Sub RebuildChart(ByVal gearIndex As Integer, ByVal mode As Integer)
-        ' Captured before validation and applied unchanged as the tension attribute of all four
-        ' series.
+        ' Captured before validation, then replaced by the validated label, which is applied as the
+        ' tension attribute of all four series.
         Dim lineTensionText As String
         lineTensionText = GetLineTensionBox().Text
         ' The text passes when it is numeric and contains the marker string, or when it contains
         ' the marker and turns numeric once the marker is replaced. Anything else shows a message
-        ' and stores a fixed fallback label. The series below still use the raw text captured
-        ' above.
+        ' and stores a fixed fallback label. The series below use the stored label.
         If IsNumeric(GetLineTensionBox().Text) = False OrElse GetLineTensionBox().Text.Contains(StringTable.egs(-1388895021)) = False Then
             If GetLineTensionBox().Text.Contains(StringTable.egs(-1388895021)) = True And IsNumeric(GetLineTensionBox().Text) = False Then
                 If IsNumeric(Replace(GetLineTensionBox().Text, StringTable.egs(-1388895021), StringTable.egs(-1388891842))) = True Then
@@ -27,6 +26,7 @@ Partial Friend NotInheritable Class ChartForm
         Else
             DataHelpers.SharedCalculator.Label = GetLineTensionBox().Text
         End If
+        lineTensionText = DataHelpers.SharedCalculator.Label
         ' Each tuning box that is not numeric shows a message and falls back to a fixed default:
         ' MinRunLength 10, ThresholdStep 40, BaseThreshold 2450, MinValidSpeed 80, ItemsPerGroup
         ' 10.
@@ -206,7 +206,7 @@ Partial Friend NotInheritable Class ChartForm
             Try
                 Dim index As Integer
                 For index = 0 To GetChart().Series.Count - 1
-                    If index < GetChart().Series.Count - 1 Then
+                    If index < GetChart().Series.Count Then
                         Dim existing As New Series
                         existing = GetChart().Series.Item(index)
                         If existing.Name = StringTable.egs(-1388876842) Or existing.Name = StringTable.egs(-1388876837) Then
@@ -229,9 +229,9 @@ Partial Friend NotInheritable Class ChartForm
             powerSeries.BorderWidth = 2
             powerSeries.XValueType = ChartValueTypes.Double
             powerSeries.YValueType = ChartValueTypes.Double
-            ' hasEditValues is not reset before this check, so if the overlay table has neither
-            ' column, the primary run's result decides the overlay's empty-point colours and row
-            ' filters.
+            ' hasEditValues is reset before this check, so if the overlay table has neither
+            ' column, the overlay is treated as having no edited rows.
+            hasEditValues = False
             If Me.LoadedData.Tables(0).Columns.Contains(StringTable.egs(-1388877583)) = True Then
                 Dim foundRows As DataRow() = Me.LoadedData.Tables(0).Select(StringTable.egs(-1388877593))
                 hasEditValues = foundRows.Length > 0
