@@ -57,7 +57,9 @@ Friend NotInheritable Class ColorWheel
 
                     'draw pixel
                     Dim pixel As New Rectangle(xPoint, yPoint, 1, 1)
-                    e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(xPoint, yPoint, CInt(Fix((radius / colourRadius) * 255)))), pixel)
+                    Using brush As New SolidBrush(Color.FromArgb(xPoint, yPoint, CInt(Fix((radius / colourRadius) * 255))))
+                        e.Graphics.FillRectangle(brush, pixel)
+                    End Using
                     radius += 1
                 End While
                 theta += 0.003
@@ -73,7 +75,9 @@ Friend NotInheritable Class ColorWheel
 
                     'draw pixel
                     Dim pixel As New Rectangle(xPoint, yPoint, 1, 1)
-                    e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(xPoint, yPoint, CInt(Fix((radius / colourRadius) * 255)))), pixel)
+                    Using brush As New SolidBrush(Color.FromArgb(xPoint, yPoint, CInt(Fix((radius / colourRadius) * 255))))
+                        e.Graphics.FillRectangle(brush, pixel)
+                    End Using
                     theta += 0.003
                 End While
                 radius += 1
@@ -106,7 +110,8 @@ Friend NotInheritable Class ColorWheel
             'Threshold normalise
             If CInt(Fix(Sqrt((x * x) + (y * y)))) < 255 Then
                 If e.Y > 0 AndAlso e.X > 0 Then
-                    SelectedColor = Color.FromArgb(e.X, e.Y, CInt(Fix(Sqrt((x * x) + (y * y)))))
+                    Dim colourRadius As Integer = (Me.ClientRectangle.Width - 2) \ 2
+                    SelectedColor = Color.FromArgb(e.X, e.Y, CInt(Fix(Min(255.0, (Sqrt((x * x) + (y * y)) / colourRadius) * 255))))
                 End If
             End If
 
