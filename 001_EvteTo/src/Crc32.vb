@@ -99,7 +99,6 @@ Friend NotInheritable Class Crc32
                 ' writes nothing.
                 output.Write(buffer, 0, n)
             End If
-            Me._totalBytesRead += n
             If n <= 0 Then
                 Exit Do
             End If
