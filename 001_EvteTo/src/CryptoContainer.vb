@@ -45,10 +45,10 @@ Friend NotInheritable Class CryptoContainer
         stream.Read(container.Salt, 0, container.Salt.Length)
         stream.Read(container.FileVerifier, 0, container.FileVerifier.Length)
         ' Little-endian: bytes 0x34 then 0x12 give 0x1234.
-        container.storedVerifierValue = CShort(container.FileVerifier(0) + container.FileVerifier(1) * 256)
+        container.storedVerifierValue = BitConverter.ToInt16(container.FileVerifier, 0)
         ' A Nothing password skips the check, and SetPassword can verify it later.
         If password IsNot Nothing Then
-            container.computedVerifierValue = CShort(container.GetVerifier()(0) + container.GetVerifier()(1) * 256)
+            container.computedVerifierValue = BitConverter.ToInt16(container.GetVerifier(), 0)
             If container.computedVerifierValue <> container.storedVerifierValue Then
                 Throw New CryptoException("Invalid password.")
             End If
@@ -78,8 +78,9 @@ Friend NotInheritable Class CryptoContainer
 
     Public Sub SetPassword(ByVal password As String)
         passwordText = password
+        keysGenerated = False
         If passwordText IsNot Nothing Then
-            computedVerifierValue = CShort(GetVerifier()(0) + GetVerifier()(1) * 256)
+            computedVerifierValue = BitConverter.ToInt16(GetVerifier(), 0)
             If computedVerifierValue <> storedVerifierValue Then
                 Throw New CryptoException()
             End If
