@@ -44,9 +44,17 @@ Partial Friend Class DownloadForm
     ''' <remarks></remarks>
     Private Sub DownloadData()
 
-        Dim UserInfo As String = "username=" + Username + "&password=" + Password
+        If fileCount >= DownloadFiles.Length Then
+            If DownloadFiles.Length > 0 Then
+                DownloadFiles(DownloadFiles.Length - 1) = "download=done"
+            End If
+            CloseForm()
+            Return
+        End If
 
-        ' DownloadFiles(fileCount) must exist on entry; empty or Nothing entries are skipped by
+        Dim UserInfo As String = "username=" + Uri.EscapeDataString(If(Username, String.Empty)) + "&password=" + Uri.EscapeDataString(If(Password, String.Empty))
+
+        ' Past the last entry the chain ends and the form closes; empty or Nothing entries are skipped by
         ' recursing with the next index.
         If Not String.IsNullOrEmpty(DownloadFiles(fileCount)) Then
             ' Entries must read "kind=name|x|flag" with at least three "|" fields, or the indexing
@@ -92,7 +100,10 @@ Partial Friend Class DownloadForm
 
                                 ' The request URL is the same for every data entry; the entry's
                                 ' first field only names the local file.
-                                DataReqClient.DownloadFileAsync(New Uri(UpdateManager.ManifestBaseUrl + UserInfo), LocalPath)
+                                DataReqClient.DownloadFileAsync(New Uri(UpdateManager.ManifestBaseUrl + UserInfo), LocalPath, LocalPath)
+                            Else
+                                fileCount = fileCount + 1
+                                DownloadData()
                             End If
                         Case Else
                             fileCount = fileCount + 1
@@ -128,13 +139,19 @@ Partial Friend Class DownloadForm
 
                             UpdateDataDownload(String.Format(FileDowloadStr, count, downloadfileCount, "", ""), 0)
 
-                            DataReqClient.DownloadFileAsync(New Uri(UpdateManager.StatusBaseUrl + UserInfo), LocalPath)
+                            DataReqClient.DownloadFileAsync(New Uri(UpdateManager.StatusBaseUrl + UserInfo), LocalPath, LocalPath)
+                        Else
+                            fileCount = fileCount + 1
+                            DownloadData()
                         End If
                     Else
                         fileCount = fileCount + 1
                         DownloadData()
                     End If
 
+                Case Else
+                    fileCount = fileCount + 1
+                    DownloadData()
             End Select
         Else
             fileCount = fileCount + 1
@@ -160,9 +177,20 @@ Partial Friend Class DownloadForm
     ''' </summary>
     Private Sub DataReqClient_DownloadFileCompleted(ByVal sender As Object, _
                                ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+        Dim failed As Boolean = e.Error IsNot Nothing OrElse e.Cancelled
+        If failed Then
+            Dim partialPath As String = TryCast(e.UserState, String)
+            If Not String.IsNullOrEmpty(partialPath) AndAlso File.Exists(partialPath) Then
+                Try
+                    File.Delete(partialPath)
+                Catch ex As IOException
+                Catch ex As UnauthorizedAccessException
+                End Try
+            End If
+        End If
         If fileCount < downloadfileCount - 1 Then
 
-            If Not String.IsNullOrEmpty(DownloadFiles(fileCount)) Then
+            If Not failed AndAlso Not String.IsNullOrEmpty(DownloadFiles(fileCount)) Then
                 DownloadFiles(fileCount) = DownloadFiles(fileCount).Replace("false", "true")
             End If
 
@@ -170,7 +198,7 @@ Partial Friend Class DownloadForm
             fileCount = fileCount + 1
             DownloadData()
         Else
-            If Not String.IsNullOrEmpty(DownloadFiles(fileCount)) Then
+            If Not failed AndAlso Not String.IsNullOrEmpty(DownloadFiles(fileCount)) Then
                 DownloadFiles(fileCount) = DownloadFiles(fileCount).Replace("false", "true")
             End If
             ' The last array slot is overwritten whatever it held; the array is the caller's, so
@@ -187,8 +215,13 @@ Partial Friend Class DownloadForm
         ' Closing from a worker thread would be a cross-thread call, so the form closes through
         ' Invoke.
         Dim theDelegate As New CloseDelegate(AddressOf CloseForm)
+        If Me.IsDisposed OrElse Me.Disposing Then Return
         If Me.InvokeRequired Then
-            Me.Invoke(theDelegate)
+            Try
+                Me.Invoke(theDelegate)
+            Catch ex As ObjectDisposedException
+            Catch ex As InvalidOperationException
+            End Try
         Else
 
             Me.Close()
@@ -230,8 +263,13 @@ Partial Friend Class DownloadForm
         Dim theDeleagte As New ProgressDelegate(AddressOf UpdateDataDownload)
         ' Progress and completion events can arrive off the UI thread; Invoke waits until the
         ' controls are updated.
+        If Me.IsDisposed OrElse Me.Disposing Then Return
         If Me.InvokeRequired Then
-            Me.Invoke(theDeleagte, New Object() {Status, pValue})
+            Try
+                Me.Invoke(theDeleagte, New Object() {Status, pValue})
+            Catch ex As ObjectDisposedException
+            Catch ex As InvalidOperationException
+            End Try
         Else
 
             lblStatus.Text = Status
