@@ -146,7 +146,7 @@ Partial NotInheritable Class DraggablePanel
             Me.m_offsetX = -e.X
             Me.m_offsetY = -e.Y
             Dim dynMouseX As Integer = Me.Parent.PointToClient(Control.MousePosition).X - CType(sender, Control).Location.X
-            Dim dynMouseY As Integer = Me.PointToClient(Control.MousePosition).Y - CType(sender, Control).Location.Y
+            Dim dynMouseY As Integer = Me.Parent.PointToClient(Control.MousePosition).Y - CType(sender, Control).Location.Y
             Dim ulbrParent As Integer = Me.Parent.Width - (CType(sender, Control).Width - dynMouseX)
             Dim llbrParent As Integer = Me.Parent.Height - (CType(sender, Control).Height - dynMouseY)
 
