@@ -530,6 +530,9 @@ Public NotInheritable Class FileLocator
 
                 If textSignature <> String.Empty Then
 
+                    readText = String.Empty
+                    dataStream.Seek(offset, SeekOrigin.Begin)
+
                     For index As Integer = 1 To textSignature.Length
                         readText = readText & Chr(dataStream.ReadByte)
                     Next
