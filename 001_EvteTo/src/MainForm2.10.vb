@@ -67,12 +67,12 @@ Partial Friend NotInheritable Class MainForm2
         Dim osText As String
         Dim folder As FolderInfo
         Try
-            If OsInfo.IsWindows7OrLater() Then
-                osText = "Windows Sevin AT "
-            ElseIf OsInfo.IsWindows8() Then
+            If OsInfo.IsWindows8() Then
                 osText = "Windows Eight "
             ElseIf OsInfo.IsWindows7() Then
                 osText = "Windows 7 "
+            ElseIf OsInfo.IsWindows7OrLater() Then
+                osText = "Windows Sevin AT "
             Else
                 osText = "Windows version unsupported " & Environment.OSVersion.Version.Major.ToString & " " & Environment.OSVersion.Version.Minor.ToString
             End If
@@ -448,6 +448,7 @@ Partial Friend NotInheritable Class MainForm2
             If ScanUtilities.AppSettings.GetBool("Tips", "showontopup", True) Then
                 Dim donation As New DonationForm
                 donation.ShowDialog()
+                donation.Dispose()
             End If
         Catch err As Exception
         End Try
