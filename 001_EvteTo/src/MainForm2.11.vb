@@ -454,8 +454,8 @@ Partial Friend NotInheritable Class MainForm2
                                             ' The counters and text are reset, the session is
                                             ' reset, and Continue Do returns to the top, where
                                             ' ResultItems is cleared and the mode's session is
-                                            ' opened again. A later failure is not rethrown, and
-                                            ' the frames below are still parsed.
+                                            ' opened again. A later failure is rethrown to the
+                                            ' outer handlers.
                                             If Not retried Then
                                                 headerOffset = 0
                                                 messageLength = 0
@@ -466,6 +466,8 @@ Partial Friend NotInheritable Class MainForm2
                                                 clearResponse = True
                                                 retried = True
                                                 Continue Do
+                                            Else
+                                                Throw
                                             End If
                                         End Try
 
@@ -569,6 +571,8 @@ Partial Friend NotInheritable Class MainForm2
                                             clearResponse = True
                                             retried = True
                                             Continue Do
+                                        Else
+                                            Throw
                                         End If
                                     End Try
 
