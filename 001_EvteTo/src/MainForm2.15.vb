@@ -626,8 +626,7 @@ Partial Friend NotInheritable Class MainForm2
     Public Function ReadCsvFile(ByVal path As String) As DataSet
         ' FileShare.ReadWrite lets the file be read while another process still has it open for
         ' writing.
-        Dim stream As New FileStream(path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-        Dim reader As New StreamReader(stream)
+        Using stream As New FileStream(path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite), reader As New StreamReader(stream)
         Dim line As String = reader.ReadLine
         ' An empty file returns Nothing rather than an empty DataSet, and the caller stores that
         ' Nothing.
@@ -685,6 +684,7 @@ Partial Friend NotInheritable Class MainForm2
             result.Tables.Add(table)
             Return result
         End If
+        End Using
     End Function
 
     Private Sub OnLoadClick(ByVal sender As Object, ByVal e As EventArgs)
