@@ -359,20 +359,13 @@ Partial Friend NotInheritable Class MainForm2
                             Exit Sub
                         Case Windows.Forms.DialogResult.Yes
                             OnSaveMenuClick(Me, New EventArgs())
+                            If loc_doc.IsModified() Then Exit Sub
                             loc_doc.SetModified(False)
 
                     End Select
                 End If
 
             Next
-
-            Dim loc_open As DocumentSession
-            For Each loc_open In ScanUtilities.OpenSessions
-                loc_open.Dispose()
-
-            Next
-
-            ScanUtilities.OpenSessions.Clear()
 
             Dim loc_ds As New DataSet
             loc_ds.ReadXml(fileName)
@@ -381,6 +374,14 @@ Partial Friend NotInheritable Class MainForm2
                 MessageBox.Show(StringTable.GetString(-1388915522))
                 Exit Sub
             End If
+
+            Dim loc_open As DocumentSession
+            For Each loc_open In ScanUtilities.OpenSessions
+                loc_open.Dispose()
+
+            Next
+
+            ScanUtilities.OpenSessions.Clear()
 
             Dim loc_tblMain As DataTable = loc_ds.Tables.Item(0)
 

@@ -44,7 +44,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub MissingWorkspaceFileClosesTheOpenWindowsAndReportsTheError()
+    Public Sub MissingWorkspaceFileKeepsTheOpenWindowsAndReportsTheError()
         Dim form As MainForm2 = OpenMainWindow()
         Dim file As String = ScanUtilities.LogFolder & "dash.xml"
         Call New GaugeContainer().Serializer.Save(file)
@@ -52,8 +52,8 @@ Public Class WindowTests
         ScanUtilities.OpenSessions.Clear()
         ScanUtilities.OpenSessions.Add(open)
         Assert.Single(DismissingDialogs(Sub() form.LoadSessionFromFile(ScanUtilities.LogFolder & "Settings\none.xml")))
-        Assert.True(open.IsDisposed)
-        Assert.Empty(ScanUtilities.OpenSessions)
+        Assert.False(open.IsDisposed)
+        Assert.Same(open, Assert.Single(ScanUtilities.OpenSessions))
         Assert.True(IO.File.Exists(ScanUtilities.LogFolder & StringTable.egs(-1388865580)))
     End Sub
 
