@@ -23,6 +23,7 @@ Partial Friend NotInheritable Class MainForm2
         ' Quit if it's the empty tab. 
         If GetButtonSlot42().Text = "+" Then
             ' Unchecking the sender keeps a protocol from staying selected with no port open.
+            If Not CType(sender, CheckBox).Checked Then Exit Sub
             MsgBox("Open a comm port first.")
             CType(sender, CheckBox).Checked = False
             Exit Sub
