@@ -56,8 +56,8 @@ Partial Friend NotInheritable Class MainForm2
     ''' </summary>
     Private Sub RunBackgroundWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
         Try
-            System.Threading.Thread.Sleep(2000)
             ReportStatus(StringTable.GetString(-1388884592))
+            System.Threading.Thread.Sleep(2000)
         Catch ex As Exception
         Finally
             ' Finally clears the status line whether or not the message step threw.
