@@ -515,6 +515,7 @@ Partial Friend NotInheritable Class MainForm2
             Dim errorText As String
             errorText = Space(80)
             PassThruApi.PassThruGetLastError(errorText)
+            PassThruApi.PassThruClose(deviceId)
             Throw New System.InvalidOperationException(StringTable.GetText(-1388859826) & errorText)
         End If
         ReportStatus(StringTable.GetText(-1388859806) & PassThruApi.TrimNullString(firmwareVersion))
@@ -525,6 +526,7 @@ Partial Friend NotInheritable Class MainForm2
             Dim errorText As String
             errorText = Space(80)
             PassThruApi.PassThruGetLastError(errorText)
+            PassThruApi.PassThruClose(deviceId)
             Throw New System.InvalidOperationException(StringTable.GetText(-1388859885) & errorText)
         End If
         ' The value is logged in thousands, e.g. 500000 shows as 500.
@@ -546,6 +548,7 @@ Partial Friend NotInheritable Class MainForm2
             Dim errorText As String
             errorText = Space(80)
             PassThruApi.PassThruGetLastError(errorText)
+            PassThruApi.PassThruClose(deviceId)
             Throw New System.InvalidOperationException(StringTable.GetText(-1388859859) & errorText)
         End If
         ReportStatus(StringTable.GetText(-1388867124))
