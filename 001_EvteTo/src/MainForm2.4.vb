@@ -636,11 +636,12 @@ Partial Friend NotInheritable Class MainForm2
     Private Function WaitForReply() As String
 
         Dim terminator As String = "ØµŒ"
-        Dim reply As String
+        Dim reply As String = String.Empty
         Dim done As Boolean = False
 
         Do While done = False
             SyncLock _outputLock
+                reply &= ScanUtilities.SerialConnection.ReadTo(terminator) & terminator
             End SyncLock
             If reply.Contains(terminator) Then
                 done = True
@@ -737,6 +738,8 @@ Partial Friend NotInheritable Class MainForm2
 
             Else
                 SyncLock _outputLock
+                    ReDim b(ScanUtilities.SerialConnection.BytesToRead - 1)
+                    ScanUtilities.SerialConnection.Read(b, 0, b.Length)
                 End SyncLock
                 bytesReturned = b.Length
             End If
