@@ -89,7 +89,7 @@ Partial Friend NotInheritable Class MainForm2
             Case Protocol.ISO15765
                 iRetCode = PassThruApi.PassThruConnect(PassThruApi.ConnectCount, 6, 0, 500000, PassThruApi.ChannelCount)
             Case Protocol.OBDII, Protocol.MUTII
-                iRetCode = PassThruApi.PassThruConnect(PassThruApi.ConnectCount, 3, &H200, CUInt(baudRate), PassThruApi.ChannelCount)
+                iRetCode = PassThruApi.PassThruConnect(PassThruApi.ConnectCount, 3, &H200, CUInt(If(baudRate > 0, baudRate, CInt(GetInputBox().Text))), PassThruApi.ChannelCount)
         End Select
 
         If (iRetCode <> 0) Then
