@@ -138,7 +138,7 @@ Partial Friend NotInheritable Class MainForm2
                             ' however many expressions fail.
                             If Not shownError Then
                                 ' It's bad form to report more errors than necessary
-                                MsgBox(StringTable.GetString(-1388838995) & pc.SourceName & StringTable.GetString(-1388839078) & tmp.Attributes.GetNamedItem(StringTable.GetString(-1388881000)).Value)
+                                MsgBox(StringTable.GetString(-1388838995) & pc.SourceName & StringTable.GetString(-1388839078) & If(tmp.Attributes.GetNamedItem(StringTable.GetString(-1388881000)) Is Nothing, String.Empty, tmp.Attributes.GetNamedItem(StringTable.GetString(-1388881000)).Value))
                                 shownError = True
                             End If
 
@@ -524,7 +524,7 @@ Partial Friend NotInheritable Class MainForm2
 
         Catch x As Exception
         Finally
-            key.Close()
+            If key IsNot Nothing Then key.Close()
         End Try
 
     End Sub
@@ -546,7 +546,7 @@ Partial Friend NotInheritable Class MainForm2
         Catch ex As Exception
             Return String.Empty
         Finally
-            key.Close()
+            If key IsNot Nothing Then key.Close()
         End Try
     End Function
 
@@ -573,6 +573,7 @@ Partial Friend NotInheritable Class MainForm2
                             ' Owner must be a MainForm2. The session is marked unmodified only
                             ' after that save call returns.
                             Me.OnSaveMenuClick(Me, New EventArgs)
+                            If tmp.IsModified() Then e.Cancel = True : Return
                             tmp.SetModified(False)
                     End Select
                 End If
