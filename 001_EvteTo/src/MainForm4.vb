@@ -37,7 +37,7 @@ Partial Friend NotInheritable Class MainForm4
 
         Try
             key = CurrentUser.OpenSubKey("Software\", True)
-            key.CreateSubKey("wmaVideoWindow")
+            key.CreateSubKey("wmaVideoWindow").Close()
             key.Close()
             key = CurrentUser.OpenSubKey("Software\wmaVideoWindow\", True)
             key.SetValue(ParamName, sValue)
@@ -45,7 +45,7 @@ Partial Friend NotInheritable Class MainForm4
         Catch e As System.Exception
             '' Ignore any exceptions, just don't save anything.
         Finally
-            key.Close()
+            If key IsNot Nothing Then key.Close()
         End Try
 
     End Sub
@@ -58,7 +58,7 @@ Partial Friend NotInheritable Class MainForm4
         Dim key As Microsoft.Win32.RegistryKey = CurrentUser.OpenSubKey("Software\", True)
 
         Try
-            key.CreateSubKey("wmaVideoWindow")
+            key.CreateSubKey("wmaVideoWindow").Close()
             key.Close()
             key = CurrentUser.OpenSubKey("Software\wmaVideoWindow\", True)
             sValue = CStr(key.GetValue(ParamName, Preset))
@@ -67,7 +67,7 @@ Partial Friend NotInheritable Class MainForm4
             ' On error this returns an empty string, not Preset.
             sValue = String.Empty
         Finally
-            key.Close()
+            If key IsNot Nothing Then key.Close()
         End Try
 
         Return sValue
@@ -88,6 +88,8 @@ Partial Friend NotInheritable Class MainForm4
 
         g.FillRectangle(Brushes.Transparent, 0, 0, b.Width, b.Height)
         g.DrawString(s, f, Brushes.Black, (b.Width - sz.Width) / 2, (b.Height - sz.Height) / 2)
+        f.Dispose()
+        g.Dispose()
         Return b
     End Function
 
@@ -113,17 +115,25 @@ Partial Friend NotInheritable Class MainForm4
 
         If imgRes = Windows.Forms.DialogResult.OK Then
             Try
+                Dim oldImage As System.Drawing.Image = Me.BackgroundImage
                 Me.BackgroundImage = System.Drawing.Image.FromFile(OpenFileDialog1.FileName)
                 imgLoaded = True
+                If oldImage IsNot Nothing AndAlso oldImage IsNot cleanBitmap Then
+                    oldImage.Dispose()
+                End If
             Catch ex As Exception
                 MessageBox.Show("Selected image could not be loaded", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         ElseIf imgRes = Windows.Forms.DialogResult.Cancel AndAlso imgLoaded Then
             Dim clearres As DialogResult = MessageBox.Show("Do you wish to unload current background image?", "Confirm Unload", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             If clearres = Windows.Forms.DialogResult.Yes Then
+                Dim userImage As System.Drawing.Image = Me.BackgroundImage
                 Me.BackgroundImage = cleanBitmap
                 Me.Refresh()
                 imgLoaded = False
+                If userImage IsNot Nothing AndAlso userImage IsNot cleanBitmap Then
+                    userImage.Dispose()
+                End If
             End If
         End If
 
@@ -263,13 +273,17 @@ Partial Friend NotInheritable Class MainForm4
 
     Private Sub MainForm4_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ResizeRedraw = True
-        ' Any failure is ignored so the form still opens, but the steps after the failing one do
-        ' not run.
+        ' A LoadState failure is ignored on its own. Any other failure is ignored so the form
+        ' still opens, but the steps after the failing one do not run.
         Try
 
             Dim configFilePath As String = ScanUtilities.LogFolder + "Config\" + thmImages
 
-            LoadState(configFilePath)
+            Try
+                LoadState(configFilePath)
+            Catch loadEx As Exception
+
+            End Try
             RefreshRecordingsMenu()
             ' These are two separate bitmaps, so cleanBitmap keeps the title image for unloading
             ' whatever happens to BackgroundImage.

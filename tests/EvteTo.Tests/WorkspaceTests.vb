@@ -23,6 +23,9 @@ Public Class WorkspaceTests
         NewDataFolder()
         Dim form As New MainForm4
         form.Show()
+        ' A first start has no saved state; the title image and the recordings menu are still set up.
+        Assert.NotNull(form.BackgroundImage)
+        Assert.False(form.RecordingsToolStripMenuItem.Available)
         Assert.Empty(Click(form.AddVideoWindowToolStripMenuItem))
         Dim video As ChildWindowForm = form.MdiChildren.OfType(Of ChildWindowForm)().Single()
         Assert.Equal("Video1", video.FilePath)
