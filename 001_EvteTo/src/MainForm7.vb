@@ -62,10 +62,12 @@ Friend NotInheritable Class MainForm7
             Dim nCounter As Integer = 0
             Dim sLastResult As String = String.Empty
             Dim sResult As String = String.Empty
+            Dim sLastError As String = String.Empty
 
             While Not mbLooping
                 Try
                     nCounter += 1
+                    sLastError = String.Empty
                     sResult = GCNT(0).ToString("x16")
                     ' Only a changed reading is handled, so an ID left on the reader is added
                     ' once.
@@ -89,9 +91,9 @@ Friend NotInheritable Class MainForm7
                         System.Windows.Forms.Application.DoEvents()
                     End If
                 Catch ex As Exception
-                    Me.ToolStripStatusLabel1.Text = ex.Message
+                    sLastError = ex.Message
                 Finally
-                    Me.ToolStripStatusLabel1.Text = "Count: " & nCounter
+                    Me.ToolStripStatusLabel1.Text = "Count: " & nCounter & If(sLastError.Length > 0, " " & sLastError, String.Empty)
                 End Try
                 System.Windows.Forms.Application.DoEvents()
                 System.Windows.Forms.Application.DoEvents()
