@@ -829,13 +829,14 @@ Friend NotInheritable Class ObdLogger
                     ' the four bytes decoded.
                     If (_rxBuffer(i) And 128) <> 0 AndAlso UBound(_rxBuffer) - i >= 4 Then
                         ' A response code sets -998 and message, but it does not stop the scan. An
-                        ' earlier well-formed group can still overwrite value while message keeps
-                        ' its text, and the buffer is kept.
+                        ' earlier well-formed group can still overwrite value and clear message;
+                        ' otherwise the buffer is kept.
                         If (_rxBuffer(i) And 60) > 0 Then
                             value = -998
                             message = DescribeResponse(_rxBuffer(i), _rxBuffer(i + 1), _rxBuffer(i + 2), _rxBuffer(i + 3))
                         Else
                             value = DecodeAddress(_rxBuffer(i), _rxBuffer(i + 1), _rxBuffer(i + 2), _rxBuffer(i + 3))
+                            message = String.Empty
                             _rxBuffer = Nothing
                             Exit For
                         End If
@@ -981,7 +982,7 @@ Friend NotInheritable Class ObdLogger
                 End If
                 If _rxBuffer IsNot Nothing Then
                     For start As Integer = UBound(_rxBuffer) To 0 Step -1
-                        If (_rxBuffer(start) = 0 And start + 12 <= UBound(_rxBuffer)) AndAlso (_rxBuffer(start + 1) = 1 And _rxBuffer(start + 2) = 2) Then
+                        If (_rxBuffer(start) = 0 And start + 16 <= UBound(_rxBuffer)) AndAlso (_rxBuffer(start + 1) = 1 And _rxBuffer(start + 2) = 2) Then
                             value = Convert.ToDouble(_rxBuffer(start + 3)) / 10
                             Try
                                 rawWord = Convert.ToDouble(_rxBuffer(start + 4)) + Convert.ToDouble(_rxBuffer(start + 5)) * 256
@@ -1110,7 +1111,7 @@ Friend NotInheritable Class ObdLogger
                 ScanUtilities.SerialConnection.Read(_rxBuffer, _rxBuffer.Length - available, available)
             End If
             If _rxBuffer IsNot Nothing Then
-                For k As Integer = 0 To UBound(_rxBuffer) - 1
+                For k As Integer = 0 To UBound(_rxBuffer)
                     ScanUtilities.WriteLogLine(_rxBuffer(k).ToString(StringTable.egs(-1388891890)))
                 Next
                 _rxBuffer = Nothing
@@ -1119,7 +1120,7 @@ Friend NotInheritable Class ObdLogger
         Catch ex As Exception
             ScanUtilities.WriteErrorLog(StringTable.egs(-1389012774), ex.Message, String.Empty, String.Empty)
             If _rxBuffer IsNot Nothing Then
-                For k As Integer = 0 To UBound(_rxBuffer) - 1
+                For k As Integer = 0 To UBound(_rxBuffer)
                     ScanUtilities.WriteErrorLog(StringTable.egs(-1389012751), CStr(_rxBuffer(k)), String.Empty, String.Empty)
                 Next
                 _rxBuffer = Nothing
@@ -2164,11 +2165,11 @@ Retry:
                                 _headerSender.Invoke(StringTable.egs(-1389011453) & setting.GetCommand().PadLeft(6, "0"c) & setting.Filter.PadLeft(6, "0"c))
                                 _wordReader.Invoke(13)
                                 If setting.IsZeroExpression Then
-                                    ' The two bytes are combined as byte 1 * 255 + byte 2.
-                                    ' Example: 2 and 10 give 520.
-                                    value = _arrayGetter.Invoke()(1) * 255 + _arrayGetter.Invoke()(2)
+                                    ' The two bytes are combined as byte 1 * 256 + byte 2.
+                                    ' Example: 2 and 10 give 522.
+                                    value = _arrayGetter.Invoke()(1) * 256 + _arrayGetter.Invoke()(2)
                                 Else
-                                    value = CDbl(ScanUtilities.EvaluateExpression(setting.GetExpression(), row, _arrayGetter.Invoke()(1) * 255 + _arrayGetter.Invoke()(2)))
+                                    value = CDbl(ScanUtilities.EvaluateExpression(setting.GetExpression(), row, _arrayGetter.Invoke()(1) * 256 + _arrayGetter.Invoke()(2)))
                                 End If
                             Else
                                 _headerSender.Invoke(StringTable.egs(-1389011453) & setting.GetCommand().PadLeft(6, "0"c))
@@ -2213,13 +2214,13 @@ Retry:
                                 ' reply length is 6 + pidLength.
                                 SendFormattedCommand(True, StringTable.egs(-1388868533) & pid.Substring(0, 2), True, 6 + pidLength)
                                 If pidLength = 4 AndAlso pid.Length = 2 Then
-                                    ' Two-byte replies are combined as byte 5 * 255 + byte 6. The
+                                    ' Two-byte replies are combined as byte 5 * 256 + byte 6. The
                                     ' three-character form tested next uses bytes 7 and 8 instead.
-                                    value = _arrayGetter.Invoke()(5) * 255 + _arrayGetter.Invoke()(6)
+                                    value = _arrayGetter.Invoke()(5) * 256 + _arrayGetter.Invoke()(6)
                                 ElseIf pidLength = 2 AndAlso pid.Length = 2 Then
-                                    value = _arrayGetter.Invoke()(5) * 255 + _arrayGetter.Invoke()(6)
+                                    value = _arrayGetter.Invoke()(5) * 256 + _arrayGetter.Invoke()(6)
                                 ElseIf pidLength = 4 AndAlso pid.Length = 3 AndAlso pid.Substring(2, 1) = StringTable.egs(-1388850674) Then
-                                    value = _arrayGetter.Invoke()(7) * 255 + _arrayGetter.Invoke()(8)
+                                    value = _arrayGetter.Invoke()(7) * 256 + _arrayGetter.Invoke()(8)
                                 ElseIf pidLength >= 2 AndAlso pid.Length = 3 Then
                                     ' The third character of pid picks which reply byte, 5 to 8,
                                     ' holds the value. Any other character gives -999.
@@ -2306,7 +2307,7 @@ AfterRead:
                         End If
                         ' Per-item alarms get this item's final number, after -999 and -998 have
                         ' been resolved.
-                        If setting.Indices IsNot Nothing AndAlso setting.Indices.Length > 0 Then
+                        If setting.IsEnabled AndAlso setting.Indices IsNot Nothing AndAlso setting.Indices.Length > 0 Then
                             For alarmIndex As Integer = 0 To setting.Indices.Length - 1
                                 Dim alarm As EvteTo.Alarm = ScanUtilities.Alarms.Item(setting.Indices(alarmIndex))
                                 alarm.lil(value)
@@ -2371,6 +2372,7 @@ AfterRead:
                 If _debugWriter IsNot Nothing Then
                     _debugWriter.Flush()
                     _debugWriter.Close()
+                    _debugWriter = Nothing
                 End If
             End Try
         End If

@@ -210,6 +210,41 @@ Public Class EngineTests
     End Sub
 
     <Fact>
+    Public Sub SsmFilteredItemCombinesItsTwoReplyBytesAsHighTimes256PlusLow()
+        ' A filtered SSM item reads reply bytes 1 and 2 as high * 256 + low: {0, 2, 10} gives 522.
+        Dim saved As EntryCollection = ScanUtilities.NamedValues
+        Dim item As New ExpressionSettings With {.ElementName = "Boost", .IsEnabled = True, .Filter = "02", .IsZeroExpression = True}
+        item.SetCommand("01")
+        Dim table As New DataTable
+        table.Columns.AddRange({"Boost", StringTable.egs(-1388879524), StringTable.egs(-1388879494), StringTable.egs(-1388879511), StringTable.egs(-1388879552)}.Select(Function(n) New DataColumn(n)).ToArray())
+        Dim row As DataRow = table.NewRow()
+        Dim logger As New ObdLogger
+        logger.SetProtocol(MainForm2.Protocol.SSM)
+        logger.SetProtocolName(StringTable.egs(-1388861659))
+        logger.SetFlagGetter(Function() False)
+        logger.SetStateGetter(Function() 0)
+        logger.SetRowReader(Function() row)
+        logger.SetHeaderSender(Sub(text) Return)
+        logger.SetWordReader(Function(length) length)
+        logger.SetArrayGetter(Function() {0, 2, 10})
+        logger.SetEndCycle(Function() Nothing)
+        logger.SetQueueSizeGetter(Function() 0)
+        logger.SetCounterGetter(Function() 0)
+        logger.SetSampleCounter(Function() 1)
+        logger.SetRowSink(Sub(r) logger.SetCancelled(True))
+        logger.SetSendSink(Sub(record) Return)
+        logger.SetItemSink(Sub(record) Return)
+        logger.SetSendSink2(Sub(record) Return)
+        Try
+            ScanUtilities.NamedValues = New EntryCollection From {item}
+            logger.RunScan()
+        Finally
+            ScanUtilities.NamedValues = saved
+        End Try
+        Assert.Equal("522", row("Boost"))
+    End Sub
+
+    <Fact>
     Public Sub PowerTableNoLongerDividesByZeroOnceAVehicleIsSet()
         NewDataFolder()
         Dim calculator As New DataHelpers.Calculator(Nothing)
