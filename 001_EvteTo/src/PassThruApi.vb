@@ -161,12 +161,12 @@ Module PassThruApi
 
         Dim input As PointerBuffer = Nothing
 
-        ' The buffer is sized for a UInteger (4 bytes), but only its first byte is written and the
-        ' driver is told its length is 1.
-        Dim inputPtr As IntPtr = Marshal.AllocCoTaskMem(Marshal.SizeOf(value))
         ' Converting to Byte raises an OverflowException for values above 255, so only single-byte
         ' values get through.
         Dim inputByte As Byte = value
+        ' The buffer is sized for a UInteger (4 bytes), but only its first byte is written and the
+        ' driver is told its length is 1.
+        Dim inputPtr As IntPtr = Marshal.AllocCoTaskMem(Marshal.SizeOf(value))
         Marshal.StructureToPtr(inputByte, inputPtr, False)
 
         input.Length = 1
