@@ -332,6 +332,9 @@ Partial Friend NotInheritable Class ProfileChart
 
         Dim ch As System.Windows.Forms.CheckBox = CType(sender, System.Windows.Forms.CheckBox)
         Dim GasEvo As RunInfoPanel = CType(ch.Parent, RunInfoPanel)
+        If Not _YawGraphDataSource.Contains(GasEvo) Then
+            Exit Sub
+        End If
 
 
         ' Hiding keeps the series in the collection. GetSeriesView then serves the template row
@@ -352,6 +355,9 @@ Partial Friend NotInheritable Class ProfileChart
     Private Sub YawGraphSerieDeleted(ByVal sender As Object, ByVal Index As Integer)
 
         Dim GasEvo As RunInfoPanel = CType(sender, RunInfoPanel)
+        If Not _YawGraphDataSource.Contains(GasEvo) Then
+            Exit Sub
+        End If
 
         ' / is floating division here. 5 series with 2 per run gives 2.5, so Index 3 exits while
         ' Index 2 proceeds.
@@ -780,8 +786,13 @@ Partial Friend NotInheritable Class ProfileChart
                 DataSource.GetSecondaryAxis().ApplyDefaults()
 
                 For Each gc As RunInfoPanel In _YawGraphDataSource
-                    Me.Series.Item(StringTable.egs(-1389014854) & gc.Name).LegendText = String.Format(DataSource.GetSecondaryAxis().GetTitle(), String.Empty).Trim
-                    Me.Series.Item(StringTable.egs(-1389014877) & gc.Name).LegendText = String.Format(DataSource.GetPrimaryAxis().GetTitle(), String.Empty).Trim
+                    If Me.GetMode() = ChartMode.KnockCount Then
+                        Me.Series.Item(StringTable.egs(-1389014854) & gc.Name).LegendText = String.Format(DataSource.GetSecondaryAxis().GetTitle(), String.Empty).Trim
+                        Me.Series.Item(StringTable.egs(-1389014877) & gc.Name).LegendText = String.Format(DataSource.GetPrimaryAxis().GetTitle(), String.Empty).Trim
+                    Else
+                        Me.Series.Item(StringTable.egs(-1389014854) & gc.Name).LegendText = String.Format(DataSource.GetPrimaryAxis().GetTitle(), String.Empty).Trim
+                        Me.Series.Item(StringTable.egs(-1389014877) & gc.Name).LegendText = String.Format(DataSource.GetSecondaryAxis().GetTitle(), String.Empty).Trim
+                    End If
                 Next
 
                 YawGraphUpdateMinMaxAxis()
@@ -1178,6 +1189,7 @@ Partial Friend NotInheritable Class ProfileChart
             Else
                 _NewRowDATIINGRESSO1(StringTable.egs(-1388879552)) = 0
                 _NewRowDATIINGRESSO1(StringTable.egs(-1389019210)) = 0
+                _NewRowDATIINGRESSO2(StringTable.egs(-1388879552)) = 0
             End If
 
             SerieTable.Rows.Add(_NewRowDATIINGRESSO1)
@@ -1224,7 +1236,7 @@ Partial Friend NotInheritable Class ProfileChart
                     Dim ultimotime As Double = CDbl(SerieTable.Rows(SerieTable.Rows.Count - 1)(StringTable.egs(-1389019210)))
                     For Each tb As DataTable In _SeriesData.Tables
                         If tb.Rows.Count > 0 Then
-                            tb.DefaultView.RowFilter = StringTable.egs(-1389014585) & _FilterIndex.ToString & StringTable.egs(-1389014554) & ultimotime.ToString
+                            tb.DefaultView.RowFilter = StringTable.egs(-1389014585) & _FilterIndex.ToString & StringTable.egs(-1389014554) & ultimotime.ToString(System.Globalization.CultureInfo.InvariantCulture)
                         Else
                             tb.DefaultView.RowFilter = Nothing
                         End If
@@ -1236,7 +1248,7 @@ Partial Friend NotInheritable Class ProfileChart
                     Dim ultimotime2 As Double = CDbl(ViewTable.Rows(ViewTable.Rows.Count - 1)(StringTable.egs(-1388879552)))
                     For Each tb As DataTable In _SeriesViews.Tables
                         If tb.Rows.Count > 0 Then
-                            tb.DefaultView.RowFilter = StringTable.egs(-1389014547) & _FilterIndex.ToString & StringTable.egs(-1389014554) & ultimotime2.ToString
+                            tb.DefaultView.RowFilter = StringTable.egs(-1389014547) & _FilterIndex.ToString & StringTable.egs(-1389014554) & ultimotime2.ToString(System.Globalization.CultureInfo.InvariantCulture)
                         Else
                             tb.DefaultView.RowFilter = Nothing
                         End If
