@@ -230,8 +230,9 @@ Public NotInheritable Class RunInfoPanel
     ''' </summary>
     Private Sub ShowCarInfoForm(ByVal sender As Object, ByVal e As EventArgs) Handles Car.Click
         Try
-            Dim Car As New VehicleSettingsForm
-            Car.ShowDialog(Me)
+            Using Car As New VehicleSettingsForm
+                Car.ShowDialog(Me)
+            End Using
         Catch ex As Exception
             ScanUtilities.WriteErrorLog("Car tune-up not possible", ex.Message, ex.Message, String.Empty)
         End Try
@@ -249,8 +250,9 @@ Public NotInheritable Class RunInfoPanel
 
     Private Sub ShowTireHeightForm(ByVal sender As Object, ByVal e As EventArgs) Handles TireHt.Click
         Try
-            Dim Car0 As New VehicleSettingsForm
-            Car0.ShowDialog(Me)
+            Using Car0 As New VehicleSettingsForm
+                Car0.ShowDialog(Me)
+            End Using
         Catch ex As Exception
             ScanUtilities.WriteErrorLog("Car tune-up not possible", ex.Message, ex.Message, String.Empty)
         End Try
@@ -258,8 +260,9 @@ Public NotInheritable Class RunInfoPanel
 
     Private Sub ShowCarWeightForm(ByVal sender As Object, ByVal e As EventArgs) Handles CarWeight.Click
         Try
-            Dim Car0 As New VehicleSettingsForm
-            Car0.ShowDialog(Me)
+            Using Car0 As New VehicleSettingsForm
+                Car0.ShowDialog(Me)
+            End Using
         Catch ex As Exception
             ScanUtilities.WriteErrorLog("Car tune-up not possible", ex.Message, ex.Message, String.Empty)
         End Try
@@ -267,8 +270,9 @@ Public NotInheritable Class RunInfoPanel
 
     Private Sub ShowOccWeightForm(ByVal sender As Object, ByVal e As EventArgs) Handles OccWeight.Click
         Try
-            Dim Car0 As New VehicleSettingsForm
-            Car0.ShowDialog(Me)
+            Using Car0 As New VehicleSettingsForm
+                Car0.ShowDialog(Me)
+            End Using
         Catch ex As Exception
             ScanUtilities.WriteErrorLog("Car tune-up not possible", ex.Message, ex.Message, String.Empty)
         End Try
