@@ -249,7 +249,7 @@ Partial Friend Module ScanUtilities
 
         Public Function GetTemperature() As Double
             If Me.IsMetric() Then
-                Return Math.Round((((Me.TemperatureCelsius * 1.8) + 32.0#)), 2)
+                Return Math.Round((((Me.TemperatureCelsius - 32.0#) / 1.8)), 2)
             Else
                 Return Me.TemperatureCelsius
             End If
@@ -257,7 +257,7 @@ Partial Friend Module ScanUtilities
 
         Public Sub SetTemperature(ByVal value As Double)
             If Me.IsMetric() Then
-                Me.TemperatureCelsius = Math.Round((((value - 32.0#) / 1.8)), 2)
+                Me.TemperatureCelsius = Math.Round((((value * 1.8) + 32.0#)), 2)
             Else
                 Me.TemperatureCelsius = value
             End If
@@ -578,7 +578,7 @@ Partial Friend Module ScanUtilities
         ElseIf second Is Nothing Then
             Return first
         Else
-            Dim result(first.Length + second.Length) As Byte
+            Dim result(first.Length + second.Length - 1) As Byte
             Array.Copy(first, result, first.Length)
             Array.Copy(second, 0, result, first.Length, second.Length)
             Return result
@@ -593,7 +593,7 @@ Partial Friend Module ScanUtilities
         ElseIf second Is Nothing Then
             Return first
         Else
-            Dim result(first.Length + second.Length) As Int32
+            Dim result(first.Length + second.Length - 1) As Int32
             Array.Copy(first, result, first.Length)
             Array.Copy(second, 0, result, first.Length, second.Length)
             Return result
@@ -603,7 +603,7 @@ Partial Friend Module ScanUtilities
 
 #Region " API "
     Friend Declare Function LockWindowUpdate Lib "user32" Alias "LockWindowUpdate" (ByVal p0 As IntPtr) As Boolean
-    Friend Declare Function GetLocaleInfoA Lib "kernel32.dll" Alias "GetLocaleInfoA" (ByVal p0 As Int64, ByVal p1 As Int64, ByRef p2 As String, ByVal p3 As Int64) As Int64
+    Friend Declare Function GetLocaleInfoA Lib "kernel32.dll" Alias "GetLocaleInfoA" (ByVal p0 As Int32, ByVal p1 As Int32, ByRef p2 As String, ByVal p3 As Int32) As Int32
 
     Friend Declare Auto Function SendMessage Lib "user32.dll" Alias "SendMessage" (ByVal p0 As IntPtr, ByVal p1 As Int32, ByVal p2 As Int32, ByRef p3 As NativeListViewItem) As Boolean
     Friend Declare Auto Function SendMessage Lib "user32.dll" Alias "SendMessage" (ByVal p0 As IntPtr, ByVal p1 As Int32, ByVal p2 As Int32, ByVal p3 As Object) As Int64
@@ -615,7 +615,7 @@ Partial Friend Module ScanUtilities
 
         ' Get the required buffer size.
 
-        length = ScanUtilities.GetLocaleInfoA(0, localeType, buffer, 0)
+        length = ScanUtilities.GetLocaleInfoA(0, CInt(localeType), buffer, 0)
 
         If length <> 0 Then
 
@@ -625,7 +625,7 @@ Partial Friend Module ScanUtilities
 
             ' Actually get them.
 
-            length = ScanUtilities.GetLocaleInfoA(0, localeType, buffer, Len(buffer))
+            length = ScanUtilities.GetLocaleInfoA(0, CInt(localeType), buffer, Len(buffer))
 
             If length <> 0 Then
 

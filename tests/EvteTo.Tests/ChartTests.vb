@@ -138,9 +138,12 @@ Public Class ChartTests
         form.Show()
         form.cboPreset.SelectedItem = "Honda Civic LX 1992"
         form.txtContentsWeight.Text = "70"
+        form.txtTemperature.Text = "25"
         form.cmdApply.PerformClick()
         Dim setup As ScanUtilities.MeasurementProfile = DataHelpers.SharedCalculator.Setup
         Assert.Equal("Honda Civic LX 1992", setup.ProfileName)
+        ' The metric form takes degrees C; the profile keeps degrees F, which the power correction reads.
+        Assert.Equal(77.0, setup.TemperatureCelsius)
         Assert.Equal(4.529, setup.Tolerance)
         ' A calculator built later reads the same profile back from the saved file.
         Dim later As New DataHelpers.Calculator(Nothing)
