@@ -51,12 +51,11 @@ Friend NotInheritable Class SettingsStore
 
                 ' A line is an item only if it contains both the conf_section_start and
                 ' conf_section_end markers. The key is the text before the first '=' and the value
-                ' the text up to the next '='. A value containing '=' is cut there, and a later
-                ' duplicate key overwrites an earlier one.
+                ' the rest of the line. A later duplicate key overwrites an earlier one.
                 If line.IndexOf(Conf.conf_section_start) >= 0 AndAlso _
                     line.IndexOf(Conf.conf_section_end) >= 0 Then
 
-                    Me.confDict.Item(line.Split("="c)(0)) = line.Split("="c)(1) ' gültiges Item
+                    Me.confDict.Item(line.Split("="c)(0)) = line.Split(New Char() {"="c}, 2)(1) ' gültiges Item
                     Continue While
 
                 End If
@@ -92,13 +91,13 @@ Friend NotInheritable Class SettingsStore
     ''' <remarks></remarks>
     Public Sub SaveToFile()
         Dim wr As StreamWriter = Nothing
-        ' Write errors are swallowed, so a failed save goes unnoticed by the caller.
+        ' Write errors are shown in a message box; the caller carries on.
         Try
             Try
-                ' The file is overwritten as ASCII, so characters outside ASCII come back as '?'.
+                ' The file is overwritten as UTF-8.
                 ' Comment and blank lines from the loaded file are not written back, and lines
                 ' follow dictionary order.
-                wr = New StreamWriter(Me.xmlPath, False, System.Text.Encoding.ASCII)
+                wr = New StreamWriter(Me.xmlPath, False, New System.Text.UTF8Encoding(False))
 
                 For Each item As KeyValuePair(Of String, String) In Me.confDict
                     wr.WriteLine(item.Key & Conf.conf_section_end & item.Value)
@@ -108,6 +107,7 @@ Friend NotInheritable Class SettingsStore
                 If wr IsNot Nothing Then wr.Close()
             End Try
         Catch ex As Exception
+            MsgBox("Conf:ValueStore:Speichern:Fehler: " & ex.Message & " in Datei: " & Me.xmlPath)
         End Try
     End Sub
 
@@ -155,13 +155,14 @@ Friend NotInheritable Class SettingsStore
         If Me.xmlPath.Length = 0 Then Return
 
         Dim dt As DataTable
+        ' An existing XML file is read first so that its other sections are kept.
+        If Me.xmlSet Is Nothing Then Me.readDataTable(sektion)
         If Me.xmlSet Is Nothing Then
 
             ' einlesen XML-Datei ins DataSet
             Me.xmlSet = New DataSet
-            ' On the first call the DataSet holds only this new section table and the XML file is
-            ' not read first. A later WriteXml then replaces the file with just the tables built
-            ' in memory, unless GetObject has already loaded the file.
+            ' The DataSet is still empty here only when no XML file exists yet, so it starts with
+            ' this new section table.
             dt = Me.readDataTable(sektion, item, wert)
             Me.xmlSet.Tables.Add(dt)
 
@@ -191,9 +192,9 @@ Friend NotInheritable Class SettingsStore
             End If
         End If
 
-        ' The file is rewritten only when speichern is False. With True the change stays in memory
+        ' The file is rewritten only when speichern is True. With False the change stays in memory
         ' until SaveDataSet is called.
-        If speichern = False Then
+        If speichern = True Then
             ' Rückschreiben der XML-Datei
             Me.xmlSet.WriteXml(Me.xmlPath)
         End If

@@ -98,7 +98,11 @@ Public Class WindowTests
             form.MenuEntry06.PerformClick()
         End Using
         CallPrivate(form, "OnOptionsClick", form, EventArgs.Empty)
+        ' A value keeps its own '=' signs and non-ASCII letters.
+        ScanUtilities.AppSettings.SetValue("Tips", "note", "a=b " & ChrW(252))
+        ScanUtilities.AppSettings.SaveToFile()
         Dim stored As New SettingsStore(ScanUtilities.LogFolder & "\Config\mainform.xml")
+        Assert.Equal("a=b " & ChrW(252), stored.GetString("Tips", "note", String.Empty))
         Assert.True(stored.GetBool("Realtime", "Yamaha Filter", False))
         Assert.Equal(25, stored.GetInt("pidlist", "outputdelaydela", 0))
     End Sub
