@@ -107,7 +107,7 @@ Friend NotInheritable Class SliderControl
     End Function
 
     Public Sub SetLowerValue(ByVal locale As Double)
-        selectionEnd = locale + sliderMin
+        selectionEnd = locale
         UpdateSelectionRects()
         Invalidate(True)
     End Sub
@@ -117,7 +117,7 @@ Friend NotInheritable Class SliderControl
     End Function
 
     Public Sub SetUpperValue(ByVal locale As Double)
-        selectionStart = locale + sliderMin
+        selectionStart = locale
         UpdateSelectionRects()
         Invalidate(True)
     End Sub
@@ -130,6 +130,7 @@ Friend NotInheritable Class SliderControl
         sliderMax = value
         If selectionEnd > sliderMax Then _
             selectionEnd = sliderMax
+        If selectionStart > sliderMax Then selectionStart = sliderMax
         UpdateSelectionRects()
         Invalidate(True)
     End Sub
@@ -142,6 +143,7 @@ Friend NotInheritable Class SliderControl
         sliderMin = value
         If Me.selectionStart < sliderMin Then _
             Me.selectionStart = sliderMin
+        If Me.selectionEnd < sliderMin Then Me.selectionEnd = sliderMin
         UpdateSelectionRects()
         Invalidate(True)
     End Sub
@@ -277,6 +279,9 @@ Friend NotInheritable Class SliderControl
             drawFormat.LineAlignment = StringAlignment.Near
 
             e.Graphics.DrawString(selectionStart.ToString, valueFont, brush, selMin, tickTop + verticalLineHeight, drawFormat)
+            drawFormat.Dispose()
+            brush.Dispose()
+            valueFont.Dispose()
         End If
 
         ' Draw the thumb value while the right slider is being dragged
@@ -290,7 +295,17 @@ Friend NotInheritable Class SliderControl
             drawFormat.LineAlignment = StringAlignment.Near
 
             e.Graphics.DrawString(selectionEnd.ToString, valueFont, brush, selMax, tickTop + verticalLineHeight, drawFormat)
+            drawFormat.Dispose()
+            brush.Dispose()
+            valueFont.Dispose()
         End If
+
+        lightPen.Dispose()
+        lightLightPen.Dispose()
+        darkDarkPen.Dispose()
+        lightLightBrush.Dispose()
+        darkDarkBrush.Dispose()
+        lightBrush.Dispose()
 
         MyBase.OnPaint(e)
     End Sub
@@ -312,6 +327,10 @@ Friend NotInheritable Class SliderControl
         g.FillRectangle(brush2, x - 1, y + h, 1, 1)
         g.FillRectangle(brush2, x + w, y - 1, 1, 1)
         g.FillRectangle(brush2, x + w, y + h, 1, 1)
+
+        bg.Dispose()
+        pen.Dispose()
+        brush2.Dispose()
 
 
     End Sub
@@ -341,6 +360,7 @@ Friend NotInheritable Class SliderControl
         DrawBevelRect(g, x, y, w, h)
 
         AutoSizeText(g, Me.Font, text, textBrush, x, y, w, h)
+        textBrush.Dispose()
     End Sub
 
     ' Set the slider value based on a mouse click event
@@ -480,6 +500,12 @@ Friend NotInheritable Class SliderControl
     Private Sub UpdateSelectionRects()
         Dim W As Integer = Me.Width
         Dim realW As Integer = W - (2 * sliderWidth) - 2
+
+        If sliderMax = sliderMin Then
+            selMin = minDragPosition
+            selMax = minDragPosition
+            Return
+        End If
 
         selMin = minDragPosition + CInt(System.Math.Truncate(Math.Round((realW * (selectionStart - sliderMin)) / (sliderMax - sliderMin))))
 
