@@ -126,7 +126,7 @@ Friend NotInheritable Class TemplateForm
         'Therefore, we need to force all but the selected item to uncheck.
         Dim clicked_mnuitem As System.Windows.Forms.MenuItem = CType(sender, System.Windows.Forms.MenuItem)
         For Each mnuitem As System.Windows.Forms.MenuItem In clicked_mnuitem.Parent.MenuItems
-            mnuitem.Checked = False
+            If mnuitem IsNot clicked_mnuitem Then mnuitem.Checked = False
         Next
         'toggle the selection state of the current item.
         If clicked_mnuitem.Checked = True Then
@@ -450,9 +450,9 @@ Friend NotInheritable Class TemplateForm
     ''' </summary>
     Private Sub wiz_closed(ByVal sender As Object, ByVal a As System.EventArgs) Handles wiz.Closed
 
-        ' The loop repeats only when the user cancels the save dialog and then answers No.
-        ' Answering No reopens the save dialog, and answering Yes ends the loop with nothing
-        ' written by this method.
+        ' The loop ends after one pass. Cancelling the save dialog and answering No reopens the
+        ' template editor, and answering Yes saves the template under its current name, or
+        ' Default when none is selected.
         Do
             Dim dlg As SaveFileDialog
             dlg = New SaveFileDialog
@@ -471,8 +471,16 @@ Friend NotInheritable Class TemplateForm
                 Call RebuildGaugeMenu()
             Else
                 If System.Windows.Forms.MessageBox.Show("Want to save the template in it's existing or default location? (selecting no will cause you to be redirect back into the template editor.", "Save Template", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.No Then
-                    Continue Do
+                    wiz = New DundasGaugeWizardForm
+                    wiz.SetGaugeControl(Me.GaugeContainer1, True)
+                    wiz.Show()
+                    Exit Sub
                 End If
+                Dim tmpl_name As String = Me.cboTemplates.Text
+                If tmpl_name = String.Empty Then tmpl_name = "Default"
+                Call Me.GaugeContainer1.Serializer.Save(ScanUtilities.LogFolder & "\..\Settings\" & tmpl_name & ".gauge")
+                Call PopulateTemplates(tmpl_name)
+                Call RebuildGaugeMenu()
             End If
             Exit Do
         Loop
@@ -564,6 +572,7 @@ Friend NotInheritable Class TemplateForm
                 ' The image is loaded only to prove the file decodes. The gauge stores the file
                 ' path, not the loaded image.
                 Dim imageTest As System.Drawing.Image = System.Drawing.Image.FromFile(openFileDlg.FileName)
+                imageTest.Dispose()
                 ' The target is found from the shape of the menu tree that
                 ' ContextMenuGaugeContainerImages_Popup builds, matched by menu text, so any
                 ' change to those item texts or nesting levels must be made here too. A container
@@ -623,6 +632,7 @@ Friend NotInheritable Class TemplateForm
             'need to verify that the selected file is a valid image file.
             Try
                 Dim imageTest As System.Drawing.Image = System.Drawing.Image.FromFile(openFileDlg.FileName)
+                imageTest.Dispose()
                 Me.GaugeContainer1.TopImage = openFileDlg.FileName
                 Me.GaugeContainer1.TopImageTransColor = Color.White
             Catch ex As System.Exception
