@@ -193,9 +193,9 @@ Friend NotInheritable Class ValueEditForm
                 Dim convertString As String = m_HexCode
                 Dim tempvalue As Long = 0
                 ' Val reads "&H..." as hexadecimal. The trailing "&" makes it a Long, so values of
-                ' 8000 hex and up stay positive. Substring(2) drops the first two characters of
+                ' 8000 hex and up stay positive. Substring(1) drops the leading "X" of
                 ' the text.
-                tempvalue = Math.Round(Val("&H" & Me.txtHexValue.Text.Substring(2) & "&"))
+                tempvalue = Math.Round(Val("&H" & Me.txtHexValue.Text.Substring(1) & "&"))
                 convertString = convertString.Replace("x", tempvalue).ToString
                 ' "0#.000" gives at least two integer digits and three decimals, e.g. 1.5 shows as
                 ' "01.500".
