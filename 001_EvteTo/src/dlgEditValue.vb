@@ -30,13 +30,14 @@ Public Class dlgEditValue
     End Function
 
     Private Sub txtNewValue_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtNewValue.KeyPress
-        Dim separator As String = "0123456789/abcdefxABCDEFX-." & "." & ControlChars.Back
+        Dim separator As String = "0123456789/." & "." & ControlChars.Back
         ' Mid(0.5, 2, 1) gives the current culture's decimal separator, so a comma is accepted
         ' where the locale uses one. Listed characters and control keys are allowed straight away.
         If Char.IsControl(e.KeyChar) Or InStr(separator, e.KeyChar) Or e.KeyChar = Mid(0.5, 2, 1) Then
             Exit Sub
         End If
-        If Mid(txtNewValue.Text.ToString(), 1, 1) = "0" Then
+        If e.KeyChar = "-" And txtNewValue.SelectionLength = txtNewValue.Text.Length Then
+        ElseIf Mid(txtNewValue.Text.ToString(), 1, 1) = "0" Then
             Select Case Char.ToUpper(e.KeyChar)
                 Case "X"
                 Case "A", "B", "C", "D", "E", "F"
@@ -46,7 +47,6 @@ Public Class dlgEditValue
                 Case Else
                     e.Handled = True
             End Select
-        ElseIf e.KeyChar = "-" And txtNewValue.Text.Length = 0 Then
         Else
             e.Handled = True
         End If
