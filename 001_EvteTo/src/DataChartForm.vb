@@ -169,6 +169,7 @@ Friend NotInheritable Class DataChartForm
 
         ' A header with no comma is rejected as not a log file.
         If aData.Length <= 1 Then
+            oStreamReader.Close()
             Throw New Exception("The selected file format is not an EvteTo format .csv file. Please select a valid file.")
         End If
 
