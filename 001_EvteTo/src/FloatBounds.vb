@@ -53,8 +53,7 @@ Structure FloatBounds
             Return False
         End If
         Dim tmbLHS As FloatBounds = CType(obj, FloatBounds)
-        Dim tmbRHS As FloatBounds = CType(Me, FloatBounds)
-        Return tmbLHS = tmbRHS
+        Return tmbLHS = Me
     End Function
     Public Function ToRectangleF() As RectangleF
         Return New RectangleF(Left, Top, Right - Left, Bottom - Top)

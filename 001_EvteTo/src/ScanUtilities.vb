@@ -747,7 +747,7 @@ Partial Friend Module ScanUtilities
 
             writer = New StreamWriter(path, True)
 
-            CType(TextWriter.Synchronized(writer), TextWriter).WriteLine(String.Concat(Format(Now, StringTable.egs(-1388866815)), StringTable.egs(-1388891842), Format(Now, StringTable.egs(-1388866754)), StringTable.egs(-1388891842), source, StringTable.egs(-1388891842), details, StringTable.egs(-1388891842), message, StringTable.egs(-1388891842), caption))
+            TextWriter.Synchronized(writer).WriteLine(String.Concat(Format(Now, StringTable.egs(-1388866815)), StringTable.egs(-1388891842), Format(Now, StringTable.egs(-1388866754)), StringTable.egs(-1388891842), source, StringTable.egs(-1388891842), details, StringTable.egs(-1388891842), message, StringTable.egs(-1388891842), caption))
 
             writer.Close()
 

@@ -18,10 +18,8 @@ Module SystemUtilities
         ' A zero length copies nothing and returns -1 rather than 0.
         If Length = 0 Then Return (-1)
 
-        Dim tmin As UInt32 = CType(0, System.UInt32)
-        Dim tmax As UInt32 = CType(Length - 1, System.UInt32)
-        For index As UInt32 = tmin To tmax
-            Destination(index + Ddest) = CType(Source(index + Ssource), System.Byte)
+        For index As UInt32 = 0 To CType(Length - 1, System.UInt32)
+            Destination(index + Ddest) = Source(index + Ssource)
         Next
         Return (0)
     End Function
