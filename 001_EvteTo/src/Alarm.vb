@@ -36,7 +36,7 @@ Imports System.Data.Odbc
     End Sub
 
     ' Per-item check: fires when the value is above AlarmAbove or below AlarmBelow, as chosen.
-    Public Sub lil(ByVal value As Double)
+    Public Sub CheckValue(ByVal value As Double)
         Fire(AlarmEnabled AndAlso ((optAlarmAbove AndAlso value > AlarmAbove) OrElse (optAlarmBelow AndAlso value < AlarmBelow)))
     End Sub
 

@@ -14,7 +14,7 @@ Friend NotInheritable Class AppHost
     End Function
 
     ' One value editor serves every caller, so its last DialogResult can be read after the edit.
-    Friend Function czs() As ValueEditForm
+    Friend Function GetValueEditor() As ValueEditForm
         If _valueEditor Is Nothing Then _valueEditor = New ValueEditForm
         Return _valueEditor
     End Function

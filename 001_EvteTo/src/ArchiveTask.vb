@@ -18,11 +18,11 @@ Public NotInheritable Class ArchiveEngine
     Private _mode As EngineMode
     Private _address As UInteger
 
-    Public Sub bhq(ByVal mode As EngineMode)
+    Public Sub SetMode(ByVal mode As EngineMode)
         _mode = mode
     End Sub
 
-    Public Sub bhr(ByVal address As UInteger)
+    Public Sub SetAddress(ByVal address As UInteger)
         _address = address
     End Sub
 

@@ -88,7 +88,7 @@ Friend NotInheritable Class AttributeFilter
 
     Public Overrides Function ToString() As String
         Dim builder As New StringBuilder
-        builder.Append("attributes ").Append(EnumFormatter.coj([Operator])).Append(" ").Append(AttributesToString())
+        builder.Append("attributes ").Append(EnumFormatter.GetEnumDescription([Operator])).Append(" ").Append(AttributesToString())
         Return builder.ToString()
     End Function
 
@@ -129,7 +129,7 @@ Friend NotInheritable Class AttributeFilter
     End Function
 
     Friend Overrides Function IsMatchFileInfo(ByVal entry As FileEntry) As Boolean
-        Dim fileAttrs As FileAttributes = entry.aot()
+        Dim fileAttrs As FileAttributes = entry.GetAttributes()
         Return _Evaluate(fileAttrs)
     End Function
 End Class

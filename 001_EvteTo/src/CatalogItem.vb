@@ -1,13 +1,13 @@
 ' A GPS receiver the recorder can use: a serial port, named by its port name.
 Friend Class CatalogItem
 
-    Friend ReadOnly cot As String
+    Friend ReadOnly PortName As String
 
     Friend Sub New(ByVal code As String)
-        cot = code
+        PortName = code
     End Sub
 
-    Friend Shared Function cpb() As List(Of CatalogItem)
+    Friend Shared Function GetAvailablePorts() As List(Of CatalogItem)
         Dim list As New List(Of CatalogItem)
         For Each port As String In IO.Ports.SerialPort.GetPortNames()
             list.Add(New CatalogItem(port))
@@ -16,23 +16,23 @@ Friend Class CatalogItem
     End Function
 
     ' A port can always be configured (GPS settings).
-    Friend Function coy() As Boolean
+    Friend Function CanConfigure() As Boolean
         Return True
     End Function
 
     ' Opens the GPS settings for this port over the window with the given handle.
-    Friend Sub cpa(ByVal owner As IntPtr)
+    Friend Sub ShowSettings(ByVal owner As IntPtr)
         Dim workspace As MainForm4 = Nothing
         For Each f As Form In Application.OpenForms
             If TypeOf f Is MainForm4 Then workspace = CType(f, MainForm4)
         Next
         Using dlg As New CoordinateForm(workspace)
-            dlg.SelectPort(cot)
+            dlg.SelectPort(PortName)
             dlg.ShowDialog(Control.FromHandle(owner))
         End Using
     End Sub
 
     Public Overrides Function ToString() As String
-        Return cot
+        Return PortName
     End Function
 End Class

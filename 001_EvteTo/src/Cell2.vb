@@ -1,51 +1,51 @@
 ' One map-grid cell: raw byte, shown value, logged samples and the settings tied to it.
 Friend NotInheritable Class Cell2
-    Public ayn As Byte
-    Public aym As Boolean
-    Public ays As Boolean = True
-    Public ayk As New List(Of Double)
-    Public ayp As Rectangle
-    Public ayl As Boolean
-    Public ayo As String = String.Empty
-    Public ayv As HeatGridControl
+    Public RawByte As Byte
+    Public IsSelected As Boolean
+    Public IsEnabled As Boolean = True
+    Public Samples As New List(Of Double)
+    Public Bounds As Rectangle
+    Public NeedsSort As Boolean
+    Public LabelText As String = String.Empty
+    Public Owner As HeatGridControl
     Private value As Single
     Private ReadOnly settings As New List(Of SettingBag)
 
-    Public Function ayy() As Double
+    Public Function GetValue() As Double
         Return value
     End Function
 
-    Public Sub aza(ByVal v As Single)
+    Public Sub SetValue(ByVal v As Single)
         value = v
     End Sub
 
     ' Records a logged sample; the grid's timer sorts the list later.
-    Public Sub ayz(ByVal v As Double)
-        ayk.Add(v)
-        ayl = True
+    Public Sub AddSample(ByVal v As Double)
+        Samples.Add(v)
+        NeedsSort = True
     End Sub
 
-    Public Function azd() As Double
-        Return If(ayk.Count = 0, 0, ayk.Min())
+    Public Function GetSampleMinimum() As Double
+        Return If(Samples.Count = 0, 0, Samples.Min())
     End Function
 
-    Public Function azc() As Double
-        Return ayk.Count
+    Public Function GetSampleCount() As Double
+        Return Samples.Count
     End Function
 
-    Public Function azb() As Double
-        Return If(ayk.Count = 0, 0, ayk.Max())
+    Public Function GetSampleMaximum() As Double
+        Return If(Samples.Count = 0, 0, Samples.Max())
     End Function
 
-    Public Function azf() As Double
-        Return If(ayk.Count = 0, 0, ayk.Average())
+    Public Function GetSampleAverage() As Double
+        Return If(Samples.Count = 0, 0, Samples.Average())
     End Function
 
-    Public Function ayx() As List(Of SettingBag)
+    Public Function GetSettings() As List(Of SettingBag)
         Return settings
     End Function
 
-    Public Function azh(ByVal s As SettingBag) As Boolean
-        Return ays AndAlso settings.Contains(s)
+    Public Function HasSetting(ByVal s As SettingBag) As Boolean
+        Return IsEnabled AndAlso settings.Contains(s)
     End Function
 End Class

@@ -299,8 +299,8 @@ Partial Friend NotInheritable Class ChartForm
             ScanUtilities.WriteErrorLog(StringTable.egs(-1388876871), ex.Message, ex.Message, StringTable.egs(-1388876973))
         End Try
 
-        Me.jsi(1)
-        If Me.LoadedData IsNot Nothing Then Me.jsi(2)
+        Me.SyncRangeBar(1)
+        If Me.LoadedData IsNot Nothing Then Me.SyncRangeBar(2)
 
     End Sub
 
@@ -331,16 +331,16 @@ Partial Friend NotInheritable Class ChartForm
         Dim prefix As String
 
         If areaIndex = 0 Then
-            rangeMin = GetRangeBarOne().fdn()
-            rangeMax = GetRangeBarOne().fdl()
+            rangeMin = GetRangeBarOne().GetRangeMinimum()
+            rangeMax = GetRangeBarOne().GetRangeMaximum()
             table = _primaryDataSet.Tables(0)
             powerLabel = GetPeakPowerLabel()
             torqueLabel = GetPeakTorqueLabel()
             prefix = StringTable.egs(-1388876952)
 
         Else
-            rangeMin = GetRangeBarTwo().fdn()
-            rangeMax = GetRangeBarTwo().fdl()
+            rangeMin = GetRangeBarTwo().GetRangeMinimum()
+            rangeMax = GetRangeBarTwo().GetRangeMaximum()
             table = LoadedData.Tables(0)
             powerLabel = GetPeakPowerTwoLabel()
             torqueLabel = GetPeakTorqueTwoLabel()
@@ -401,19 +401,19 @@ Partial Friend NotInheritable Class ChartForm
     ''' it.
     ''' </summary>
     Private Sub SyncAxisSettings()
-        GetRangeBarOne().fdk(CSng(GetChart().ChartAreas(Me.PrimaryAreaName).AxisX.View.GetViewMaximum()))
-        GetRangeBarOne().fdm(CSng(GetChart().ChartAreas(Me.PrimaryAreaName).AxisX.View.GetViewMinimum()))
-        GetRangeBarOne().fdk(CSng(GetChart().ChartAreas(Me.PrimaryAreaName).AxisX.View.GetViewMaximum()))
-        ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388878405), GetRangeBarOne().fdn().ToString)
-        ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388878509), GetRangeBarOne().fdl().ToString)
+        GetRangeBarOne().SetRangeMaximum(CSng(GetChart().ChartAreas(Me.PrimaryAreaName).AxisX.View.GetViewMaximum()))
+        GetRangeBarOne().SetRangeMinimum(CSng(GetChart().ChartAreas(Me.PrimaryAreaName).AxisX.View.GetViewMinimum()))
+        GetRangeBarOne().SetRangeMaximum(CSng(GetChart().ChartAreas(Me.PrimaryAreaName).AxisX.View.GetViewMaximum()))
+        ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388878405), GetRangeBarOne().GetRangeMinimum().ToString)
+        ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388878509), GetRangeBarOne().GetRangeMaximum().ToString)
         If Me.LoadedData IsNot Nothing Then
-            GetRangeBarTwo().fdk(CSng(GetChart().ChartAreas(Me.OverlayAreaName).AxisX.View.GetViewMaximum()))
-            GetRangeBarTwo().fdm(CSng(GetChart().ChartAreas(Me.OverlayAreaName).AxisX.View.GetViewMinimum()))
-            GetRangeBarTwo().fdk(CSng(GetChart().ChartAreas(Me.OverlayAreaName).AxisX.View.GetViewMaximum()))
+            GetRangeBarTwo().SetRangeMaximum(CSng(GetChart().ChartAreas(Me.OverlayAreaName).AxisX.View.GetViewMaximum()))
+            GetRangeBarTwo().SetRangeMinimum(CSng(GetChart().ChartAreas(Me.OverlayAreaName).AxisX.View.GetViewMinimum()))
+            GetRangeBarTwo().SetRangeMaximum(CSng(GetChart().ChartAreas(Me.OverlayAreaName).AxisX.View.GetViewMaximum()))
             ' These write to the same settings keys as the primary range above, so when an overlay
             ' is loaded its range is the one that ends up saved.
-            ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388878405), GetRangeBarTwo().fdn().ToString)
-            ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388878509), GetRangeBarTwo().fdl().ToString)
+            ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388878405), GetRangeBarTwo().GetRangeMinimum().ToString)
+            ScanUtilities.AppSettings.SetValue(StringTable.egs(-1388879198), StringTable.egs(-1388878509), GetRangeBarTwo().GetRangeMaximum().ToString)
         End If
 
         Dim areaIndex As Integer

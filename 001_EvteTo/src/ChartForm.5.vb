@@ -221,8 +221,8 @@ Partial Friend NotInheritable Class ChartForm
 
             ' Copies bar one's span onto bar two so both show the same range. Redrawing only
             ' happens once data is loaded.
-            GetRangeBarTwo().fdk(GetRangeBarOne().fdl())
-            GetRangeBarTwo().fdm(GetRangeBarOne().fdn())
+            GetRangeBarTwo().SetRangeMaximum(GetRangeBarOne().GetRangeMaximum())
+            GetRangeBarTwo().SetRangeMinimum(GetRangeBarOne().GetRangeMinimum())
 
             If LoadedData IsNot Nothing Then
                 RedrawChart(2)
@@ -426,11 +426,11 @@ Partial Friend NotInheritable Class ChartForm
 
     Private Sub RedrawChart(ByVal run As Integer)
         Dim bar As RangeBar = If(run = 1, GetRangeBarOne(), GetRangeBarTwo())
-        GetChart().ChartAreas(If(run = 1, PrimaryAreaName, OverlayAreaName)).AxisX.View.Zoom(bar.fdn(), bar.fdl())
+        GetChart().ChartAreas(If(run = 1, PrimaryAreaName, OverlayAreaName)).AxisX.View.Zoom(bar.GetRangeMinimum(), bar.GetRangeMaximum())
         UpdateStatisticLabels(run - 1)
     End Sub
 
-    Private Sub jsi(ByVal run As Integer)
+    Private Sub SyncRangeBar(ByVal run As Integer)
         Dim view As AxisDataView = GetChart().ChartAreas(If(run = 1, PrimaryAreaName, OverlayAreaName)).AxisX.View
         Dim low As Double = view.GetViewMinimum(), high As Double = view.GetViewMaximum()
         If Double.IsNaN(high) Then
@@ -446,9 +446,9 @@ Partial Friend NotInheritable Class ChartForm
             If low > high Then Return
         End If
         Dim bar As RangeBar = If(run = 1, GetRangeBarOne(), GetRangeBarTwo())
-        bar.fdk(CSng(high))
-        bar.fdm(CSng(low))
-        bar.fdk(CSng(high))
+        bar.SetRangeMaximum(CSng(high))
+        bar.SetRangeMinimum(CSng(low))
+        bar.SetRangeMaximum(CSng(high))
         UpdateStatisticLabels(run - 1)
     End Sub
 

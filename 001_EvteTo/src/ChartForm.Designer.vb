@@ -902,8 +902,8 @@ Partial Friend NotInheritable Class ChartForm
         Me.GetRangeBarOne().Location = New System.Drawing.Point(8, 704)
         Me.GetRangeBarOne().Name = StringTable.GetString(-1388871717)
         Me.GetRangeBarOne().SetOrientation(RangeBar.FillDirection.Horizontal)
-        Me.GetRangeBarOne().fdk(1.0!)
-        Me.GetRangeBarOne().fdm(0.0!)
+        Me.GetRangeBarOne().SetRangeMaximum(1.0!)
+        Me.GetRangeBarOne().SetRangeMinimum(0.0!)
         Me.GetRangeBarOne().SetRangeMode(RangeBar.FillMode.Range)
         Me.GetRangeBarOne().Size = New System.Drawing.Size(653, 30)
         Me.GetRangeBarOne().TabIndex = 30
@@ -933,8 +933,8 @@ Partial Friend NotInheritable Class ChartForm
         Me.GetRangeBarTwo().Location = New System.Drawing.Point(8, 710)
         Me.GetRangeBarTwo().Name = StringTable.GetString(-1388871785)
         Me.GetRangeBarTwo().SetOrientation(RangeBar.FillDirection.Horizontal)
-        Me.GetRangeBarTwo().fdk(1.0!)
-        Me.GetRangeBarTwo().fdm(0.0!)
+        Me.GetRangeBarTwo().SetRangeMaximum(1.0!)
+        Me.GetRangeBarTwo().SetRangeMinimum(0.0!)
         Me.GetRangeBarTwo().SetRangeMode(RangeBar.FillMode.Range)
         Me.GetRangeBarTwo().Size = New System.Drawing.Size(653, 27)
         Me.GetRangeBarTwo().TabIndex = 30

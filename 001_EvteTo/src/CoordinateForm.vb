@@ -6,8 +6,8 @@ Partial Friend NotInheritable Class CoordinateForm
     Public Sub New(ByVal workspace As MainForm4)
         InitializeComponent()
         _workspace = workspace
-        For Each item As CatalogItem In CatalogItem.cpb()
-            cboPort.Items.Add(item.cot)
+        For Each item As CatalogItem In CatalogItem.GetAvailablePorts()
+            cboPort.Items.Add(item.PortName)
         Next
         cboPort.Text = workspace.ReadRegistryValue("GPSPort", String.Empty)
         cboBaud.SelectedItem = workspace.ReadRegistryValue("GPSBaud", "4800")

@@ -2,7 +2,7 @@ Public NotInheritable Class DefaultConfigProvider
     Inherits ArchiveTask
 
     Public Sub New()
-        _engine.bhq(CType(3, ArchiveEngine.EngineMode))
+        _engine.SetMode(CType(3, ArchiveEngine.EngineMode))
     End Sub
 
     Public Overrides Function GetTaskName() As String

@@ -10,12 +10,12 @@ Module DeviceState
         Found
     End Enum
 
-    Public Sub bmr(ByVal name As String, ByRef mode As Byte, ByRef kind As LookupResult)
+    Public Sub LookupChannel(ByVal name As String, ByRef mode As Byte, ByRef kind As LookupResult)
         Dim reply() As Byte = Exchange(Text.Encoding.ASCII.GetBytes(name), 1)
         If reply Is Nothing Then kind = LookupResult.NotFound Else mode = reply(0) : kind = LookupResult.Found
     End Sub
 
-    Public Sub bms(ByVal mode As Byte, ByVal kind As LookupResult, ByRef value As Double, ByRef message As String)
+    Public Sub ReadChannel(ByVal mode As Byte, ByVal kind As LookupResult, ByRef value As Double, ByRef message As String)
         Dim reply() As Byte = Exchange(New Byte() {mode, CByte(kind)}, 2)
         If reply Is Nothing Then message = "FT status " & NativeApi.LastStatus Else value = reply(0) * 256 + reply(1)
     End Sub

@@ -12,13 +12,13 @@ Friend NotInheritable Class ExportDialog
 
         ' If loading the catalog fails, the dialog still opens, with an empty list.
         Try
-            Dim list As List(Of CatalogItem) = CatalogItem.cpb()
+            Dim list As List(Of CatalogItem) = CatalogItem.GetAvailablePorts()
             For Each item As CatalogItem In list
                 Me.ComboBox1.Items.Add(item)
             Next
         Catch ex As Exception
         End Try
-        ' With Sorted set, index 0 is the first entry alphabetically, not the first from cpb.
+        ' With Sorted set, index 0 is the first entry alphabetically, not the first from GetAvailablePorts.
         ' Selecting it fires SelectedIndexChanged, which sets ButtonConfig. With an empty list the
         ' button stays disabled as set in the designer.
         If Me.ComboBox1.Items.Count > 0 Then
@@ -47,7 +47,7 @@ Friend NotInheritable Class ExportDialog
         Try
             ' With no selection or a failed cast, the click does nothing.
             Dim itComboItem As CatalogItem = CType(Me.ComboBox1.SelectedItem, CatalogItem)
-            itComboItem.cpa(Me.Handle)
+            itComboItem.ShowSettings(Me.Handle)
         Catch ex As Exception
         End Try
     End Sub
@@ -124,7 +124,7 @@ Friend NotInheritable Class ExportDialog
         ' The first match wins. If nothing matches, CheckBox1 is cleared, and its CheckedChanged
         ' handler disables the combo.
         For Each item As CatalogItem In Me.ComboBox1.Items
-            If item.cot.Equals(_xmlprofiletitel) Then
+            If item.PortName.Equals(_xmlprofiletitel) Then
                 Me.ComboBox1.SelectedItem = item
                 Return
             End If
@@ -143,7 +143,7 @@ Friend NotInheritable Class ExportDialog
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         Try
             Dim itComboItem As CatalogItem = CType(Me.ComboBox1.SelectedItem, CatalogItem)
-            Me.ButtonConfig.Enabled = itComboItem.coy()
+            Me.ButtonConfig.Enabled = itComboItem.CanConfigure()
         Catch ex As Exception
         End Try
     End Sub

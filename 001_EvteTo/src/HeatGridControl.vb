@@ -99,7 +99,7 @@ Partial Friend Class HeatGridControl
         cursorCell.X = 0
         cursorCell.Y = 0
         ' The cursor starts on cell (0,0), and this marks that cell as selected.
-        cells(0, 0).aym = True
+        cells(0, 0).IsSelected = True
     End Sub
 
 #Region "Events"
@@ -221,8 +221,8 @@ Partial Friend Class HeatGridControl
 
         Dim count As Integer = 0
         Dim result As String = String.Empty
-        For Each setting As SettingBag In cells(hoverX, hoverY).ayx()
-            If cells(hoverX, hoverY).azh(setting) Then
+        For Each setting As SettingBag In cells(hoverX, hoverY).GetSettings()
+            If cells(hoverX, hoverY).HasSetting(setting) Then
                 count += 1
                 If maxCopyCount < count Then Exit For
                 result &= StringTable.egs(-1388890586) & setting.GetName()
@@ -252,7 +252,7 @@ Partial Friend Class HeatGridControl
         Dim lastY As Integer = cells.GetUpperBound(1)
         For x As Integer = firstX To lastX
             For y As Integer = firstY To lastY
-                If cells(x, y).ayp.Contains(e.Location) Then
+                If cells(x, y).Bounds.Contains(e.Location) Then
                     If x <> hoverX Or y <> hoverY Then
                         hoverX = x
                         hoverY = y
@@ -278,7 +278,7 @@ Partial Friend Class HeatGridControl
         For x As Integer = firstX To lastX
             For y As Integer = firstY To lastY
                 cells(x, y) = New Cell2()
-                cells(x, y).ayv = Me
+                cells(x, y).Owner = Me
             Next
         Next
 
@@ -421,7 +421,7 @@ Partial Friend Class HeatGridControl
 
 #Region "GB - Graph Data"
     Public Function GetCellValues(ByVal x As Integer, ByVal y As Integer) As List(Of Double)
-        Return cells(x, y).ayk
+        Return cells(x, y).Samples
     End Function
 
 #End Region
@@ -432,15 +432,15 @@ Partial Friend Class HeatGridControl
     ''' CInt rounds halves to even before the axis lookup, so 2.5 becomes 2 and 3.5 becomes 4.
     ''' </summary>
     Public Function GetValueAt(x As Double, y As Double) As Double
-        Return ReadCellValue(GetRowAxis().iuw(CInt(x)), GetColumnAxis().iuw(CInt(y)))
+        Return ReadCellValue(GetRowAxis().IndexOfNearest(CInt(x)), GetColumnAxis().IndexOfNearest(CInt(y)))
     End Function
 
     Public Sub SetValueAt(x As Double, y As Double, value As Double)
-        WriteCellValue(GetRowAxis().iuw(CInt(x)), GetColumnAxis().iuw(CInt(y)), value)
+        WriteCellValue(GetRowAxis().IndexOfNearest(CInt(x)), GetColumnAxis().IndexOfNearest(CInt(y)), value)
     End Sub
 
     Public Function GetCellAt(x As Double, y As Double) As Cell2
-        Return cells(GetRowAxis().iuw(CInt(x)), GetColumnAxis().iuw(CInt(y)))
+        Return cells(GetRowAxis().IndexOfNearest(CInt(x)), GetColumnAxis().IndexOfNearest(CInt(y)))
     End Function
 
     Public Function GetCell(ByVal x As Integer, ByVal y As Integer) As Cell2
@@ -448,17 +448,17 @@ Partial Friend Class HeatGridControl
     End Function
 
     Public Function GetCellState(ByVal x As Integer, ByVal y As Integer) As Byte
-        Return cells(x, y).ayn
+        Return cells(x, y).RawByte
     End Function
     Public Sub SetCellState(ByVal x As Integer, ByVal y As Integer, ByVal value As Byte)
-        cells(x, y).ayn = value
+        cells(x, y).RawByte = value
     End Sub
 
     Public Function GetCellLabel(ByVal x As Integer, ByVal y As Integer) As String
-        Return cells(x, y).ayo
+        Return cells(x, y).LabelText
     End Function
     Public Sub SetCellLabel(ByVal x As Integer, ByVal y As Integer, ByVal value As String)
-        cells(x, y).ayo = value
+        cells(x, y).LabelText = value
     End Sub
 
     ''' <summary>
@@ -471,23 +471,23 @@ Partial Friend Class HeatGridControl
         Select Case currentValueMode
 
             Case ValueMode.z_dft
-                result = cells(x, y).ayy()
+                result = cells(x, y).GetValue()
 
             Case ValueMode.z_e0
-                result = cells(x, y).azd()
+                result = cells(x, y).GetSampleMinimum()
 
             Case ValueMode.z_ent
-                result = cells(x, y).azc()
+                result = cells(x, y).GetSampleCount()
 
             Case ValueMode.z_dec
-                result = cells(x, y).azb()
+                result = cells(x, y).GetSampleMaximum()
 
             Case ValueMode.z_sci
                 ' In z_sci mode a zero is returned as NaN.
-                If cells(x, y).azf() = 0 Then
+                If cells(x, y).GetSampleAverage() = 0 Then
                     result = Double.NaN
                 Else
-                    result = cells(x, y).azf()
+                    result = cells(x, y).GetSampleAverage()
                 End If
 
         End Select
@@ -507,7 +507,7 @@ Partial Friend Class HeatGridControl
             Exit Sub
         End If
 
-        cells(x, y).ayz(value)
+        cells(x, y).AddSample(value)
 
         'restart the sort timer
         _sortTimer.Enabled = False
@@ -525,9 +525,9 @@ Partial Friend Class HeatGridControl
     Private Sub SortTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _sortTimer.Tick
         For x As Integer = 0 To 39
             For y As Integer = 0 To 39
-                If cells(x, y).ayl = True And cells(x, y).ayk.Count >= 2 Then
-                    cells(x, y).ayk.Sort()
-                    cells(x, y).ayl = False
+                If cells(x, y).NeedsSort = True And cells(x, y).Samples.Count >= 2 Then
+                    cells(x, y).Samples.Sort()
+                    cells(x, y).NeedsSort = False
                 End If
             Next
         Next
@@ -651,12 +651,12 @@ Partial Friend Class HeatGridControl
         For y As Integer = 0 To columnAxis.Count - 1
             DrawLabel(e.Graphics, columnAxis(y).ToString(), Origin.X, top + y * h, w, h)
             For x As Integer = 0 To rowAxis.Count - 1
-                cells(x, y).ayp = New Rectangle(left + x * w, top + y * h, w, h)
+                cells(x, y).Bounds = New Rectangle(left + x * w, top + y * h, w, h)
                 Dim v As Double = ReadCellValue(x, y)
                 If Double.IsNaN(v) Then
-                    e.Graphics.FillRectangle(Brushes.White, cells(x, y).ayp)
+                    e.Graphics.FillRectangle(Brushes.White, cells(x, y).Bounds)
                 Else
-                    DrawCell(e.Graphics, cellFont, v, low, high, left + x * w, top + y * h, w, h, valueFormat, cells(x, y).aym, markerVisible AndAlso x = markerX AndAlso y = markerY)
+                    DrawCell(e.Graphics, cellFont, v, low, high, left + x * w, top + y * h, w, h, valueFormat, cells(x, y).IsSelected, markerVisible AndAlso x = markerX AndAlso y = markerY)
                 End If
             Next
         Next
@@ -723,7 +723,7 @@ Partial Friend Class HeatGridControl
             Dim firstY As Integer = cells.GetLowerBound(1)
             Dim lastY As Integer = cells.GetUpperBound(1)
             For y As Integer = firstY To lastY
-                If cells(x, y).ayp.Contains(xp + 2, yp + 2) = True Or cells(x, y).ayp.Contains(xp, yp) = True Then
+                If cells(x, y).Bounds.Contains(xp + 2, yp + 2) = True Or cells(x, y).Bounds.Contains(xp, yp) = True Then
                     cell.X = x
                     cell.Y = y
                     cursorCell.X = x
@@ -761,15 +761,15 @@ Partial Friend Class HeatGridControl
             Case Keys.Oemplus
                 If e.Shift = False AndAlso e.Control = False AndAlso GetNumberFormat() IsNot Nothing AndAlso GetNumberFormat().ToLower = StringTable.egs(-1389019287).ToLower Then
 
-                    Dim entry As NamedFlag = AppHost.GetCurrent().czs().ShowEditor(ReadCellValue(cursorCell.X, cursorCell.Y), GetEmptyText(), GetCellFormat(), Me.FindForm)
+                    Dim entry As NamedFlag = AppHost.GetCurrent().GetValueEditor().ShowEditor(ReadCellValue(cursorCell.X, cursorCell.Y), GetEmptyText(), GetCellFormat(), Me.FindForm)
 
-                    If AppHost.GetCurrent().czs().DialogResult = DialogResult.OK Then
+                    If AppHost.GetCurrent().GetValueEditor().DialogResult = DialogResult.OK Then
 
                         Dim stopLoop As Boolean = False
                         For x As Integer = 0 To rowAxis.Count
                             For y As Integer = 0 To columnAxis.Count
 
-                                If cells(x, y).aym = True Then
+                                If cells(x, y).IsSelected = True Then
 
                                     ' One snapshot is pushed per selected cell, so each Undo
                                     ' reverts only one cell of this entry.
@@ -797,14 +797,14 @@ Partial Friend Class HeatGridControl
                     ' every selected cell.
                     For x As Integer = 0 To rowAxis.Count
                         For y As Integer = 0 To columnAxis.Count
-                            If cells(x, y).aym = True Then
+                            If cells(x, y).IsSelected = True Then
                                 ' When the number format equals this string, the stored byte runs
                                 ' opposite to the displayed value. Plus steps it down and minus
                                 ' steps it up.
                                 If GetNumberFormat() = StringTable.egs(-1389023114) Then
-                                    ApplyCellValue(x, y, cells(x, y).ayn - 1)
+                                    ApplyCellValue(x, y, cells(x, y).RawByte - 1)
                                 Else
-                                    ApplyCellValue(x, y, cells(x, y).ayn + 1)
+                                    ApplyCellValue(x, y, cells(x, y).RawByte + 1)
                                 End If
                             End If
                         Next
@@ -827,11 +827,11 @@ Partial Friend Class HeatGridControl
 
                     For x As Integer = 0 To rowAxis.Count
                         For y As Integer = 0 To columnAxis.Count
-                            If cells(x, y).aym = True Then
+                            If cells(x, y).IsSelected = True Then
                                 If GetNumberFormat() = StringTable.egs(-1389023114) Then
-                                    ApplyCellValue(x, y, cells(x, y).ayn + 1)
+                                    ApplyCellValue(x, y, cells(x, y).RawByte + 1)
                                 Else
-                                    ApplyCellValue(x, y, cells(x, y).ayn - 1)
+                                    ApplyCellValue(x, y, cells(x, y).RawByte - 1)
                                 End If
                             End If
                         Next
@@ -865,11 +865,11 @@ Partial Friend Class HeatGridControl
 
                     For x As Integer = 0 To rowAxis.Count
                         For y As Integer = 0 To columnAxis.Count
-                            If cells(x, y).aym = True Then
+                            If cells(x, y).IsSelected = True Then
                                 If GetNumberFormat() = StringTable.egs(-1389023114) Then
-                                    ApplyCellValue(x, y, cells(x, y).ayn - 1)
+                                    ApplyCellValue(x, y, cells(x, y).RawByte - 1)
                                 Else
-                                    ApplyCellValue(x, y, cells(x, y).ayn + 1)
+                                    ApplyCellValue(x, y, cells(x, y).RawByte + 1)
                                 End If
                             End If
                         Next
@@ -930,11 +930,11 @@ Partial Friend Class HeatGridControl
                 Else
                     For x As Integer = 0 To rowAxis.Count
                         For y As Integer = 0 To columnAxis.Count
-                            If cells(x, y).aym = True Then
+                            If cells(x, y).IsSelected = True Then
                                 If GetNumberFormat() = StringTable.egs(-1389023114) Then
-                                    ApplyCellValue(x, y, cells(x, y).ayn - 1)
+                                    ApplyCellValue(x, y, cells(x, y).RawByte - 1)
                                 Else
-                                    ApplyCellValue(x, y, cells(x, y).ayn + 1)
+                                    ApplyCellValue(x, y, cells(x, y).RawByte + 1)
                                 End If
                             End If
                         Next
@@ -982,7 +982,7 @@ Partial Friend Class HeatGridControl
     End Function
 
     ''' <summary>
-    ''' The scan is y outer and x inner, so each y becomes one text line. Values come from ayy() no
+    ''' The scan is y outer and x inner, so each y becomes one text line. Values come from GetValue() no
     ''' matter which ValueMode is set. Rows with no selected cell add nothing.
     ''' </summary>
     Private Function CopySelection() As Boolean
@@ -993,8 +993,8 @@ Partial Friend Class HeatGridControl
         rowHasData = False
         For y = 0 To columnAxis.Count
             For x = 0 To rowAxis.Count
-                If cells(x, y).aym = True Then
-                    clipText = clipText & cells(x, y).ayy().ToString & StringTable.egs(-1389007852)
+                If cells(x, y).IsSelected = True Then
+                    clipText = clipText & cells(x, y).GetValue().ToString & StringTable.egs(-1389007852)
                     rowHasData = True
                 End If
             Next x
@@ -1206,15 +1206,15 @@ Partial Friend Class HeatGridControl
             If newValue < 0 Then
                 ' CByte rounds halves to even, so 12.5 becomes 12. It throws OverflowException
                 ' outside 0–255, so the limits must keep values inside that byte range.
-                cells(x, y).ayn = CByte(adjusted)
+                cells(x, y).RawByte = CByte(adjusted)
             Else
-                cells(x, y).ayn = CByte(newValue)
+                cells(x, y).RawByte = CByte(newValue)
             End If
 
             ' The cell format's placeholder takes the signed reading. The result is evaluated as
             ' an expression and stored as a Single.
             formatText = formatText.Replace(StringTable.egs(-1388889598), adjusted.ToString()).ToString
-            cells(x, y).aza(CSng(ScanUtilities.Evaluator.Evaluate(formatText)))
+            cells(x, y).SetValue(CSng(ScanUtilities.Evaluator.Evaluate(formatText)))
 
             If cellEditedSubscribers IsNot Nothing Then cellEditedSubscribers.Invoke()
 
@@ -1272,7 +1272,7 @@ Partial Friend Class HeatGridControl
         If y >= 0 And y < columnAxis.Count And x >= 0 And x < rowAxis.Count Then
             IsDragging = False
             ClearSelection()
-            cells(x, y).aym = True
+            cells(x, y).IsSelected = True
             anchorRow = x
             anchorColumn = y
 
@@ -1302,14 +1302,14 @@ Partial Friend Class HeatGridControl
             If extend = False Then
 
                 IsDragging = False
-                cells(x, y).aym = True
+                cells(x, y).IsSelected = True
                 anchorColumn = y
                 anchorRow = x
                 cursorCell.X = x
                 cursorCell.Y = y
             Else
 
-                cells(x, y).aym = True
+                cells(x, y).IsSelected = True
 
                 If IsDragging = True Then
                     cursorCell.X = x
@@ -1324,7 +1324,7 @@ Partial Friend Class HeatGridControl
 
                     For i = IIf(anchorRow < cursorCell.X, anchorRow, cursorCell.X) To IIf(anchorRow > cursorCell.X, anchorRow, cursorCell.X)
                         For j = IIf(anchorColumn < cursorCell.Y, anchorColumn, cursorCell.Y) To IIf(anchorColumn > cursorCell.Y, anchorColumn, cursorCell.Y)
-                            cells(i, j).aym = True
+                            cells(i, j).IsSelected = True
                         Next
                     Next
 
@@ -1368,7 +1368,7 @@ Partial Friend Class HeatGridControl
 
                 cursorCell = clickedCell
 
-                cells(cursorCell.X, cursorCell.Y).aym = True
+                cells(cursorCell.X, cursorCell.Y).IsSelected = True
                 If selectionSubscribers IsNot Nothing Then selectionSubscribers.Invoke(Me, cursorCell.X, cursorCell.Y, IsDragging)
 
             End If
@@ -1380,7 +1380,7 @@ Partial Friend Class HeatGridControl
     Private Sub ClearSelection()
         For x As Integer = 0 To rowAxis.Count
             For y As Integer = 0 To columnAxis.Count
-                cells(x, y).aym = False
+                cells(x, y).IsSelected = False
             Next
         Next
     End Sub
@@ -1399,7 +1399,7 @@ Partial Friend Class HeatGridControl
                 cursorCell = clickedCell
                 anchorRow = cursorCell.X
                 anchorColumn = cursorCell.Y
-                cells(cursorCell.X, cursorCell.Y).aym = True
+                cells(cursorCell.X, cursorCell.Y).IsSelected = True
 
             End If
 
@@ -1462,7 +1462,7 @@ Partial Friend Class HeatGridControl
             Dim lastY As Integer = IIf(anchorY > cursorY, anchorY, cursorY)
 
             For y As Integer = firstY To lastY
-                cells(x, y).aym = True
+                cells(x, y).IsSelected = True
             Next
 
         Next
@@ -1487,7 +1487,7 @@ Partial Friend Class HeatGridControl
 
             For Each saved As Record In snapshot
                 ApplyCellValue(saved.Key, saved.Value, saved.Kind)
-                cells(saved.Key, saved.Value).ays = saved.IsEnabled
+                cells(saved.Key, saved.Value).IsEnabled = saved.IsEnabled
             Next
         Else
             Return
@@ -1506,7 +1506,7 @@ Partial Friend Class HeatGridControl
 
             For Each saved As Record In snapshot
                 ApplyCellValue(saved.Key, saved.Value, saved.Kind)
-                cells(saved.Key, saved.Value).ays = saved.IsEnabled
+                cells(saved.Key, saved.Value).IsEnabled = saved.IsEnabled
             Next
         End While
 
@@ -1530,9 +1530,9 @@ Partial Friend Class HeatGridControl
 
             For y As Integer = 0 To GetColumnAxis().Count - 1
 
-                If cells(x, y).aym = True Then
+                If cells(x, y).IsSelected = True Then
 
-                    CaptureSelection.Add(New Record(x, y, cells(x, y).ayn, cells(x, y).ays))
+                    CaptureSelection.Add(New Record(x, y, cells(x, y).RawByte, cells(x, y).IsEnabled))
 
                     If withNeighbours = True Then
                         'also save the surrounding cells
@@ -1540,16 +1540,16 @@ Partial Friend Class HeatGridControl
                         ' With On Error Resume Next, a neighbour read outside the array throws,
                         ' and that one Add is skipped. Edge cells therefore record fewer than
                         ' eight neighbours, and the rest still run.
-                        CaptureSelection.Add(New Record(x - 1, y, cells(x - 1, y).ayn, cells(x - 1, y).ays))
-                        CaptureSelection.Add(New Record(x - 1, y - 1, cells(x - 1, y - 1).ayn, cells(x - 1, y - 1).ays))
-                        CaptureSelection.Add(New Record(x - 1, y + 1, cells(x - 1, y + 1).ayn, cells(x - 1, y + 1).ays))
+                        CaptureSelection.Add(New Record(x - 1, y, cells(x - 1, y).RawByte, cells(x - 1, y).IsEnabled))
+                        CaptureSelection.Add(New Record(x - 1, y - 1, cells(x - 1, y - 1).RawByte, cells(x - 1, y - 1).IsEnabled))
+                        CaptureSelection.Add(New Record(x - 1, y + 1, cells(x - 1, y + 1).RawByte, cells(x - 1, y + 1).IsEnabled))
 
-                        CaptureSelection.Add(New Record(x + 1, y, cells(x + 1, y).ayn, cells(x + 1, y).ays))
-                        CaptureSelection.Add(New Record(x + 1, y - 1, cells(x + 1, y - 1).ayn, cells(x + 1, y - 1).ays))
-                        CaptureSelection.Add(New Record(x + 1, y + 1, cells(x + 1, y + 1).ayn, cells(x + 1, y + 1).ays))
+                        CaptureSelection.Add(New Record(x + 1, y, cells(x + 1, y).RawByte, cells(x + 1, y).IsEnabled))
+                        CaptureSelection.Add(New Record(x + 1, y - 1, cells(x + 1, y - 1).RawByte, cells(x + 1, y - 1).IsEnabled))
+                        CaptureSelection.Add(New Record(x + 1, y + 1, cells(x + 1, y + 1).RawByte, cells(x + 1, y + 1).IsEnabled))
 
-                        CaptureSelection.Add(New Record(x, y - 1, cells(x, y - 1).ayn, cells(x, y - 1).ays))
-                        CaptureSelection.Add(New Record(x, y + 1, cells(x, y + 1).ayn, cells(x, y + 1).ays))
+                        CaptureSelection.Add(New Record(x, y - 1, cells(x, y - 1).RawByte, cells(x, y - 1).IsEnabled))
+                        CaptureSelection.Add(New Record(x, y + 1, cells(x, y + 1).RawByte, cells(x, y + 1).IsEnabled))
                         Exit Function
                     End If
                 End If
@@ -1574,22 +1574,22 @@ Partial Friend Class HeatGridControl
         For x As Integer = 0 To rowAxis.Count
             For y As Integer = 0 To columnAxis.Count
 
-                If cells(x, y).aym = True Then
+                If cells(x, y).IsSelected = True Then
 
                     Select Case direction
 
                         Case Keys.Subtract
                             If GetNumberFormat() = StringTable.egs(-1389023114) Then
-                                ApplyCellValue(x, y, cells(x, y).ayn + 1)
+                                ApplyCellValue(x, y, cells(x, y).RawByte + 1)
                             Else
-                                ApplyCellValue(x, y, cells(x, y).ayn - 1)
+                                ApplyCellValue(x, y, cells(x, y).RawByte - 1)
                             End If
 
                         Case Keys.Add
                             If GetNumberFormat() = StringTable.egs(-1389023114) Then
-                                ApplyCellValue(x, y, cells(x, y).ayn - 1)
+                                ApplyCellValue(x, y, cells(x, y).RawByte - 1)
                             Else
-                                ApplyCellValue(x, y, cells(x, y).ayn + 1)
+                                ApplyCellValue(x, y, cells(x, y).RawByte + 1)
                             End If
 
                     End Select

@@ -57,7 +57,7 @@ Partial Friend NotInheritable Class MainForm
     End Sub
 
     ' Re-reads the log file after the vehicle settings change.
-    Friend Sub jkj()
+    Friend Sub ReloadLog()
         If _fileName <> String.Empty Then LoadFile(_fileName, _index)
     End Sub
 

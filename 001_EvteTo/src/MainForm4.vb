@@ -211,7 +211,7 @@ Partial Friend NotInheritable Class MainForm4
         Dim GPS As CatalogItem = recorder.GetSelectedItem
         Dim strGPS As String = String.Empty
         If Not GPS Is Nothing Then
-            strGPS = GPS.cot
+            strGPS = GPS.PortName
         End If
         r3("moreSettings") = strGPS
         dt3.Rows.Add(r3)

@@ -16,7 +16,7 @@ Friend NotInheritable Class MainForm7
     ''' </summary>
     Private Function GCNT(ByVal nControl As Integer) As Integer
         Dim sRes As Integer
-        ChipNative.efl(nControl, sRes)
+        ChipNative.GetChipId(nControl, sRes)
         Return sRes
     End Function
     Private Sub cmdProgramSerial_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdProgramSerial.Click

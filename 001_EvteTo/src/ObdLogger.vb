@@ -1725,11 +1725,11 @@ Retry:
                         If setting.HasStopPrefix AndAlso DeviceState.AuxDeviceIndex >= 0 Then
                             Try
                                 If setting.Mode = 0 AndAlso setting.Kind = DeviceState.LookupResult.None Then
-                                    DeviceState.bmr(setting.ElementName, setting.Mode, setting.Kind)
+                                    DeviceState.LookupChannel(setting.ElementName, setting.Mode, setting.Kind)
                                     If setting.Kind = DeviceState.LookupResult.NotFound Then Throw New Exception(StringTable.egs(-1389011045) & setting.ElementName & StringTable.egs(-1389011009))
                                 End If
                                 Dim deviceMessage As String = String.Empty
-                                DeviceState.bms(setting.Mode, setting.Kind, value, deviceMessage)
+                                DeviceState.ReadChannel(setting.Mode, setting.Kind, value, deviceMessage)
                                 If deviceMessage <> String.Empty Then
                                     If record Is Nothing Then record = New DataRecord() Else record.Reset()
                                     record.SetKey(setting)
@@ -1783,7 +1783,7 @@ Retry:
                                 End If
                                 If setting.Filter <> String.Empty Then
                                     ' For this protocol name the command text goes through
-                                    ' ParseHexByte and MainForm2.krm before it is sent.
+                                    ' ParseHexByte and MainForm2.FormatHex before it is sent.
                                     If _protocolName = StringTable.egs(-1388861666) Then
                                         SendHexCommand(MainForm2.FormatHex(ParseHexByte(setting.GetCommand())), 12)
                                     Else
@@ -2310,7 +2310,7 @@ AfterRead:
                         If setting.IsEnabled AndAlso setting.Indices IsNot Nothing AndAlso setting.Indices.Length > 0 Then
                             For alarmIndex As Integer = 0 To setting.Indices.Length - 1
                                 Dim alarm As EvteTo.Alarm = ScanUtilities.Alarms.Item(setting.Indices(alarmIndex))
-                                alarm.lil(value)
+                                alarm.CheckValue(value)
                             Next
                         End If
                     Next

@@ -16,10 +16,10 @@
 		Friend Shared Function Create(ByVal details As String, ByVal [component] As FileEntry, ByVal inner As Exception) As OperationFault
 			Dim vc As New OperationFault
 
-			vc.itq(EntryType.Error)
+			vc.SetEntryType(EntryType.Error)
 
-			vc.its(details)
-			vc.itm([component])
+			vc.SetName(details)
+			vc.SetEntry([component])
 
 			vc.[vcause] = inner
 
@@ -33,7 +33,7 @@
 
 		' Formatted explanatory message of the exception.
 		Public Function [GetDetailText]() As String
-			Return itl().aov()
+			Return GetEntry().GetFileName()
 		End Function
 
 

@@ -58,23 +58,23 @@ Friend NotInheritable Class RangeBar
         Invalidate()
     End Sub
 
-    Public Function fdn() As Single
+    Public Function GetRangeMinimum() As Single
         Return rangeMin
     End Function
 
-    Public Function fdl() As Single
+    Public Function GetRangeMaximum() As Single
         Return rangeMax
     End Function
 
     ' Sets the range maximum (never below the minimum), widening the total span when needed; NaN (no view yet) is ignored.
-    Public Sub fdk(ByVal v As Single)
+    Public Sub SetRangeMaximum(ByVal v As Single)
         If Single.IsNaN(v) Then Return
         rangeMax = Math.Max(v, rangeMin)
         totalMax = Math.Max(totalMax, rangeMax)
         Invalidate()
     End Sub
 
-    Public Sub fdm(ByVal v As Single)
+    Public Sub SetRangeMinimum(ByVal v As Single)
         If Single.IsNaN(v) Then Return
         rangeMin = Math.Min(v, rangeMax)
         totalMin = Math.Min(totalMin, rangeMin)

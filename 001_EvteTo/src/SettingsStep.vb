@@ -1,10 +1,10 @@
 Public NotInheritable Class SettingsStep : Inherits ArchiveTask
 
     Public Sub New()
-        _engine.bhq(ArchiveEngine.EngineMode.SingleView)
+        _engine.SetMode(ArchiveEngine.EngineMode.SingleView)
         Try
             If SystemUtilities.CurrentTimer.txtInitCode.Text.Length > 0 Then
-                _engine.bhr(CUInt(StringTable.egs(-1388889550) & SystemUtilities.CurrentTimer.txtInitCode.Text))
+                _engine.SetAddress(CUInt(StringTable.egs(-1388889550) & SystemUtilities.CurrentTimer.txtInitCode.Text))
             End If
         Catch ex As Exception
             ' Error al cargar

@@ -27,10 +27,10 @@ Friend NotInheritable Class StreamCipher
   ''' </summary>
   ''' <param name="key">The Encryption Password to use</param>
   Public Shared Function OpenEncrypted(ByVal key As String, ByVal r As FileEntry) As StreamCipher
-    Dim stream As System.IO.Stream = r.amz
+    Dim stream As System.IO.Stream = r.ArchiveStream
 
-    r.amy = New Byte(11) {}
-    Dim eh As Byte() = r.amy
+    r.EncryptionHeader = New Byte(11) {}
+    Dim eh As Byte() = r.EncryptionHeader
 
     Dim c As New StreamCipher
     If key Is Nothing Then 
@@ -38,15 +38,15 @@ Friend NotInheritable Class StreamCipher
     End If
 
     c.ApplyPassword(key)
-    FileEntry.asm(stream, eh)
+    FileEntry.ReadEncryptionHeader(stream, eh)
 
     Dim decryptedHeader As Byte() = c.Decrypt(eh, eh.Length)
     ' The last byte of the decrypted header verifies the password.
-    If decryptedHeader(11) <> CByte((((r.amb >> 24) And &HFF))) Then 
-      If ((r.alp And &H8) <> &H8) Then 
+    If decryptedHeader(11) <> CByte((((r.Crc >> 24) And &HFF))) Then 
+      If ((r.BitField And &H8) <> &H8) Then 
         Throw New CryptoException("Bad password")
       Else 
-        If decryptedHeader(11) <> CByte(((r.alz >> 8) And &HFF)) Then 
+        If decryptedHeader(11) <> CByte(((r.DosTime >> 8) And &HFF)) Then 
           Throw New CryptoException("Bad password")
         End If 
       End If 
@@ -92,7 +92,7 @@ Friend NotInheritable Class StreamCipher
   End Function
 
   Public Sub ApplyPassword(ByVal passphrase As String)
-    Dim p As Byte() = TextEncoder.fmw(passphrase)
+    Dim p As Byte() = TextEncoder.GetCp437Bytes(passphrase)
 
     For i As Integer = 0 To passphrase.Length - 1
       UpdateKeys(p(i))

@@ -17,14 +17,14 @@ Friend NotInheritable Class TypedValue
     ''' </summary>
     Friend Shared Function CreateIndexed(ByVal loc As String, ByVal init As Integer) As TypedValue
         Dim err As TypedValue = New TypedValue(loc, EntryType.Integer)
-        err.itk(init)
+        err.SetCount(init)
         Return err
     End Function
 
     Friend Shared Function CreateTyped(ByVal loc As String, ByVal init As FileEntry, ByVal len As Integer) As TypedValue
         Dim ok As TypedValue = New TypedValue(loc, EntryType.String)
-        ok.itk(len)
-        ok.itm(init)
+        ok.SetCount(len)
+        ok.SetEntry(init)
         Return ok
     End Function
 
@@ -37,9 +37,9 @@ Friend NotInheritable Class TypedValue
     ''' </summary>
     Friend Shared Function CreateRanged(ByVal loc As String, ByVal init As FileEntry, ByVal len1 As Long, ByVal len2 As Long) As TypedValue
         Dim ok As TypedValue = New TypedValue(loc, EntryType.Buffer)
-        ok.itm(init)
-        ok.itu(len1)
-        ok.itw(len2)
+        ok.SetEntry(init)
+        ok.SetDone(len1)
+        ok.SetTotal(len2)
         Return ok
     End Function
 

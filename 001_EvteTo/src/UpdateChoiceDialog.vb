@@ -6,7 +6,7 @@ Partial Friend NotInheritable Class UpdateChoiceDialog
     End Sub
 
     ' The choice as UpdateManager compares it; closing the window counts as "later".
-    Friend Function iya() As String
+    Friend Function GetChoice() As String
         Select Case DialogResult
             Case DialogResult.OK
                 Return StringTable.egs(-1389006301)

@@ -74,7 +74,7 @@ Public NotInheritable Class UpdateManager
                 ElseIf _pendingCount > 0 Then
                     Dim choiceDialog As New UpdateChoiceDialog
                     choiceDialog.ShowDialog()
-                    Dim choice As String = choiceDialog.iya()
+                    Dim choice As String = choiceDialog.GetChoice()
                     If (choice = StringTable.egs(-1389006301)) Then  'Actualizar
                         If _downloadCount > 0 Then
                             ' Hay acualizaciones de la aplicación, actualizamos

@@ -9,8 +9,8 @@ Friend NotInheritable Class ValueItem
     ''' </summary>
     Friend Sub New(ByVal name As String, ByVal isNamed As Boolean, ByVal id As Integer, ByVal position As Integer, ByVal entry As FileEntry, ByVal textValue As String)
         MyBase.New(name, CType(If(isNamed, 17, 18), EntryType))
-        itk(id)
-        itm(entry)
+        SetCount(id)
+        SetEntry(entry)
         Me._position = position
         Me._textValue = textValue
     End Sub
@@ -24,9 +24,9 @@ Friend NotInheritable Class ValueItem
 
     Friend Shared Function CreateNamed(ByVal name As String, ByVal entry As FileEntry, ByVal textValue As String) As ValueItem
         Dim item As New ValueItem()
-        item.its(name)
-        item.itq(CType(17, EntryType))
-        item.itm(entry)
+        item.SetName(name)
+        item.SetEntryType(CType(17, EntryType))
+        item.SetEntry(entry)
         item._textValue = textValue
         Return item
     End Function
@@ -37,18 +37,18 @@ Friend NotInheritable Class ValueItem
     ''' </summary>
     Friend Shared Function CreateScoped(ByVal name As String, ByVal entry As FileEntry, ByVal textValue As String) As ValueItem
         Dim item As New ValueItem()
-        item.its(name)
-        item.itq(CType(19, EntryType))
-        item.itm(entry)
+        item.SetName(name)
+        item.SetEntryType(CType(19, EntryType))
+        item.SetEntry(entry)
         item._textValue = textValue
         Return item
     End Function
 
     Friend Shared Function CreateTagged(ByVal name As String, ByVal entry As FileEntry, ByVal textValue As String) As ValueItem
         Dim item As New ValueItem()
-        item.its(name)
-        item.itq(CType(18, EntryType))
-        item.itm(entry)
+        item.SetName(name)
+        item.SetEntryType(CType(18, EntryType))
+        item.SetEntry(entry)
         item._textValue = textValue
         Return item
     End Function
@@ -70,10 +70,10 @@ Friend NotInheritable Class ValueItem
     ''' </summary>
     Friend Shared Function CreateRange(ByVal name As String, ByVal entry As FileEntry, ByVal startValue As Long, ByVal endValue As Long) As ValueItem
         Dim item As New ValueItem(name, CType(20, EntryType))
-        item.its(name)
-        item.itm(entry)
-        item.itu(startValue)
-        item.itw(endValue)
+        item.SetName(name)
+        item.SetEntry(entry)
+        item.SetDone(startValue)
+        item.SetTotal(endValue)
         Return item
     End Function
 

@@ -296,7 +296,7 @@ Friend NotInheritable Class VehicleSettingsForm
             ' without it.
             If TypeOf Owner Is MainForm Then
                 Dim ownerForm As MainForm = DirectCast(Owner, MainForm)
-                ownerForm.jkj()
+                ownerForm.ReloadLog()
             End If
 
             cmdOK.Text = "After Update"
@@ -380,7 +380,7 @@ Friend NotInheritable Class VehicleSettingsForm
 
             If TypeOf Owner Is MainForm Then
                 Dim ownerForm As MainForm = DirectCast(Owner, MainForm)
-                ownerForm.jkj()
+                ownerForm.ReloadLog()
             End If
 
         Catch ex As Exception

@@ -22,48 +22,48 @@ Friend Class EntityBase
         _type = type
     End Sub
 
-    Friend Sub its(ByVal name As String)
+    Friend Sub SetName(ByVal name As String)
         _name = name
     End Sub
 
-    Friend Sub itq(ByVal type As EntryType)
+    Friend Sub SetEntryType(ByVal type As EntryType)
         _type = type
     End Sub
 
-    Friend Sub itk(ByVal count As Integer)
+    Friend Sub SetCount(ByVal count As Integer)
         _count = count
     End Sub
 
-    Friend Sub itm(ByVal entry As FileEntry)
+    Friend Sub SetEntry(ByVal entry As FileEntry)
         _entry = entry
     End Sub
 
-    Friend Function itl() As FileEntry
+    Friend Function GetEntry() As FileEntry
         Return _entry
     End Function
 
-    Friend Sub itu(ByVal done As Long)
+    Friend Sub SetDone(ByVal done As Long)
         _done = done
     End Sub
 
-    Friend Sub itw(ByVal total As Long)
+    Friend Sub SetTotal(ByVal total As Long)
         _total = total
     End Sub
 End Class
 
 Friend Class FileEntry
-    Friend FileName As String, Attributes As IO.FileAttributes, amz As IO.Stream, amy As Byte(), amb As Integer, alp As Short, alz As Integer
+    Friend FileName As String, Attributes As IO.FileAttributes, ArchiveStream As IO.Stream, EncryptionHeader As Byte(), Crc As Integer, BitField As Short, DosTime As Integer
 
-    Friend Function aov() As String
+    Friend Function GetFileName() As String
         Return FileName
     End Function
 
-    Friend Function aot() As IO.FileAttributes
+    Friend Function GetAttributes() As IO.FileAttributes
         Return Attributes
     End Function
 
     ' Reads the 12-byte encryption header that precedes an encrypted entry's data.
-    Friend Shared Sub asm(ByVal s As IO.Stream, ByVal buffer As Byte())
+    Friend Shared Sub ReadEncryptionHeader(ByVal s As IO.Stream, ByVal buffer As Byte())
         If s.Read(buffer, 0, buffer.Length) <> buffer.Length Then Throw New IO.EndOfStreamException()
     End Sub
 End Class
@@ -74,14 +74,14 @@ Friend MustInherit Class FileFilterBase
 End Class
 
 Friend Module EnumFormatter
-    Friend Function coj(ByVal value As [Enum]) As String
+    Friend Function GetEnumDescription(ByVal value As [Enum]) As String
         Dim d As DescriptionAttribute = CType(Attribute.GetCustomAttribute(value.GetType().GetField(value.ToString()), GetType(DescriptionAttribute)), DescriptionAttribute)
         Return If(d Is Nothing, value.ToString(), d.Description)
     End Function
 End Module
 
 Friend Module TextEncoder
-    Friend Function fmw(ByVal text As String) As Byte()
+    Friend Function GetCp437Bytes(ByVal text As String) As Byte()
         Return System.Text.Encoding.GetEncoding(437).GetBytes(text)
     End Function
 End Module

@@ -169,15 +169,15 @@ Public Class ChartTests
     <Fact>
     Public Sub RangeBarKeepsItsEndsInOrderAndIgnoresNaN()
         Dim bar As New RangeBar
-        bar.fdk(50)
-        bar.fdm(80)
-        Assert.Equal(50.0F, bar.fdn())
-        bar.fdm(-10)
-        bar.fdk(Single.NaN)
-        Assert.Equal(-10.0F, bar.fdn())
-        Assert.Equal(50.0F, bar.fdl())
-        bar.fdk(-20)
-        Assert.Equal(-10.0F, bar.fdl())
+        bar.SetRangeMaximum(50)
+        bar.SetRangeMinimum(80)
+        Assert.Equal(50.0F, bar.GetRangeMinimum())
+        bar.SetRangeMinimum(-10)
+        bar.SetRangeMaximum(Single.NaN)
+        Assert.Equal(-10.0F, bar.GetRangeMinimum())
+        Assert.Equal(50.0F, bar.GetRangeMaximum())
+        bar.SetRangeMaximum(-20)
+        Assert.Equal(-10.0F, bar.GetRangeMaximum())
     End Sub
 
 End Class

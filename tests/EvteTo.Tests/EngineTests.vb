@@ -200,9 +200,9 @@ Public Class EngineTests
                     End Function
         Dim alarm As New Alarm With {.AlarmEnabled = True, .optStopDataLogger = True, .optAlarmAbove = True, .AlarmAbove = 100, .optAlarmBelow = True, .AlarmBelow = 10}
         Dim row As DataRow = Nothing
-        Assert.Equal({False, True, True}, {fires(Sub() alarm.lil(50)), fires(Sub() alarm.lil(101)), fires(Sub() alarm.lil(9))})
+        Assert.Equal({False, True, True}, {fires(Sub() alarm.CheckValue(50)), fires(Sub() alarm.CheckValue(101)), fires(Sub() alarm.CheckValue(9))})
         alarm.optAlarmAbove = False
-        Assert.False(fires(Sub() alarm.lil(101)))
+        Assert.False(fires(Sub() alarm.CheckValue(101)))
         alarm.CustomAlarm = "2 > 1"
         Assert.True(fires(Sub() alarm.Trigger(row)))
         alarm.CustomAlarm = "2 < 1"

@@ -23,7 +23,7 @@ Public Class GridTests
     <Fact>
     Public Sub GridFormShowsTheMapAndPlusMinusStepTheSelectedCell()
         Dim grid As HeatGridControl = ShowGrid(255)
-        Assert.False(grid.GetCell(1, 1).ayp.IsEmpty)
+        Assert.False(grid.GetCell(1, 1).Bounds.IsEmpty)
         ' GridForm's number format stores the byte opposite to the shown value: minus steps it up.
         KeyUp(grid, Keys.OemMinus)
         Assert.Equal(CByte(1), grid.GetCellState(1, 1))
@@ -39,7 +39,7 @@ Public Class GridTests
         grid.SetNumberFormat(StringTable.egs(-1389019287).ToLower())
         ' The editor's "x" stands for the hidden placeholder, so a constant entry formula is used.
         grid.SetEmptyText("42")
-        Dim editor As ValueEditForm = AppHost.GetCurrent().czs()
+        Dim editor As ValueEditForm = AppHost.GetCurrent().GetValueEditor()
         Dim timer As New Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    If editor.Visible Then timer.Stop() : editor.OK_Button.PerformClick()
