@@ -81,8 +81,8 @@ Friend NotInheritable Class MainForm7
                             txtResult.Text &= sResult & vbCrLf
                             If SystemUtilities.CurrentTimer IsNot Nothing Then
                                 SystemUtilities.TimerReady = True
-                                Dim Dalajouterrichtig As String = "Chip ID Code." & Now.ToString("G")
-                                SystemUtilities.CurrentTimer.ReadEcuToFile(Dalajouterrichtig)
+                                Dim exportFile As String = "Chip ID Code." & Now.ToString("G")
+                                SystemUtilities.CurrentTimer.ReadEcuToFile(exportFile)
                             End If
                             EvteTo.Sound.PlayWaveFile(ScanUtilities.LogFolder & "ScanGood1.wav")
 
