@@ -3,17 +3,17 @@ Imports System.Reflection
 
 Friend Module TestData
 
-    ' Copies 001_EvteTo/data into a new temp folder, with 001_EvteTo/Settings beside it (the workspace's gauge
+    ' Copies EvteTo/data into a new temp folder, with EvteTo/Settings beside it (the workspace's gauge
     ' templates, read from LogFolder\..\Settings), makes the copy ScanUtilities.LogFolder, returns it.
     Friend Function NewDataFolder() As String
         Dim source As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until Directory.Exists(Path.Combine(source, "001_EvteTo", "data"))
+        Do Until Directory.Exists(Path.Combine(source, "EvteTo", "data"))
             source = Path.GetDirectoryName(source.TrimEnd(Path.DirectorySeparatorChar))
         Loop
         Dim root As String = Path.Combine(Path.GetTempPath(), "evteto-" & Guid.NewGuid().ToString("N"))
-        CopyFolder(Path.Combine(source, "001_EvteTo", "Settings"), Path.Combine(root, "Settings"))
+        CopyFolder(Path.Combine(source, "EvteTo", "Settings"), Path.Combine(root, "Settings"))
         Dim target As String = Path.Combine(root, "data")
-        CopyFolder(Path.Combine(source, "001_EvteTo", "data"), target)
+        CopyFolder(Path.Combine(source, "EvteTo", "data"), target)
         ScanUtilities.LogFolder = target & "\"
         Return target
     End Function
