@@ -32,7 +32,7 @@ Partial Friend NotInheritable Class GridForm
         Me.BaseGrid1.SetXAxisLabel(Nothing)
         Me.BaseGrid1.SetCaption(String.Empty)
         Me.BaseGrid1.SetDragging(False)
-        Me.BaseGrid1.SetValueMode(CType(0, HeatGridControl.ValueMode))
+        Me.BaseGrid1.SetValueMode(HeatGridControl.ValueMode.CellValue)
         Me.BaseGrid1.Location = New System.Drawing.Point(0, 0)
         Me.BaseGrid1.SetBorderColor(System.Drawing.Color.Black)
         Me.BaseGrid1.SetTitleForeColor(System.Drawing.Color.White)

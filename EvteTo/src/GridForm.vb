@@ -8,7 +8,7 @@ Partial Class GridForm
         Me.BaseGrid1.SetValueFormat(StringTable.egs(-1388889401))
         Me.BaseGrid1.Font = New Font(StringTable.egs(-1388900732), 8.25!, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
         Me.BaseGrid1.SetXAxisLabel(StringTable.egs(-1388917007))
-        Me.BaseGrid1.SetValueMode(CType(0, HeatGridControl.ValueMode))
+        Me.BaseGrid1.SetValueMode(HeatGridControl.ValueMode.CellValue)
         Me.BaseGrid1.Location = New Point(3, 192)
         Me.BaseGrid1.Margin = New Padding(3, 15, 3, 3)
         Me.BaseGrid1.Name = StringTable.egs(-1389023081)

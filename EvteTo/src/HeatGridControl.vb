@@ -4,11 +4,11 @@ Partial Friend Class HeatGridControl
     Inherits Control
 
     Public Enum ValueMode
-        z_dft = 0
-        z_e0
-        z_ent
-        z_dec
-        z_sci
+        CellValue = 0
+        SampleMinimum
+        SampleCount
+        SampleMaximum
+        SampleAverage
     End Enum
 
 #Region "Variables"
@@ -86,7 +86,7 @@ Partial Friend Class HeatGridControl
         _sortTimer.Enabled = False
         _sortTimer.Interval = 500
         SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer, True)
-        currentValueMode = ValueMode.z_dft
+        currentValueMode = ValueMode.CellValue
         valueFormat = StringTable.egs(-1388889401)
         rowAxis = New AxisList()
         columnAxis = New AxisList()
@@ -470,20 +470,20 @@ Partial Friend Class HeatGridControl
 
         Select Case currentValueMode
 
-            Case ValueMode.z_dft
+            Case ValueMode.CellValue
                 result = cells(x, y).GetValue()
 
-            Case ValueMode.z_e0
+            Case ValueMode.SampleMinimum
                 result = cells(x, y).GetSampleMinimum()
 
-            Case ValueMode.z_ent
+            Case ValueMode.SampleCount
                 result = cells(x, y).GetSampleCount()
 
-            Case ValueMode.z_dec
+            Case ValueMode.SampleMaximum
                 result = cells(x, y).GetSampleMaximum()
 
-            Case ValueMode.z_sci
-                ' In z_sci mode a zero is returned as NaN.
+            Case ValueMode.SampleAverage
+                ' In SampleAverage mode a zero is returned as NaN.
                 If cells(x, y).GetSampleAverage() = 0 Then
                     result = Double.NaN
                 Else
@@ -1740,7 +1740,7 @@ Partial Friend Class HeatGridControl
 
     ''' <summary>
     ''' CDec throws OverflowException on NaN or Infinity. ReadCellValue returns NaN for a zero cell
-    ''' in z_sci mode, so smoothing from such a cell fails here.
+    ''' in SampleAverage mode, so smoothing from such a cell fails here.
     ''' </summary>
     Private Function AverageText(ByVal first As Double, ByVal second As Double) As String
 
