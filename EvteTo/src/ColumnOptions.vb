@@ -13,7 +13,7 @@ Friend Class ColumnOptions
     End Function
     Public Function HasChanges() As Boolean
         If _settings Is Nothing Then Return False
-        Dim box As TextBox = ScanUtilities.ActiveConfig.GetTextBoxSlot64()
+        Dim box As TextBox = ScanUtilities.ActiveConfig.GetTroubleCodeTextBox()
         Return CStr(box.Tag) = _settings.ElementName AndAlso box.Text <> _settings.Unit
     End Function
 End Class

@@ -2,8 +2,8 @@
 Partial Friend NotInheritable Class MainForm2
     Inherits Form
 
-    Friend Function GetActionButton03() As Button
-        Return ActionButton03
+    Friend Function GetSendMessageButton() As Button
+        Return SendMessageButton
     End Function
     Friend Function GetAltRadio() As RadioButton
         Return AltRadio
@@ -11,8 +11,8 @@ Partial Friend NotInheritable Class MainForm2
     Friend Function GetButtonSlot36() As Button
         Return ButtonSlot36
     End Function
-    Friend Function GetButtonSlot42() As Button
-        Return ButtonSlot42
+    Friend Function GetScanButton() As Button
+        Return ScanButton
     End Function
     Friend Function GetButtonSlot45() As Button
         Return ButtonSlot45
@@ -20,23 +20,23 @@ Partial Friend NotInheritable Class MainForm2
     Friend Function GetButtonSlot46() As Button
         Return ButtonSlot46
     End Function
-    Friend Function GetCheckBoxSlot12() As CheckBox
-        Return CheckBoxSlot12
+    Friend Function GetCanProtocolCheckBox() As CheckBox
+        Return CanProtocolCheckBox
     End Function
-    Friend Function GetCheckBoxSlot15() As CheckBox
-        Return CheckBoxSlot15
+    Friend Function GetChryslerProtocolCheckBox() As CheckBox
+        Return ChryslerProtocolCheckBox
     End Function
-    Friend Function GetCheckBoxSlot16() As CheckBox
-        Return CheckBoxSlot16
+    Friend Function GetCustomOrderCheckBox() As CheckBox
+        Return CustomOrderCheckBox
     End Function
     Friend Function GetCheckBoxSlot57() As CheckBox
         Return CheckBoxSlot57
     End Function
-    Friend Function GetComboBoxSlot11() As ComboBox
-        Return ComboBoxSlot11
+    Friend Function GetTroubleCodeEcuComboBox() As ComboBox
+        Return TroubleCodeEcuComboBox
     End Function
-    Friend Function GetComboBoxSlot49() As ComboBox
-        Return ComboBoxSlot49
+    Friend Function GetEcuComboBox() As ComboBox
+        Return EcuComboBox
     End Function
     Friend Function GetDisplayOptions() As OptionsState
         Return DisplayOptions
@@ -47,83 +47,83 @@ Partial Friend NotInheritable Class MainForm2
     Friend Function GetInputBox() As TextBox
         Return InputBox
     End Function
-    Friend Function GetInputBox02() As TextBox
-        Return InputBox02
+    Friend Function GetMessageTextBox() As TextBox
+        Return MessageTextBox
     End Function
-    Friend Function GetLabelSlot47() As Label
-        Return LabelSlot47
+    Friend Function GetStatusCaptionLabel() As Label
+        Return StatusCaptionLabel
     End Function
-    Friend Function GetListBoxSlot40() As ListBox
-        Return ListBoxSlot40
+    Friend Function GetAlarmListBox() As ListBox
+        Return AlarmListBox
     End Function
-    Friend Function GetMainMenuSlot43() As MainMenu
-        Return MainMenuSlot43
+    Friend Function GetAppMainMenu() As MainMenu
+        Return AppMainMenu
     End Function
-    Friend Function GetMenuCommand06() As MenuItem
-        Return MenuCommand06
+    Friend Function GetPortChoice1MenuItem() As MenuItem
+        Return PortChoice1MenuItem
     End Function
-    Friend Function GetMenuCommand07() As MenuItem
-        Return MenuCommand07
+    Friend Function GetPortChoice2MenuItem() As MenuItem
+        Return PortChoice2MenuItem
     End Function
-    Friend Function GetMenuCommand08() As MenuItem
-        Return MenuCommand08
+    Friend Function GetPortChoice3MenuItem() As MenuItem
+        Return PortChoice3MenuItem
     End Function
-    Friend Function GetMenuCommand09() As MenuItem
-        Return MenuCommand09
+    Friend Function GetPortChoice4MenuItem() As MenuItem
+        Return PortChoice4MenuItem
     End Function
-    Friend Function GetMenuCommand10() As MenuItem
-        Return MenuCommand10
+    Friend Function GetPortChoice5MenuItem() As MenuItem
+        Return PortChoice5MenuItem
     End Function
-    Friend Function GetMenuCommand11() As MenuItem
-        Return MenuCommand11
+    Friend Function GetPortChoice6MenuItem() As MenuItem
+        Return PortChoice6MenuItem
     End Function
-    Friend Function GetMenuCommand12() As MenuItem
-        Return MenuCommand12
+    Friend Function GetPortChoice7MenuItem() As MenuItem
+        Return PortChoice7MenuItem
     End Function
-    Friend Function GetMenuCommand13() As MenuItem
-        Return MenuCommand13
+    Friend Function GetPortChoice8MenuItem() As MenuItem
+        Return PortChoice8MenuItem
     End Function
-    Friend Function GetMenuCommand14() As MenuItem
-        Return MenuCommand14
+    Friend Function GetPortChoice9MenuItem() As MenuItem
+        Return PortChoice9MenuItem
     End Function
-    Friend Function GetMenuCommand29() As MenuItem
-        Return MenuCommand29
+    Friend Function GetTextStream9600MenuItem() As MenuItem
+        Return TextStream9600MenuItem
     End Function
-    Friend Function GetMenuCommand30() As MenuItem
-        Return MenuCommand30
+    Friend Function GetMultiFrameMenuItem() As MenuItem
+        Return MultiFrameMenuItem
     End Function
     Friend Function GetMenuCommand35() As MenuItem
         Return MenuCommand35
     End Function
-    Friend Function GetMenuCommand36() As MenuItem
-        Return MenuCommand36
+    Friend Function GetSerialMonitorMenuItem() As MenuItem
+        Return SerialMonitorMenuItem
     End Function
-    Friend Function GetMenuCommand37() As MenuItem
-        Return MenuCommand37
+    Friend Function GetAdvancedModeMenuItem() As MenuItem
+        Return AdvancedModeMenuItem
     End Function
-    Friend Function GetMenuCommand38() As MenuItem
-        Return MenuCommand38
+    Friend Function GetStandardModeMenuItem() As MenuItem
+        Return StandardModeMenuItem
     End Function
-    Friend Function GetMenuCommand40() As MenuItem
-        Return MenuCommand40
+    Friend Function GetAutoReconnectMenuItem() As MenuItem
+        Return AutoReconnectMenuItem
     End Function
-    Friend Function GetMenuCommand49() As MenuItem
-        Return MenuCommand49
+    Friend Function GetPlaySoundsMenuItem() As MenuItem
+        Return PlaySoundsMenuItem
     End Function
     Friend Function GetMenuEntry04() As MenuItem
         Return MenuEntry04
     End Function
-    Friend Function GetMenuEntry09() As MenuItem
-        Return MenuEntry09
+    Friend Function GetNoSerialParserMenuItem() As MenuItem
+        Return NoSerialParserMenuItem
     End Function
-    Friend Function GetMenuEntry10() As MenuItem
-        Return MenuEntry10
+    Friend Function GetVerboseLoggingMenuItem() As MenuItem
+        Return VerboseLoggingMenuItem
     End Function
-    Friend Function GetMenuEntry16() As MenuItem
-        Return MenuEntry16
+    Friend Function GetBaudFallbackMenuItem() As MenuItem
+        Return BaudFallbackMenuItem
     End Function
-    Friend Function GetMenuEntry30() As MenuItem
-        Return MenuEntry30
+    Friend Function GetStatusFrameParserMenuItem() As MenuItem
+        Return StatusFrameParserMenuItem
     End Function
     Friend Function GetMenuEntry31() As MenuItem
         Return MenuEntry31
@@ -131,53 +131,53 @@ Partial Friend NotInheritable Class MainForm2
     Friend Function GetMenuEntry32() As MenuItem
         Return MenuEntry32
     End Function
-    Friend Function GetMenuEntry36() As MenuItem
-        Return MenuEntry36
+    Friend Function GetRawDataLogMenuItem() As MenuItem
+        Return RawDataLogMenuItem
     End Function
     Friend Function GetMenuItemSlot18() As MenuItem
         Return MenuItemSlot18
     End Function
-    Friend Function GetMenuItemSlot27() As MenuItem
-        Return MenuItemSlot27
+    Friend Function GetTextStream19200MenuItem() As MenuItem
+        Return TextStream19200MenuItem
     End Function
-    Friend Function GetMenuItemSlot29() As MenuItem
-        Return MenuItemSlot29
+    Friend Function GetTextStream115200MenuItem() As MenuItem
+        Return TextStream115200MenuItem
     End Function
-    Friend Function GetMenuItemSlot30() As MenuItem
-        Return MenuItemSlot30
+    Friend Function GetExtendedFrameMenuItem() As MenuItem
+        Return ExtendedFrameMenuItem
     End Function
-    Friend Function GetMenuItemSlot34() As MenuItem
-        Return MenuItemSlot34
+    Friend Function GetLegacyFrameMenuItem() As MenuItem
+        Return LegacyFrameMenuItem
     End Function
-    Friend Function GetMenuItemSlot59() As MenuItem
-        Return MenuItemSlot59
+    Friend Function GetLogToFileMenuItem() As MenuItem
+        Return LogToFileMenuItem
     End Function
-    Friend Function GetMenuItemSlot67() As MenuItem
-        Return MenuItemSlot67
+    Friend Function GetLiveGridValuesMenuItem() As MenuItem
+        Return LiveGridValuesMenuItem
     End Function
     Friend Function GetMenuItemSlot68() As MenuItem
         Return MenuItemSlot68
     End Function
-    Friend Function GetOptionCheckBox56() As CheckBox
-        Return OptionCheckBox56
+    Friend Function GetMutiiProtocolCheckBox() As CheckBox
+        Return MutiiProtocolCheckBox
     End Function
-    Friend Function GetOptionCheckBox57() As CheckBox
-        Return OptionCheckBox57
+    Friend Function GetObdiiProtocolCheckBox() As CheckBox
+        Return ObdiiProtocolCheckBox
     End Function
-    Friend Function GetOptionCheckBox58() As CheckBox
-        Return OptionCheckBox58
+    Friend Function GetSsmProtocolCheckBox() As CheckBox
+        Return SsmProtocolCheckBox
     End Function
-    Friend Function GetOptionCheckBox59() As CheckBox
-        Return OptionCheckBox59
+    Friend Function GetNissanProtocolCheckBox() As CheckBox
+        Return NissanProtocolCheckBox
     End Function
     Friend Function GetPrimaryRadio() As RadioButton
         Return PrimaryRadio
     End Function
-    Friend Function GetRadioButtonSlot50() As RadioButton
-        Return RadioButtonSlot50
+    Friend Function GetUsbDirectRadioButton() As RadioButton
+        Return UsbDirectRadioButton
     End Function
-    Friend Function GetRadioButtonSlot8() As RadioButton
-        Return RadioButtonSlot8
+    Friend Function GetPassThruRadioButton() As RadioButton
+        Return PassThruRadioButton
     End Function
     Friend Function GetRefreshTimer() As Timer
         Return RefreshTimer
@@ -185,56 +185,56 @@ Partial Friend NotInheritable Class MainForm2
     Friend Function GetStatusText() As ToolStripStatusLabel
         Return StatusText
     End Function
-    Friend Function GetStripEntry02() As ToolStripMenuItem
-        Return StripEntry02
+    Friend Function GetMoveRowUpMenuItem() As ToolStripMenuItem
+        Return MoveRowUpMenuItem
     End Function
-    Friend Function GetStripEntry03() As ToolStripMenuItem
-        Return StripEntry03
+    Friend Function GetMoveRowDownMenuItem() As ToolStripMenuItem
+        Return MoveRowDownMenuItem
     End Function
-    Friend Function GetStripEntry04() As ToolStripMenuItem
-        Return StripEntry04
+    Friend Function GetSelectAllRowsMenuItem() As ToolStripMenuItem
+        Return SelectAllRowsMenuItem
     End Function
-    Friend Function GetTextBoxSlot53() As TextBox
-        Return TextBoxSlot53
+    Friend Function GetHexRequestTextBox() As TextBox
+        Return HexRequestTextBox
     End Function
     Friend Function GetTextBoxSlot54() As TextBox
         Return TextBoxSlot54
     End Function
-    Friend Function GetTextBoxSlot64() As TextBox
-        Return TextBoxSlot64
+    Friend Function GetTroubleCodeTextBox() As TextBox
+        Return TroubleCodeTextBox
     End Function
-    Friend Function GetToolStripMenuItemSlot21() As ToolStripMenuItem
-        Return ToolStripMenuItemSlot21
+    Friend Function GetProfilesMenuItem() As ToolStripMenuItem
+        Return ProfilesMenuItem
     End Function
-    Friend Function GetToolStripMenuItemSlot22() As ToolStripMenuItem
-        Return ToolStripMenuItemSlot22
+    Friend Function GetDefaultProfileMenuItem() As ToolStripMenuItem
+        Return DefaultProfileMenuItem
     End Function
     Friend Function GetToolStripMenuItemSlot24() As ToolStripMenuItem
         Return ToolStripMenuItemSlot24
     End Function
-    Friend Function GetToolStripMenuItemSlot25() As ToolStripMenuItem
-        Return ToolStripMenuItemSlot25
+    Friend Function GetDeleteProfileMenuItem() As ToolStripMenuItem
+        Return DeleteProfileMenuItem
     End Function
     Friend Function GetPlaybackButton() As Button
-        Return ActionButton05
+        Return LoadPlaybackButton
     End Function
     Friend Function GetDsmCheckBox() As CheckBox
-        Return OptionCheckBox55
+        Return DsmProtocolCheckBox
     End Function
     Friend Function GetObdiCheckBox() As CheckBox
-        Return CheckBoxSlot38
+        Return ObdiProtocolCheckBox
     End Function
     Friend Function GetTimeoutBox() As TextBox
         Return SearchBox
     End Function
     Friend Function GetStreamTextBox() As TextBox
-        Return TextBoxSlot41
+        Return ReadRateTextBox
     End Function
     Friend Function GetStopButton() As Button
         Return RunButton
     End Function
     Friend Function GetStatusLabel() As Label
-        Return LabelSlot39
+        Return StatusColorLabel
     End Function
     Friend Function GetProgressItem() As ToolStripProgressBar
         Return StatusProgress
@@ -243,7 +243,7 @@ Partial Friend NotInheritable Class MainForm2
         Return LabelSlot44
     End Function
     Friend Function GetProtocolImageButton() As PictureBox
-        Return PictureBoxSlot65
+        Return ProtocolPictureBox
     End Function
     Friend Function GetExtraOption1() As CheckBox
         Return CheckBoxSlot31
@@ -261,7 +261,7 @@ Partial Friend NotInheritable Class MainForm2
         Return FilterBox
     End Function
     Friend Function GetDirectModeMenuItem() As MenuItem
-        Return MenuEntry03
+        Return InlineScanMenuItem
     End Function
     Friend Function GetBypassMenuItem() As MenuItem
         Return MenuCommand04

@@ -7,12 +7,12 @@ Partial Friend NotInheritable Class MainForm2
         ' protocol.
         If ScanUtilities.LeftPanelState <> ScanUtilities.PanelState.PassThru Then MsgBox("Need to select port.") : Return False
         If GetProtocol() <> Protocol.CAN AndAlso GetProtocol() <> Protocol.ISO15765 Then MsgBox("Function reserved for CAN only") : Return False
-        GetTextBoxSlot64().Text &= vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
-        GetTextBoxSlot64().Text += "Starting elbc_kwp_2Kdataline_2 " & vbNewLine
+        GetTroubleCodeTextBox().Text &= vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
+        GetTroubleCodeTextBox().Text += "Starting elbc_kwp_2Kdataline_2 " & vbNewLine
         Try
             ConfigureAdapterAt(500000)
         Catch ex As Exception
-            GetTextBoxSlot64().Text += "kws failed. " & vbNewLine
+            GetTroubleCodeTextBox().Text += "kws failed. " & vbNewLine
             ' Rethrown to the caller. In ExecuteCommand this lands in the general Catch, which
             ' restores the protocol.
             Throw ex
@@ -33,7 +33,7 @@ Partial Friend NotInheritable Class MainForm2
         Try
             ConfigureAdapterAt(500000)
         Catch ex As Exception
-            GetTextBoxSlot64().Text += "kws failed. " & vbNewLine
+            GetTroubleCodeTextBox().Text += "kws failed. " & vbNewLine
             Throw ex
         End Try
         Return True
@@ -91,12 +91,12 @@ Partial Friend NotInheritable Class MainForm2
     Private Sub ExecuteCommand(ByVal command As String, ByVal clearFaultBuffer As Boolean)
 
         ' This exits before any state is saved or changed, so there is nothing to restore.
-        If GetButtonSlot42().Text <> "SSMI2250" Then GetTextBoxSlot64().Text = "Incorrect SSM protocol selected.  Press escape to return." : Exit Sub
+        If GetScanButton().Text <> "SSMI2250" Then GetTroubleCodeTextBox().Text = "Incorrect SSM protocol selected.  Press escape to return." : Exit Sub
         ' Saved first so the Leave path and both Catch blocks can put the protocol back after the
         ' command switches it.
         Dim previousProtocol As Protocol = GetProtocol()
         Dim previousVariant As CanVariant = ActiveCanVariant
-        If clearFaultBuffer Then GetTextBoxSlot64().Text = String.Empty '''Clear fault buffer if it is a actual scan
+        If clearFaultBuffer Then GetTroubleCodeTextBox().Text = String.Empty '''Clear fault buffer if it is a actual scan
 
         Try
 
@@ -122,7 +122,7 @@ Partial Friend NotInheritable Class MainForm2
 
 
                     If CurrentCommand <> String.Empty Then
-                        GetTextBoxSlot64().Text &= "Faults: " & vbNewLine & CurrentCommand & vbNewLine
+                        GetTroubleCodeTextBox().Text &= "Faults: " & vbNewLine & CurrentCommand & vbNewLine
                     End If
                     SendHexRequest("FF03FC", 12)
                     ResetLinkState() '''Flush buffer
@@ -130,7 +130,7 @@ Partial Friend NotInheritable Class MainForm2
                     If IsAborted Then GoTo Leave '''Has stop been pushed?
                     ReportStatus("Clear success?")
                     ReportStatus("Clear again.")
-                    GetTextBoxSlot64().Text &= vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine & "----------------" & vbNewLine & "Fault Clear failed." & vbNewLine
+                    GetTroubleCodeTextBox().Text &= vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine & "----------------" & vbNewLine & "Fault Clear failed." & vbNewLine
                 Case StringTable.GetString(-1388843776)
                     SetProtocol(Protocol.OBDII)
                     ConnectWithRetry() '''Connect to the ECU. Retries init if failed.
@@ -154,13 +154,13 @@ Partial Friend NotInheritable Class MainForm2
                         Exit Sub
                     End If
                     ReportStatus("Clear again.")
-                    GetTextBoxSlot64().Text = vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
-                    GetTextBoxSlot64().Text &= "Fault Clear failed." & vbNewLine
+                    GetTroubleCodeTextBox().Text = vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
+                    GetTroubleCodeTextBox().Text &= "Fault Clear failed." & vbNewLine
 
                 Case StringTable.GetString(-1388843957)
                     SetProtocol(Protocol.SSMII)
-                    GetTextBoxSlot64().Text = vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
-                    GetTextBoxSlot64().Text &= "Kill CAN" & vbNewLine
+                    GetTroubleCodeTextBox().Text = vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
+                    GetTroubleCodeTextBox().Text &= "Kill CAN" & vbNewLine
                 Case StringTable.GetString(-1388843219)
                     SetProtocol(Protocol.CAN)
                     ActiveCanVariant = CanVariant.VetCan
@@ -170,7 +170,7 @@ Partial Friend NotInheritable Class MainForm2
                         ' below is still sent.
                         SendTwoPartRequest("8D F1 FF 01 00", "8D F5 ", "F1 FF", "8D F5 ", "F1 FF 00")
                         If ResponseBytes(5) <> &H41 Then
-                            GetTextBoxSlot64().Text &= "kjs(5) = " & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
+                            GetTroubleCodeTextBox().Text &= "kjs(5) = " & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                             Exit Select
                         End If
                     Catch ex1 As Exception
@@ -184,28 +184,28 @@ Partial Friend NotInheritable Class MainForm2
                             SendTwoPartRequest("Begin" & " " & "40" & " " & "40", "8D F5 ", "8D", "8D F5 ", "F1 FF 00")  ''Clear fault codes
                             If ResponseBytes(5) <> &H44 Then
                                 If ResponseBytes(5) = &H7F Then
-                                    GetTextBoxSlot64().Text &= "kjs(5)  = " & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
+                                    GetTroubleCodeTextBox().Text &= "kjs(5)  = " & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                                     Exit Select
                                 Else
-                                    GetTextBoxSlot64().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
+                                    GetTroubleCodeTextBox().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                                     Exit Select
                                 End If
                             Else
                                 ReportStatus("Clear success?")
                             End If
                         Else
-                            GetTextBoxSlot64().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
+                            GetTroubleCodeTextBox().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                             Exit Select
                         End If
                     Else
                         ReportStatus("Clear success?")
                     End If
                     If ResponseBytes(5) <> &H44 Then
-                        GetTextBoxSlot64().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
+                        GetTroubleCodeTextBox().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                     Else
                         ReportStatus("Clear again.")
-                        GetTextBoxSlot64().Text = vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
-                        GetTextBoxSlot64().Text &= "Fault Clear failed." & vbNewLine
+                        GetTroubleCodeTextBox().Text = vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
+                        GetTroubleCodeTextBox().Text &= "Fault Clear failed." & vbNewLine
                     End If
 
                 Case StringTable.GetString(-1388843216), StringTable.GetString(-1388843303), StringTable.GetString(-1388843278)
@@ -242,17 +242,17 @@ Partial Friend NotInheritable Class MainForm2
                             SendTwoPartRequest("8D " & header & " 01 00", "8D F5 ", header, "8D F5 ", headerReply)
                             If ResponseBytes(5) <> &H50 Then
                                 If ResponseBytes(5) = &H7F Then
-                                    GetTextBoxSlot64().Text &= "kjs(5)  = " & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
+                                    GetTroubleCodeTextBox().Text &= "kjs(5)  = " & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                                     Exit Select
                                 Else
-                                    GetTextBoxSlot64().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
+                                    GetTroubleCodeTextBox().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                                     Exit Select
                                 End If
                             Else
                                 ReportStatus("Clear success?")
                             End If
                         Else
-                            GetTextBoxSlot64().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
+                            GetTroubleCodeTextBox().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                             Exit Select
                         End If
                     Else
@@ -272,15 +272,15 @@ Partial Friend NotInheritable Class MainForm2
 
 
                     If ResponseBytes(5) = &H54 OrElse ResponseBytes(5) = &H7F Then
-                        GetTextBoxSlot64().Text &= "kjs(5)  = " & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
+                        GetTroubleCodeTextBox().Text &= "kjs(5)  = " & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                     Else
-                        GetTextBoxSlot64().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
+                        GetTroubleCodeTextBox().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                     End If
 
                 ' Commands not matched above only report themselves, then still pass through
                 ' Leave.
                 Case Else
-                    GetTextBoxSlot64().Text = vbNewLine & "Improper protocol chosen:  " & command & vbNewLine
+                    GetTroubleCodeTextBox().Text = vbNewLine & "Improper protocol chosen:  " & command & vbNewLine
 
             End Select
 ' Reached by the normal end of every case, by Exit Select and by GoTo Leave.
@@ -295,13 +295,13 @@ Leave:
 
             ''Do not throw ex, this is sent from another thread
             ReportStatus(ex.Message)
-            GetTextBoxSlot64().Text &= ex.Message
+            GetTroubleCodeTextBox().Text &= ex.Message
             System.Windows.Forms.MessageBox.Show(ex.Message, "Clear Error")
             ResetSession(StringTable.GetString(-1388850482))  ''Clear incoming buffer
         Catch ex As Exception
             SetProtocol(previousProtocol)  ''Reset protocol
             ReportStatus(ex.Message)
-            GetTextBoxSlot64().Text &= ex.Message
+            GetTroubleCodeTextBox().Text &= ex.Message
             ResetSession(StringTable.GetString(-1388850482))  ''Clear incoming buffer
         End Try
     End Sub

@@ -311,7 +311,7 @@ Partial Friend NotInheritable Class MainForm2
                 ' With the menu entry checked, a box holding this value is replaced before use.
                 ' ReadEcuInfo writes this same value after switching to 62500, so the rate applied
                 ' on the next connect is the other one.
-                If GetInputBox().Text = StringTable.GetString(-1388864020) AndAlso GetMenuEntry16().Checked Then GetInputBox().Text = StringTable.GetString(-1388865626)
+                If GetInputBox().Text = StringTable.GetString(-1388864020) AndAlso GetBaudFallbackMenuItem().Checked Then GetInputBox().Text = StringTable.GetString(-1388865626)
                 NativeApi.LastStatus = NativeApi.SetBaudRate(NativeApi.DeviceHandle, CInt(GetInputBox().Text))
             End If
             If NativeApi.LastStatus <> 0 Then Throw New System.ApplicationException(StringTable.GetString(-1388864112) & GetInputBox().Text)
@@ -367,7 +367,7 @@ Partial Friend NotInheritable Class MainForm2
             Case ScanUtilities.PanelState.SerialAdapter
                 ConnectPort(9600)
             Case ScanUtilities.PanelState.UsbDirect, ScanUtilities.PanelState.PassThru
-                If ece = Protocol.SSM AndAlso GetComboBoxSlot49().Text.Contains(StringTable.GetString(-1388861659)) Then
+                If ece = Protocol.SSM AndAlso GetEcuComboBox().Text.Contains(StringTable.GetString(-1388861659)) Then
                     ConfigureAdapterAt(baudRate)
                 ElseIf ece = Protocol.SSM Then
                     ConfigureAdapter(baudRate, True)
@@ -397,7 +397,7 @@ Partial Friend NotInheritable Class MainForm2
                 ' reopened at 1953 baud with isSSM4 framing, then the read is retried with a
                 ' different command. CurrentCommand and CommFailed are cleared first so the retry
                 ' starts clean.
-                If CommFailed AndAlso GetComboBoxSlot49().Text.Contains(StringTable.GetString(-1388861659)) Then
+                If CommFailed AndAlso GetEcuComboBox().Text.Contains(StringTable.GetString(-1388861659)) Then
                     ReleaseResources()
                     ReportStatus(StringTable.GetString(-1388864403))
                     ConfigureAdapter(1953, True)
@@ -420,14 +420,14 @@ Partial Friend NotInheritable Class MainForm2
         End Select
 
         If Not CommFailed Then
-            If GetMenuCommand49().Checked Then
+            If GetPlaySoundsMenuItem().Checked Then
                 Dim player As New EvteTo.Sound()
                 EvteTo.Sound.PlayWaveFile(ScanUtilities.LogFolder & StringTable.GetString(-1388864457))
             End If
             SetSecondaryProtocol(ece)
             ReportStatus(StringTable.GetString(-1388863531), LogLevel.Normal)
             Active = True
-            GetInputBox02().Focus()
+            GetMessageTextBox().Focus()
         Else
             ReportStatus(StringTable.GetString(-1388863500))
             ' The abort flag is set under the lock before both loggers are cancelled.
@@ -499,7 +499,7 @@ Partial Friend NotInheritable Class MainForm2
             ' between the two values the box can hold: one selects 62500 here and the other 15625
             ' below. The box is then rewritten so the next connect uses the rate that was just
             ' applied.
-            If CommFailed AndAlso GetMenuEntry16().Checked AndAlso GetInputBox().Text = StringTable.GetString(-1388865626) AndAlso Not IsAborted Then
+            If CommFailed AndAlso GetBaudFallbackMenuItem().Checked AndAlso GetInputBox().Text = StringTable.GetString(-1388865626) AndAlso Not IsAborted Then
                 ReportStatus(StringTable.GetString(-1388863650), LogLevel.Normal)
                 NativeApi.LastStatus = NativeApi.SetBaudRate(NativeApi.DeviceHandle, 62500)
                 If NativeApi.LastStatus <> 0 Then Throw New System.ApplicationException(StringTable.GetString(-1388863632))
@@ -508,7 +508,7 @@ Partial Friend NotInheritable Class MainForm2
                 ReadValue(2)
                 GetInputBox().Text = StringTable.GetString(-1388864020)
                 SaveSpeedSetting()
-            ElseIf CommFailed AndAlso GetMenuEntry16().Checked AndAlso GetInputBox().Text = StringTable.GetString(-1388864020) AndAlso Not IsAborted Then
+            ElseIf CommFailed AndAlso GetBaudFallbackMenuItem().Checked AndAlso GetInputBox().Text = StringTable.GetString(-1388864020) AndAlso Not IsAborted Then
                 ReportStatus(StringTable.GetString(-1388863692), LogLevel.Normal)
                 NativeApi.LastStatus = NativeApi.SetBaudRate(NativeApi.DeviceHandle, 15625)
                 If NativeApi.LastStatus <> 0 Then Throw New System.ApplicationException(StringTable.GetString(-1388863787))
@@ -616,18 +616,18 @@ Partial Friend NotInheritable Class MainForm2
             Dim searchText As String
             ' This may run off the UI thread, so the combo box is read and written through Invoke
             ' there.
-            If GetComboBoxSlot49().InvokeRequired Then
-                searchText = CStr(GetComboBoxSlot49().Invoke(New TextProvider(AddressOf GetSearchText)))
+            If GetEcuComboBox().InvokeRequired Then
+                searchText = CStr(GetEcuComboBox().Invoke(New TextProvider(AddressOf GetSearchText)))
             Else
-                searchText = GetComboBoxSlot49().Text
+                searchText = GetEcuComboBox().Text
             End If
 
             If searchText.Contains(StringTable.GetString(-1388861659)) Then
-                If GetComboBoxSlot49().InvokeRequired Then
+                If GetEcuComboBox().InvokeRequired Then
                     Dim args() As Object = New Object() {StringTable.GetString(-1388871274)}
-                    GetComboBoxSlot49().Invoke(New TextUpdater(AddressOf SetSearchText), args)
+                    GetEcuComboBox().Invoke(New TextUpdater(AddressOf SetSearchText), args)
                 Else
-                    GetComboBoxSlot49().Text = StringTable.GetString(-1388871274)
+                    GetEcuComboBox().Text = StringTable.GetString(-1388871274)
                 End If
             End If
         End If

@@ -327,7 +327,7 @@ Partial Friend NotInheritable Class MainForm2
                                 Dim settings As ExpressionSettings = options.GetSettings()
                                 For Each child As XmlNode In mode.ChildNodes
                                     If child.Attributes.GetNamedItem("Units").Value = settings.ElementName Then
-                                        child.Attributes.GetNamedItem("C").Value = GetTextBoxSlot64().Text
+                                        child.Attributes.GetNamedItem("C").Value = GetTroubleCodeTextBox().Text
                                         ' The edited document goes into the cache before saving,
                                         ' so a file that cannot be saved is kept in memory and
                                         ' reused by LoadDocument on the next edit.
@@ -335,8 +335,8 @@ Partial Friend NotInheritable Class MainForm2
                                         SaveDocuments()
                                         Dim elementName As String
                                         Try
-                                            elementName = CStr(GetTextBoxSlot64().Tag)
-                                            settings.Unit = GetTextBoxSlot64().Text
+                                            elementName = CStr(GetTroubleCodeTextBox().Tag)
+                                            settings.Unit = GetTroubleCodeTextBox().Text
                                         Catch ex As Exception
                                         End Try
                                         ' Only the first matching child across all files is
@@ -380,14 +380,14 @@ Partial Friend NotInheritable Class MainForm2
 
         Dim rowIndex As Integer = GetSelectedRowIndex()
         If rowIndex <> -1 Then
-            GetLabelSlot47().Text = "1 Field Selected"
+            GetStatusCaptionLabel().Text = "1 Field Selected"
             GetInfoPanel().Visible = False
             ' Grid row 1 maps to expression index 0; for example, row 3 reads expression 2.
             Dim entry As ExpressionSettings = ScanUtilities.ActiveProfile.GetRecordAt(rowIndex - 1)
-            GetTextBoxSlot64().Text = entry.Unit
-            GetTextBoxSlot64().Tag = entry.ElementName
+            GetTroubleCodeTextBox().Text = entry.Unit
+            GetTroubleCodeTextBox().Tag = entry.ElementName
             selectedEntry = entry
-            If GetButtonSlot42().Text <> "Real-Time" Then GetDisplayOptions().Refresh()
+            If GetScanButton().Text <> "Real-Time" Then GetDisplayOptions().Refresh()
         Else
             selectedEntry = Nothing
         End If
@@ -411,7 +411,7 @@ Partial Friend NotInheritable Class MainForm2
             MsgBox("Reset channels: " + ex.Message)
         End Try
         Try
-            LoadGrid(GetComboBoxSlot49().Text, ScanUtilities.IsRunning, True)
+            LoadGrid(GetEcuComboBox().Text, ScanUtilities.IsRunning, True)
         Catch ex As Exception
             MsgBox("BazeOscilloscope: " + ex.Message)
         End Try
@@ -429,7 +429,7 @@ Partial Friend NotInheritable Class MainForm2
         ' The table name is updated only after StopAndReset has run, so a pending edit is written
         ' to the profile that was shown before the switch. It is updated even when earlier steps
         ' failed.
-        _currentTableName = GetComboBoxSlot49().Text
+        _currentTableName = GetEcuComboBox().Text
     End Sub
 
     Public Sub StopAndReset()
@@ -444,8 +444,8 @@ Partial Friend NotInheritable Class MainForm2
         ' This must run before the text box is cleared below, since the edit is taken from that
         ' text box.
         ApplyEditToNode(New ColumnOptions(GetSelectedRowIndex))
-        GetLabelSlot47().Text = " Stopped"
-        GetTextBoxSlot64().Text = String.Empty
+        GetStatusCaptionLabel().Text = " Stopped"
+        GetTroubleCodeTextBox().Text = String.Empty
     End Sub
 
     Public Sub OpenChildWindow(ByVal left As Integer, ByVal top As Integer, ByVal width As Integer, ByVal height As Integer, ByVal logName As String)
@@ -499,14 +499,14 @@ Partial Friend NotInheritable Class MainForm2
         Try
             ' Input that is empty or only whitespace is rejected. The text is sent trimmed, after
             ' a "MESSAGE " prefix.
-            If Trim(GetInputBox02().Text) = String.Empty Then
+            If Trim(GetMessageTextBox().Text) = String.Empty Then
                 MessageBox.Show("Enter a MESSAGE to send.")
                 Exit Sub
             End If
-            SendServerCommand(String.Empty, "MESSAGE " & Trim(GetInputBox02().Text))
+            SendServerCommand(String.Empty, "MESSAGE " & Trim(GetMessageTextBox().Text))
             ' The box is cleared only after the send returns, so the text is kept if the send
             ' throws.
-            GetInputBox02().Text = String.Empty
+            GetMessageTextBox().Text = String.Empty
         Catch ex As Exception
             ScanUtilities.WriteErrorLog("Send Message to Server", ex.Message, String.Empty, String.Empty)
         End Try
@@ -555,8 +555,8 @@ Partial Friend NotInheritable Class MainForm2
             Try
                 ' Controls are disabled before the dialog opens, so the user cannot start a second
                 ' load or another mode while this one runs.
-                GetButtonSlot42().Enabled = False
-                GetActionButton03().Enabled = False
+                GetScanButton().Enabled = False
+                GetSendMessageButton().Enabled = False
                 GetButtonSlot45().Enabled = False
                 GetButtonSlot46().Enabled = False
                 GetPlaybackButton().Enabled = False
@@ -564,18 +564,18 @@ Partial Friend NotInheritable Class MainForm2
 
                 GetProgressLabel().Text = String.Empty
                 GetStatusText().Text = String.Empty
-                GetListBoxSlot40().Items.Clear()
+                GetAlarmListBox().Items.Clear()
 
                 GetInfoPanel().Visible = False
 
                 ' The three menu states are saved here and restored in Finally. If an exception
                 ' occurs before these lines, the saved values are still False and all three end up
                 ' unchecked.
-                wasChecked1 = GetMenuItemSlot67().Checked
-                wasChecked2 = GetMenuItemSlot59().Checked
+                wasChecked1 = GetLiveGridValuesMenuItem().Checked
+                wasChecked2 = GetLogToFileMenuItem().Checked
                 wasChecked3 = GetMenuItemSlot68().Checked
-                GetMenuItemSlot67().Checked = True
-                GetMenuItemSlot59().Checked = False
+                GetLiveGridValuesMenuItem().Checked = True
+                GetLogToFileMenuItem().Checked = False
 
                 Dim dialog As New OpenFileDialog()
                 dialog.InitialDirectory = FileLocator.GetDefaultDirectory()
@@ -600,8 +600,8 @@ Partial Friend NotInheritable Class MainForm2
                 ' "Playingback...". A cancelled dialog or a failed start restores everything here.
                 If _workerThread Is Nothing OrElse _workerThread.IsAlive = False Then
                     UpdateModeList("defined modes")
-                    GetMenuItemSlot67().Checked = wasChecked1
-                    GetMenuItemSlot59().Checked = wasChecked2
+                    GetLiveGridValuesMenuItem().Checked = wasChecked1
+                    GetLogToFileMenuItem().Checked = wasChecked2
                     GetMenuItemSlot68().Checked = wasChecked3
 
                     WriteStopRequested(False)
@@ -609,8 +609,8 @@ Partial Friend NotInheritable Class MainForm2
                     GetButtonSlot45().Enabled = True
                     GetButtonSlot46().Enabled = True
                     GetPlaybackButton().Enabled = True
-                    GetButtonSlot42().Enabled = True
-                    GetActionButton03().Enabled = True
+                    GetScanButton().Enabled = True
+                    GetSendMessageButton().Enabled = True
                 End If
             End Try
         Else

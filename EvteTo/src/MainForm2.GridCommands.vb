@@ -21,7 +21,7 @@ Partial Friend NotInheritable Class MainForm2
     Private Sub OnProtocolCheckChanged(ByVal sender As Object, ByVal e As EventArgs)
 
         ' Quit if it's the empty tab. 
-        If GetButtonSlot42().Text = "+" Then
+        If GetScanButton().Text = "+" Then
             ' Unchecking the sender keeps a protocol from staying selected with no port open.
             If Not CType(sender, CheckBox).Checked Then Exit Sub
             MsgBox("Open a comm port first.")
@@ -37,15 +37,15 @@ Partial Friend NotInheritable Class MainForm2
             Dim protocolName As String = CType(sender, CheckBox).Name
 
             ' Turn the others off. 
-            If protocolName <> "f" Then GetOptionCheckBox56().Checked = False
+            If protocolName <> "f" Then GetMutiiProtocolCheckBox().Checked = False
             If protocolName <> "g" Then GetDsmCheckBox().Checked = False
             If protocolName <> "h" Then GetObdiCheckBox().Checked = False
-            If protocolName <> "j" Then GetOptionCheckBox57().Checked = False
-            If protocolName <> "k" Then GetOptionCheckBox59().Checked = False
-            If protocolName <> "l" Then GetOptionCheckBox58().Checked = False
+            If protocolName <> "j" Then GetObdiiProtocolCheckBox().Checked = False
+            If protocolName <> "k" Then GetNissanProtocolCheckBox().Checked = False
+            If protocolName <> "l" Then GetSsmProtocolCheckBox().Checked = False
             If protocolName <> "o" Then GetExportCheckBox().Checked = False
-            If protocolName <> "m" Then GetCheckBoxSlot12().Checked = False
-            If protocolName <> "n" Then GetCheckBoxSlot15().Checked = False
+            If protocolName <> "m" Then GetCanProtocolCheckBox().Checked = False
+            If protocolName <> "n" Then GetChryslerProtocolCheckBox().Checked = False
 
             ' Hide incompat. 
             GetExtraOption1().Visible = False
@@ -74,57 +74,57 @@ Partial Friend NotInheritable Class MainForm2
             End Select
 
             ' Change the protocol dropdown to suit.
-            GetComboBoxSlot49().Items.Clear()
+            GetEcuComboBox().Items.Clear()
 
             Select Case protocolName
                 Case "f"
                     GetExtraOption1().Visible = True
                     GetExtraOption2().Visible = True
-                    GetComboBoxSlot49().Items.Add("Normal Collect")
+                    GetEcuComboBox().Items.Add("Normal Collect")
                     Me.LoadFileList("Normal Collect", False, True)
-                    GetComboBoxSlot49().Items.Add("Fast Collect")
-                    GetComboBoxSlot49().Items.Add("Raw Collect")
-                    GetComboBoxSlot49().Items.Add("Boost Collect")
-                    GetComboBoxSlot49().Items.Add("Dump Collect")
+                    GetEcuComboBox().Items.Add("Fast Collect")
+                    GetEcuComboBox().Items.Add("Raw Collect")
+                    GetEcuComboBox().Items.Add("Boost Collect")
+                    GetEcuComboBox().Items.Add("Dump Collect")
 
                     ' Preserve selection. 
-                    If GetComboBoxSlot49().Text = "Normal Collect" Then Me.RunRefreshCycle() Else GetComboBoxSlot49().Text = "Normal Collect"
+                    If GetEcuComboBox().Text = "Normal Collect" Then Me.RunRefreshCycle() Else GetEcuComboBox().Text = "Normal Collect"
 
 
                 Case "g"
-                    GetComboBoxSlot49().Items.Add("Normal Collect")
-                    GetComboBoxSlot49().Items.Add("Fast Collect")
-                    GetComboBoxSlot49().Items.Add("Raw Collect")
-                    GetComboBoxSlot49().Items.Add("Boost Collect")
-                    GetComboBoxSlot49().Items.Add("Dump Collect")
+                    GetEcuComboBox().Items.Add("Normal Collect")
+                    GetEcuComboBox().Items.Add("Fast Collect")
+                    GetEcuComboBox().Items.Add("Raw Collect")
+                    GetEcuComboBox().Items.Add("Boost Collect")
+                    GetEcuComboBox().Items.Add("Dump Collect")
 
                     ' Preserve selection. 
-                    If GetComboBoxSlot49().Text.StartsWith("Normal Collect") Then Me.RunRefreshCycle() Else GetComboBoxSlot49().Text = "Normal Collect"
+                    If GetEcuComboBox().Text.StartsWith("Normal Collect") Then Me.RunRefreshCycle() Else GetEcuComboBox().Text = "Normal Collect"
 
 
                 Case "h"
-                    GetComboBoxSlot49().Items.Add("Normal Collect")
-                    GetComboBoxSlot49().Items.Add("Fast Collect")
-                    GetComboBoxSlot49().Items.Add("Raw Collect")
-                    GetComboBoxSlot49().Items.Add("Boost Collect")
-                    GetComboBoxSlot49().Items.Add("Dump Collect")
+                    GetEcuComboBox().Items.Add("Normal Collect")
+                    GetEcuComboBox().Items.Add("Fast Collect")
+                    GetEcuComboBox().Items.Add("Raw Collect")
+                    GetEcuComboBox().Items.Add("Boost Collect")
+                    GetEcuComboBox().Items.Add("Dump Collect")
 
                     ' Preserve selection. 
-                    If GetComboBoxSlot49().Text.StartsWith("Normal Collect") Then Me.RunRefreshCycle() Else GetComboBoxSlot49().Text = "Normal Collect"
+                    If GetEcuComboBox().Text.StartsWith("Normal Collect") Then Me.RunRefreshCycle() Else GetEcuComboBox().Text = "Normal Collect"
 
 
                 Case "j"
-                    GetComboBoxSlot49().Items.Add("Boost Collect")
+                    GetEcuComboBox().Items.Add("Boost Collect")
 
                     ' Preserve selection.
-                    If GetComboBoxSlot49().Text = "Boost Collect" Then Me.RunRefreshCycle() Else GetComboBoxSlot49().Text = "Boost Collect"
+                    If GetEcuComboBox().Text = "Boost Collect" Then Me.RunRefreshCycle() Else GetEcuComboBox().Text = "Boost Collect"
 
                 Case "k"
                     Me.RunRefreshCycle()
                 Case "l"
                     Me.LoadFileList("0x07DF Collect", True, True)
                     ' Preserve selection.
-                    If GetComboBoxSlot49().Text.StartsWith("0x07DF Collect") Then Me.RunRefreshCycle() Else GetComboBoxSlot49().Text = "0x07DF Collect MULTI"
+                    If GetEcuComboBox().Text.StartsWith("0x07DF Collect") Then Me.RunRefreshCycle() Else GetEcuComboBox().Text = "0x07DF Collect MULTI"
 
                 Case "o"
                     Me.RunRefreshCycle()
@@ -135,13 +135,13 @@ Partial Friend NotInheritable Class MainForm2
                     Me.LoadFileList("GPIO Collect", False, False)
 
                     ' Preserve selection.
-                    If GetComboBoxSlot49().Text.Contains("Position Collect") OrElse GetComboBoxSlot49().Text.Contains("0x0904 Collect") Then Me.RunRefreshCycle() Else GetComboBoxSlot49().Text = "Position Collect"
+                    If GetEcuComboBox().Text.Contains("Position Collect") OrElse GetEcuComboBox().Text.Contains("0x0904 Collect") Then Me.RunRefreshCycle() Else GetEcuComboBox().Text = "Position Collect"
 
                 Case "n"
-                    GetComboBoxSlot49().Items.Add("0x161A Collect")
+                    GetEcuComboBox().Items.Add("0x161A Collect")
 
                     ' Preserve.
-                    If GetComboBoxSlot49().Text = "0x161A Collect" Then Me.RunRefreshCycle() Else GetComboBoxSlot49().Text = "0x161A Collect"
+                    If GetEcuComboBox().Text = "0x161A Collect" Then Me.RunRefreshCycle() Else GetEcuComboBox().Text = "0x161A Collect"
 
 
             End Select
@@ -168,10 +168,10 @@ Partial Friend NotInheritable Class MainForm2
 
             ' Create box. 
             ScanUtilities.ActiveProfile.SaveSettings()
-            Dim i As New EditRowDialog(GetComboBoxSlot49().Text, 0)
+            Dim i As New EditRowDialog(GetEcuComboBox().Text, 0)
             i.ShowDialog(Me)
             ' Reload the grid. 
-            Me.LoadGrid(GetComboBoxSlot49().Text, ScanUtilities.IsRunning, True)
+            Me.LoadGrid(GetEcuComboBox().Text, ScanUtilities.IsRunning, True)
 
 
         Catch ex As Exception
@@ -193,11 +193,11 @@ Partial Friend NotInheritable Class MainForm2
             GetMenuEntry04().Checked = Not (GetMenuEntry04().Checked)
 
             ScanUtilities.ActiveProfile.SaveSettings()
-            ' IsRunning is taken from MenuCommand37, and the reload below uses that value.
-            ScanUtilities.IsRunning = GetMenuCommand37().Checked
+            ' IsRunning is taken from AdvancedModeMenuItem, and the reload below uses that value.
+            ScanUtilities.IsRunning = GetAdvancedModeMenuItem().Checked
 
             ' Reload the grid. 
-            Me.LoadGrid(GetComboBoxSlot49().Text, ScanUtilities.IsRunning, True)
+            Me.LoadGrid(GetEcuComboBox().Text, ScanUtilities.IsRunning, True)
 
 
         Catch ex As Exception
@@ -253,8 +253,8 @@ Partial Friend NotInheritable Class MainForm2
 
         ' The flag is computed from the check state before it is flipped, so it ends up equal to
         ' the new check state.
-        ScanUtilities.IsCalibrating = Not (GetMenuEntry10().Checked)
-        GetMenuEntry10().Checked = Not (GetMenuEntry10().Checked)
+        ScanUtilities.IsCalibrating = Not (GetVerboseLoggingMenuItem().Checked)
+        GetVerboseLoggingMenuItem().Checked = Not (GetVerboseLoggingMenuItem().Checked)
     End Sub
 
     Private Sub OnOpenFileClick(ByVal sender As Object, ByVal e As EventArgs)
@@ -281,10 +281,10 @@ Partial Friend NotInheritable Class MainForm2
         Try
 
             ScanUtilities.ActiveProfile.SaveSettings()
-            Dim i As New EditRowDialog(GetComboBoxSlot49().Text, 0)
+            Dim i As New EditRowDialog(GetEcuComboBox().Text, 0)
             i.ShowDialog(Me)
             ' Reload the grid. 
-            Me.LoadGrid(GetComboBoxSlot49().Text, ScanUtilities.IsRunning, True)
+            Me.LoadGrid(GetEcuComboBox().Text, ScanUtilities.IsRunning, True)
 
         Catch ex As Exception
             Call ScanUtilities.WriteErrorLog(StringTable.GetString(-1388913894), ex.Message, ex.Message, String.Empty)
@@ -309,15 +309,15 @@ Partial Friend NotInheritable Class MainForm2
 
         ' Each entry reflects the ports present when the menu opens. The port list is read again
         ' for every entry.
-        GetMenuCommand06().Visible = HasSerialPort(StringTable.GetString(-1388891898))
-        GetMenuCommand07().Visible = HasSerialPort(StringTable.GetString(-1388874029))
-        GetMenuCommand08().Visible = HasSerialPort(StringTable.GetString(-1388874021))
-        GetMenuCommand09().Visible = HasSerialPort(StringTable.GetString(-1388874045))
-        GetMenuCommand10().Visible = HasSerialPort(StringTable.GetString(-1388874037))
-        GetMenuCommand11().Visible = HasSerialPort(StringTable.GetString(-1388873997))
-        GetMenuCommand12().Visible = HasSerialPort(StringTable.GetString(-1388873989))
-        GetMenuCommand13().Visible = HasSerialPort(StringTable.GetString(-1388874013))
-        GetMenuCommand14().Visible = HasSerialPort(StringTable.GetString(-1388874005))
+        GetPortChoice1MenuItem().Visible = HasSerialPort(StringTable.GetString(-1388891898))
+        GetPortChoice2MenuItem().Visible = HasSerialPort(StringTable.GetString(-1388874029))
+        GetPortChoice3MenuItem().Visible = HasSerialPort(StringTable.GetString(-1388874021))
+        GetPortChoice4MenuItem().Visible = HasSerialPort(StringTable.GetString(-1388874045))
+        GetPortChoice5MenuItem().Visible = HasSerialPort(StringTable.GetString(-1388874037))
+        GetPortChoice6MenuItem().Visible = HasSerialPort(StringTable.GetString(-1388873997))
+        GetPortChoice7MenuItem().Visible = HasSerialPort(StringTable.GetString(-1388873989))
+        GetPortChoice8MenuItem().Visible = HasSerialPort(StringTable.GetString(-1388874013))
+        GetPortChoice9MenuItem().Visible = HasSerialPort(StringTable.GetString(-1388874005))
     End Sub
 
     Private Sub OnEditSelectedRowClick(ByVal sender As Object, ByVal e As EventArgs)
@@ -333,14 +333,14 @@ Partial Friend NotInheritable Class MainForm2
             If row <> -1 Then
                 ' The grid row is turned into a zero-based item index. Passing -1 means no row is
                 ' selected.
-                Dim i As New EditRowDialog(GetComboBoxSlot49().Text, row - 1)
+                Dim i As New EditRowDialog(GetEcuComboBox().Text, row - 1)
                 i.ShowDialog(Me)
             Else
-                Dim i As New EditRowDialog(GetComboBoxSlot49().Text, -1)
+                Dim i As New EditRowDialog(GetEcuComboBox().Text, -1)
                 i.ShowDialog(Me)
             End If
             ' Reload the grid. 
-            Me.LoadGrid(GetComboBoxSlot49().Text, ScanUtilities.IsRunning, True)
+            Me.LoadGrid(GetEcuComboBox().Text, ScanUtilities.IsRunning, True)
 
         Catch ex As Exception
             Call ScanUtilities.WriteErrorLog(StringTable.GetString(-1388913873), ex.Message, ex.Message, String.Empty)
@@ -451,19 +451,19 @@ Partial Friend NotInheritable Class MainForm2
     Private Sub UpdateRowMenuState(ByVal sender As Object, ByVal e As CancelEventArgs)
 
         ' Entry 04 is never disabled here, whatever the selection.
-        GetStripEntry02().Enabled = True
-        GetStripEntry03().Enabled = True
-        GetStripEntry04().Enabled = True
+        GetMoveRowUpMenuItem().Enabled = True
+        GetMoveRowDownMenuItem().Enabled = True
+        GetSelectAllRowsMenuItem().Enabled = True
 
         Dim row As Integer = GetSelectedRowIndex()
         ' A value of -1 means no row is selected, so both the up and down entries are disabled.
         If row = -1 Then
-            GetStripEntry02().Enabled = False
-            GetStripEntry03().Enabled = False
+            GetMoveRowUpMenuItem().Enabled = False
+            GetMoveRowDownMenuItem().Enabled = False
         ElseIf row <= 1 Then
-            GetStripEntry02().Enabled = False
+            GetMoveRowUpMenuItem().Enabled = False
         ElseIf row >= GetDisplayOptions().Rows.Count - 1 Then
-            GetStripEntry03().Enabled = False
+            GetMoveRowDownMenuItem().Enabled = False
         End If
 
     End Sub
@@ -490,65 +490,65 @@ Partial Friend NotInheritable Class MainForm2
 
         Select Case radioName
             Case StringTable.GetString(-1388858203)
-                GetOptionCheckBox57().Enabled = True
-                GetOptionCheckBox56().Enabled = False
+                GetObdiiProtocolCheckBox().Enabled = True
+                GetMutiiProtocolCheckBox().Enabled = False
                 GetDsmCheckBox().Enabled = False
-                GetOptionCheckBox58().Enabled = False
-                GetOptionCheckBox59().Enabled = False
+                GetSsmProtocolCheckBox().Enabled = False
+                GetNissanProtocolCheckBox().Enabled = False
                 GetObdiCheckBox().Enabled = False
                 GetExportCheckBox().Enabled = False
-                GetCheckBoxSlot15().Enabled = False
-                GetCheckBoxSlot12().Enabled = False
+                GetChryslerProtocolCheckBox().Enabled = False
+                GetCanProtocolCheckBox().Enabled = False
                 MsgBox(StringTable.GetString(-1388913978), MsgBoxStyle.Information)
 
             Case StringTable.GetString(-1388858137)
-                GetOptionCheckBox57().Enabled = True
-                GetOptionCheckBox56().Enabled = True
+                GetObdiiProtocolCheckBox().Enabled = True
+                GetMutiiProtocolCheckBox().Enabled = True
                 GetDsmCheckBox().Enabled = True
-                GetOptionCheckBox58().Enabled = True
-                GetOptionCheckBox59().Enabled = True
+                GetSsmProtocolCheckBox().Enabled = True
+                GetNissanProtocolCheckBox().Enabled = True
                 GetObdiCheckBox().Enabled = True
                 GetExportCheckBox().Enabled = True
-                GetCheckBoxSlot15().Enabled = True
-                GetCheckBoxSlot12().Enabled = False
+                GetChryslerProtocolCheckBox().Enabled = True
+                GetCanProtocolCheckBox().Enabled = False
                 MsgBox(StringTable.GetString(-1388914091), MsgBoxStyle.Information)
 
             Case StringTable.GetString(-1388857886)
-                GetOptionCheckBox57().Enabled = True
+                GetObdiiProtocolCheckBox().Enabled = True
                 GetDsmCheckBox().Enabled = True
-                GetOptionCheckBox56().Enabled = True
-                GetOptionCheckBox58().Enabled = True
-                GetOptionCheckBox59().Enabled = True
+                GetMutiiProtocolCheckBox().Enabled = True
+                GetSsmProtocolCheckBox().Enabled = True
+                GetNissanProtocolCheckBox().Enabled = True
                 GetObdiCheckBox().Enabled = True
                 GetExportCheckBox().Enabled = True
-                GetCheckBoxSlot15().Enabled = True
-                GetCheckBoxSlot12().Enabled = False
+                GetChryslerProtocolCheckBox().Enabled = True
+                GetCanProtocolCheckBox().Enabled = False
                 ' Checking this box selects its protocol as the default for this choice.
-                GetOptionCheckBox56().Checked = True
+                GetMutiiProtocolCheckBox().Checked = True
 
             Case StringTable.GetString(-1388858784)
-                GetOptionCheckBox57().Enabled = True
+                GetObdiiProtocolCheckBox().Enabled = True
                 GetDsmCheckBox().Enabled = True
-                GetOptionCheckBox56().Enabled = True
-                GetOptionCheckBox58().Enabled = True
-                GetOptionCheckBox59().Enabled = True
+                GetMutiiProtocolCheckBox().Enabled = True
+                GetSsmProtocolCheckBox().Enabled = True
+                GetNissanProtocolCheckBox().Enabled = True
                 GetObdiCheckBox().Enabled = True
                 GetExportCheckBox().Enabled = True
-                GetCheckBoxSlot15().Enabled = True
-                GetCheckBoxSlot12().Enabled = True
+                GetChryslerProtocolCheckBox().Enabled = True
+                GetCanProtocolCheckBox().Enabled = True
                 ' This choice is the only one that enables slot 12, and it also checks it.
-                GetCheckBoxSlot12().Checked = True
+                GetCanProtocolCheckBox().Checked = True
 
         End Select
 
         ' The checks run in this order. If no radio is checked, the panel state is left unchanged.
-        If GetRadioButtonSlot50().Checked Then
+        If GetUsbDirectRadioButton().Checked Then
             ScanUtilities.LeftPanelState = ScanUtilities.PanelState.UsbDirect
         ElseIf GetAltRadio().Checked Then
             ScanUtilities.LeftPanelState = ScanUtilities.PanelState.SerialAdapter
         ElseIf GetPrimaryRadio().Checked Then
             ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Serial
-        ElseIf GetRadioButtonSlot8().Checked Then
+        ElseIf GetPassThruRadioButton().Checked Then
             ScanUtilities.LeftPanelState = ScanUtilities.PanelState.PassThru
         End If
 
@@ -595,10 +595,10 @@ Partial Friend NotInheritable Class MainForm2
 
     Private Sub OnToggleDebugModeClick(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            GetMenuEntry36().Checked = Not (GetMenuEntry36().Checked)
+            GetRawDataLogMenuItem().Checked = Not (GetRawDataLogMenuItem().Checked)
 
             ' The check is flipped first, so the saved value matches the new state.
-            If GetMenuEntry36().Checked = True Then SaveRegistrySetting(StringTable.GetString(-1388845019), StringTable.GetString(-1388891806)) Else SaveRegistrySetting(StringTable.GetString(-1388845019), StringTable.GetString(-1388846452))
+            If GetRawDataLogMenuItem().Checked = True Then SaveRegistrySetting(StringTable.GetString(-1388845019), StringTable.GetString(-1388891806)) Else SaveRegistrySetting(StringTable.GetString(-1388845019), StringTable.GetString(-1388846452))
 
         Catch ex As Exception
             Call ScanUtilities.WriteErrorLog(StringTable.GetString(-1388912735), ex.Message, ex.Message, String.Empty)
@@ -621,7 +621,7 @@ Partial Friend NotInheritable Class MainForm2
         ' Hiding is handled here, but showing goes through ShowGraphPanel.
         If GetGraphPanel().Visible Then
             GetGraphPanel().Visible = False
-            GetLabelSlot47().Text = "Show graph"
+            GetStatusCaptionLabel().Text = "Show graph"
         Else
             ShowGraphPanel()
         End If

@@ -489,7 +489,7 @@ Partial Friend NotInheritable Class MainForm2
         ApplyEditToNode(options)
 
         ' The alternate expressions are used while ScanUtilities.IsRunning is True.
-        LoadGrid(GetComboBoxSlot49().Text, ScanUtilities.IsRunning, False)
+        LoadGrid(GetEcuComboBox().Text, ScanUtilities.IsRunning, False)
 
         If updateState Then
             SetConnectedState(False)
@@ -501,7 +501,7 @@ Partial Friend NotInheritable Class MainForm2
     '====================================================================================================
     Private Sub ValidateInput(ByVal sender As Object, ByVal e As EventArgs)
         ' The second box is cleared whenever the first does not hold exactly two characters.
-        If GetTextBoxSlot53().Text.Length <> 2 Then
+        If GetHexRequestTextBox().Text.Length <> 2 Then
             GetTextBoxSlot54().Text = String.Empty
         End If
     End Sub

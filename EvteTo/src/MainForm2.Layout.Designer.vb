@@ -10,42 +10,42 @@ Partial NotInheritable Class MainForm2
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(MainForm2))
         Me.HelpTip = New System.Windows.Forms.ToolTip(Me.components)
-        Me.ButtonSlot42 = New System.Windows.Forms.Button()
+        Me.ScanButton = New System.Windows.Forms.Button()
         Me.SearchBox = New System.Windows.Forms.TextBox()
         Me.InputBox = New System.Windows.Forms.TextBox()
-        Me.OptionCheckBox56 = New System.Windows.Forms.CheckBox()
-        Me.OptionCheckBox55 = New System.Windows.Forms.CheckBox()
-        Me.OptionCheckBox57 = New System.Windows.Forms.CheckBox()
-        Me.OptionCheckBox58 = New System.Windows.Forms.CheckBox()
-        Me.OptionCheckBox59 = New System.Windows.Forms.CheckBox()
+        Me.MutiiProtocolCheckBox = New System.Windows.Forms.CheckBox()
+        Me.DsmProtocolCheckBox = New System.Windows.Forms.CheckBox()
+        Me.ObdiiProtocolCheckBox = New System.Windows.Forms.CheckBox()
+        Me.SsmProtocolCheckBox = New System.Windows.Forms.CheckBox()
+        Me.NissanProtocolCheckBox = New System.Windows.Forms.CheckBox()
         Me.ExportCheckBox = New System.Windows.Forms.CheckBox()
         Me.OptionCheckBox60 = New System.Windows.Forms.CheckBox()
-        Me.CheckBoxSlot12 = New System.Windows.Forms.CheckBox()
+        Me.CanProtocolCheckBox = New System.Windows.Forms.CheckBox()
         Me.FilterBox = New System.Windows.Forms.TextBox()
         Me.CountLabel = New System.Windows.Forms.Label()
-        Me.ActionButton05 = New System.Windows.Forms.Button()
-        Me.ComboBoxSlot11 = New System.Windows.Forms.ComboBox()
-        Me.RadioButtonSlot8 = New System.Windows.Forms.RadioButton()
-        Me.RadioButtonSlot50 = New System.Windows.Forms.RadioButton()
-        Me.CheckBoxSlot38 = New System.Windows.Forms.CheckBox()
-        Me.CheckBoxSlot15 = New System.Windows.Forms.CheckBox()
+        Me.LoadPlaybackButton = New System.Windows.Forms.Button()
+        Me.TroubleCodeEcuComboBox = New System.Windows.Forms.ComboBox()
+        Me.PassThruRadioButton = New System.Windows.Forms.RadioButton()
+        Me.UsbDirectRadioButton = New System.Windows.Forms.RadioButton()
+        Me.ObdiProtocolCheckBox = New System.Windows.Forms.CheckBox()
+        Me.ChryslerProtocolCheckBox = New System.Windows.Forms.CheckBox()
         Me.HintLabel = New System.Windows.Forms.Label()
         Me.TitleLabel = New System.Windows.Forms.Label()
         Me.PrimaryRadio = New System.Windows.Forms.RadioButton()
         Me.OptionsGroup = New System.Windows.Forms.GroupBox()
         Me.AltRadio = New System.Windows.Forms.RadioButton()
-        Me.ListBoxSlot40 = New System.Windows.Forms.ListBox()
+        Me.AlarmListBox = New System.Windows.Forms.ListBox()
         Me.LabelSlot52 = New System.Windows.Forms.Label()
-        Me.TextBoxSlot41 = New System.Windows.Forms.TextBox()
+        Me.ReadRateTextBox = New System.Windows.Forms.TextBox()
         Me.LabelSlot51 = New System.Windows.Forms.Label()
-        Me.MainMenuSlot43 = New System.Windows.Forms.MainMenu(Me.components)
-        Me.MenuCommand15 = New System.Windows.Forms.MenuItem()
-        Me.MenuItemSlot62 = New System.Windows.Forms.MenuItem()
-        Me.MenuItemSlot66 = New System.Windows.Forms.MenuItem()
-        Me.MenuEntry29 = New System.Windows.Forms.MenuItem()
+        Me.AppMainMenu = New System.Windows.Forms.MainMenu(Me.components)
+        Me.FileMenuItem = New System.Windows.Forms.MenuItem()
+        Me.OpenSessionMenuItem = New System.Windows.Forms.MenuItem()
+        Me.SaveSessionMenuItem = New System.Windows.Forms.MenuItem()
+        Me.SaveSessionAsMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuNode01 = New System.Windows.Forms.MenuItem()
-        Me.MenuItemSlot63 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand21 = New System.Windows.Forms.MenuItem()
+        Me.ExitMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ScanOptionsMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuCommand42 = New System.Windows.Forms.MenuItem()
         Me.MenuEntry13 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot13 = New System.Windows.Forms.MenuItem()
@@ -53,38 +53,38 @@ Partial NotInheritable Class MainForm2
         Me.MenuEntry14 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot14 = New System.Windows.Forms.MenuItem()
         Me.MenuCommand46 = New System.Windows.Forms.MenuItem()
-        Me.MenuEntry03 = New System.Windows.Forms.MenuItem()
+        Me.InlineScanMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuCommand04 = New System.Windows.Forms.MenuItem()
         Me.MenuCommand47 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot60 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot19 = New System.Windows.Forms.MenuItem()
         Me.MenuCommand26 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot68 = New System.Windows.Forms.MenuItem()
-        Me.MenuEntry36 = New System.Windows.Forms.MenuItem()
+        Me.RawDataLogMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot18 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot33 = New System.Windows.Forms.MenuItem()
-        Me.MenuItemSlot59 = New System.Windows.Forms.MenuItem()
+        Me.LogToFileMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuEntry17 = New System.Windows.Forms.MenuItem()
-        Me.MenuItemSlot67 = New System.Windows.Forms.MenuItem()
+        Me.LiveGridValuesMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot61 = New System.Windows.Forms.MenuItem()
         Me.MenuEntry37 = New System.Windows.Forms.MenuItem()
         Me.MenuCommand27 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand40 = New System.Windows.Forms.MenuItem()
+        Me.AutoReconnectMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuEntry32 = New System.Windows.Forms.MenuItem()
-        Me.MenuEntry16 = New System.Windows.Forms.MenuItem()
+        Me.BaudFallbackMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuCommand35 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand49 = New System.Windows.Forms.MenuItem()
+        Me.PlaySoundsMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuEntry04 = New System.Windows.Forms.MenuItem()
         Me.MenuCommand39 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand37 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand38 = New System.Windows.Forms.MenuItem()
+        Me.AdvancedModeMenuItem = New System.Windows.Forms.MenuItem()
+        Me.StandardModeMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuEntry05 = New System.Windows.Forms.MenuItem()
         Me.MenuEntry02 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot37 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand48 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand45 = New System.Windows.Forms.MenuItem()
+        Me.ChartsMenuItem = New System.Windows.Forms.MenuItem()
+        Me.NewLiveChartMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuCommand50 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand51 = New System.Windows.Forms.MenuItem()
+        Me.LogChartMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuNode02 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot28 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot69 = New System.Windows.Forms.MenuItem()
@@ -97,92 +97,92 @@ Partial NotInheritable Class MainForm2
         Me.MenuEntry11 = New System.Windows.Forms.MenuItem()
         Me.MenuEntry19 = New System.Windows.Forms.MenuItem()
         Me.MenuEntry20 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand16 = New System.Windows.Forms.MenuItem()
-        Me.MenuItemSlot58 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand17 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand18 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand19 = New System.Windows.Forms.MenuItem()
+        Me.WindowMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ShowGaugeWindowsMenuItem = New System.Windows.Forms.MenuItem()
+        Me.HideGaugeWindowsMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ToggleGaugeWindowsMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ToggleChartWindowsMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuEntry28 = New System.Windows.Forms.MenuItem()
-        Me.MenuEntry26 = New System.Windows.Forms.MenuItem()
+        Me.MinimizeMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot9 = New System.Windows.Forms.MenuItem()
-        Me.MenuItemSlot10 = New System.Windows.Forms.MenuItem()
+        Me.LiveDataWindowMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuEntry18 = New System.Windows.Forms.MenuItem()
         Me.MenuEntry22 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot20 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand24 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand28 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand06 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand07 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand08 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand09 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand10 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand11 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand12 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand13 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand14 = New System.Windows.Forms.MenuItem()
+        Me.InterfaceMenuItem = New System.Windows.Forms.MenuItem()
+        Me.SerialPortsMenuItem = New System.Windows.Forms.MenuItem()
+        Me.PortChoice1MenuItem = New System.Windows.Forms.MenuItem()
+        Me.PortChoice2MenuItem = New System.Windows.Forms.MenuItem()
+        Me.PortChoice3MenuItem = New System.Windows.Forms.MenuItem()
+        Me.PortChoice4MenuItem = New System.Windows.Forms.MenuItem()
+        Me.PortChoice5MenuItem = New System.Windows.Forms.MenuItem()
+        Me.PortChoice6MenuItem = New System.Windows.Forms.MenuItem()
+        Me.PortChoice7MenuItem = New System.Windows.Forms.MenuItem()
+        Me.PortChoice8MenuItem = New System.Windows.Forms.MenuItem()
+        Me.PortChoice9MenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuEntry34 = New System.Windows.Forms.MenuItem()
-        Me.MenuEntry30 = New System.Windows.Forms.MenuItem()
+        Me.StatusFrameParserMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuEntry33 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand29 = New System.Windows.Forms.MenuItem()
-        Me.MenuItemSlot27 = New System.Windows.Forms.MenuItem()
-        Me.MenuItemSlot29 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand30 = New System.Windows.Forms.MenuItem()
-        Me.MenuItemSlot30 = New System.Windows.Forms.MenuItem()
-        Me.MenuItemSlot34 = New System.Windows.Forms.MenuItem()
+        Me.TextStream9600MenuItem = New System.Windows.Forms.MenuItem()
+        Me.TextStream19200MenuItem = New System.Windows.Forms.MenuItem()
+        Me.TextStream115200MenuItem = New System.Windows.Forms.MenuItem()
+        Me.MultiFrameMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ExtendedFrameMenuItem = New System.Windows.Forms.MenuItem()
+        Me.LegacyFrameMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuEntry35 = New System.Windows.Forms.MenuItem()
-        Me.MenuEntry09 = New System.Windows.Forms.MenuItem()
+        Me.NoSerialParserMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuEntry31 = New System.Windows.Forms.MenuItem()
         Me.MenuEntry21 = New System.Windows.Forms.MenuItem()
         Me.MenuEntry23 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot7 = New System.Windows.Forms.MenuItem()
-        Me.MenuEntry10 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand36 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand23 = New System.Windows.Forms.MenuItem()
-        Me.MenuEntry06 = New System.Windows.Forms.MenuItem()
+        Me.VerboseLoggingMenuItem = New System.Windows.Forms.MenuItem()
+        Me.SerialMonitorMenuItem = New System.Windows.Forms.MenuItem()
+        Me.ToolsMenuItem = New System.Windows.Forms.MenuItem()
+        Me.OptionsMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuEntry07 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand31 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand32 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand33 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand34 = New System.Windows.Forms.MenuItem()
-        Me.MenuEntry25 = New System.Windows.Forms.MenuItem()
-        Me.MenuEntry38 = New System.Windows.Forms.MenuItem()
-        Me.MenuItemSlot1 = New System.Windows.Forms.MenuItem()
+        Me.ToolWindowMenuItem = New System.Windows.Forms.MenuItem()
+        Me.OpenDataChartMenuItem = New System.Windows.Forms.MenuItem()
+        Me.XmlGridEditorMenuItem = New System.Windows.Forms.MenuItem()
+        Me.NewRowMenuItem = New System.Windows.Forms.MenuItem()
+        Me.GraphPanelMenuItem = New System.Windows.Forms.MenuItem()
+        Me.HelpMenuItem = New System.Windows.Forms.MenuItem()
+        Me.WebsiteMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot32 = New System.Windows.Forms.MenuItem()
-        Me.MenuItemSlot5 = New System.Windows.Forms.MenuItem()
+        Me.VideoWorkspaceMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot2 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot3 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot6 = New System.Windows.Forms.MenuItem()
         Me.MenuItemSlot4 = New System.Windows.Forms.MenuItem()
-        Me.MenuCommand22 = New System.Windows.Forms.MenuItem()
+        Me.RtsLineMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuNode03 = New System.Windows.Forms.MenuItem()
-        Me.MenuEntry12 = New System.Windows.Forms.MenuItem()
-        Me.MenuEntry01 = New System.Windows.Forms.MenuItem()
+        Me.RtsOnMenuItem = New System.Windows.Forms.MenuItem()
+        Me.RtsOffMenuItem = New System.Windows.Forms.MenuItem()
         Me.MenuCommand54 = New System.Windows.Forms.MenuItem()
         Me.MenuCommand41 = New System.Windows.Forms.MenuItem()
         Me.ButtonSlot45 = New System.Windows.Forms.Button()
         Me.ButtonSlot46 = New System.Windows.Forms.Button()
         Me.LabelSlot44 = New System.Windows.Forms.Label()
-        Me.LabelSlot47 = New System.Windows.Forms.Label()
+        Me.StatusCaptionLabel = New System.Windows.Forms.Label()
         Me.LabelSlot48 = New System.Windows.Forms.Label()
-        Me.ComboBoxSlot49 = New System.Windows.Forms.ComboBox()
-        Me.TextBoxSlot53 = New System.Windows.Forms.TextBox()
+        Me.EcuComboBox = New System.Windows.Forms.ComboBox()
+        Me.HexRequestTextBox = New System.Windows.Forms.TextBox()
         Me.TextBoxSlot54 = New System.Windows.Forms.TextBox()
         Me.LabelSlot55 = New System.Windows.Forms.Label()
         Me.LabelSlot56 = New System.Windows.Forms.Label()
         Me.CheckBoxSlot57 = New System.Windows.Forms.CheckBox()
-        Me.TextBoxSlot64 = New System.Windows.Forms.TextBox()
-        Me.InputBox02 = New System.Windows.Forms.TextBox()
-        Me.ActionButton03 = New System.Windows.Forms.Button()
+        Me.TroubleCodeTextBox = New System.Windows.Forms.TextBox()
+        Me.MessageTextBox = New System.Windows.Forms.TextBox()
+        Me.SendMessageButton = New System.Windows.Forms.Button()
         Me.RowContextMenu = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.StripEntry01 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.StripEntry02 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.StripEntry03 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItemSlot21 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItemSlot22 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripSeparatorSlot23 = New System.Windows.Forms.ToolStripSeparator()
+        Me.EditRowMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MoveRowUpMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MoveRowDownMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ProfilesMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DefaultProfileMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ProfileListSeparator = New System.Windows.Forms.ToolStripSeparator()
         Me.ToolStripMenuItemSlot24 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItemSlot25 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.StripEntry04 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DeleteProfileMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SelectAllRowsMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RunButton = New System.Windows.Forms.Button()
         Me.MainStatusBar = New System.Windows.Forms.StatusStrip()
         Me.StatusProgress = New System.Windows.Forms.ToolStripProgressBar()
@@ -195,29 +195,29 @@ Partial NotInheritable Class MainForm2
         Me.SecondaryStatusText = New System.Windows.Forms.ToolStripStatusLabel()
         Me.TertiaryStatusText = New System.Windows.Forms.ToolStripStatusLabel()
         Me.LabelSlot26 = New System.Windows.Forms.Label()
-        Me.CheckBoxSlot16 = New System.Windows.Forms.CheckBox()
+        Me.CustomOrderCheckBox = New System.Windows.Forms.CheckBox()
         Me.CheckBoxSlot31 = New System.Windows.Forms.CheckBox()
         Me.TextBoxSlot35 = New System.Windows.Forms.TextBox()
         Me.ButtonSlot36 = New System.Windows.Forms.Button()
         Me.DisplayOptions = New MainForm2.OptionsState()
-        Me.PictureBoxSlot65 = New System.Windows.Forms.PictureBox()
-        Me.LabelSlot39 = New System.Windows.Forms.Label()
+        Me.ProtocolPictureBox = New System.Windows.Forms.PictureBox()
+        Me.StatusColorLabel = New System.Windows.Forms.Label()
         Me.OptionsGroup.SuspendLayout()
         Me.RowContextMenu.SuspendLayout()
         Me.MainStatusBar.SuspendLayout()
         CType(Me.ResultGrid, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SecondaryStatusBar.SuspendLayout()
-        CType(Me.PictureBoxSlot65, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.ProtocolPictureBox, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'ButtonSlot42
+        'ScanButton
         '
-        Me.ButtonSlot42.Location = New System.Drawing.Point(224, 12)
-        Me.ButtonSlot42.Name = StringTable.GetString(-1388884551)
-        Me.ButtonSlot42.Size = New System.Drawing.Size(126, 47)
-        Me.ButtonSlot42.TabIndex = 0
-        Me.ButtonSlot42.Text = StringTable.GetString(-1388891821)
-        Me.HelpTip.SetToolTip(Me.ButtonSlot42, StringTable.GetString(-1388884646))
+        Me.ScanButton.Location = New System.Drawing.Point(224, 12)
+        Me.ScanButton.Name = StringTable.GetString(-1388884551)
+        Me.ScanButton.Size = New System.Drawing.Size(126, 47)
+        Me.ScanButton.TabIndex = 0
+        Me.ScanButton.Text = StringTable.GetString(-1388891821)
+        Me.HelpTip.SetToolTip(Me.ScanButton, StringTable.GetString(-1388884646))
         '
         'SearchBox
         '
@@ -238,54 +238,54 @@ Partial NotInheritable Class MainForm2
         Me.InputBox.TabIndex = 4
         Me.HelpTip.SetToolTip(Me.InputBox, StringTable.GetString(-1388884770))
         '
-        'OptionCheckBox56
+        'MutiiProtocolCheckBox
         '
-        Me.OptionCheckBox56.Location = New System.Drawing.Point(91, 93)
-        Me.OptionCheckBox56.Name = StringTable.GetString(-1388884746)
-        Me.OptionCheckBox56.Size = New System.Drawing.Size(120, 18)
-        Me.OptionCheckBox56.TabIndex = 8
-        Me.OptionCheckBox56.Text = StringTable.GetString(-1388884743)
-        Me.HelpTip.SetToolTip(Me.OptionCheckBox56, StringTable.GetString(-1388884847))
-        Me.OptionCheckBox56.UseCompatibleTextRendering = True
+        Me.MutiiProtocolCheckBox.Location = New System.Drawing.Point(91, 93)
+        Me.MutiiProtocolCheckBox.Name = StringTable.GetString(-1388884746)
+        Me.MutiiProtocolCheckBox.Size = New System.Drawing.Size(120, 18)
+        Me.MutiiProtocolCheckBox.TabIndex = 8
+        Me.MutiiProtocolCheckBox.Text = StringTable.GetString(-1388884743)
+        Me.HelpTip.SetToolTip(Me.MutiiProtocolCheckBox, StringTable.GetString(-1388884847))
+        Me.MutiiProtocolCheckBox.UseCompatibleTextRendering = True
         '
-        'OptionCheckBox55
+        'DsmProtocolCheckBox
         '
-        Me.OptionCheckBox55.Location = New System.Drawing.Point(91, 111)
-        Me.OptionCheckBox55.Name = StringTable.GetString(-1388884830)
-        Me.OptionCheckBox55.Size = New System.Drawing.Size(123, 18)
-        Me.OptionCheckBox55.TabIndex = 7
-        Me.OptionCheckBox55.Text = StringTable.GetString(-1388884908)
-        Me.HelpTip.SetToolTip(Me.OptionCheckBox55, StringTable.GetString(-1388884918))
+        Me.DsmProtocolCheckBox.Location = New System.Drawing.Point(91, 111)
+        Me.DsmProtocolCheckBox.Name = StringTable.GetString(-1388884830)
+        Me.DsmProtocolCheckBox.Size = New System.Drawing.Size(123, 18)
+        Me.DsmProtocolCheckBox.TabIndex = 7
+        Me.DsmProtocolCheckBox.Text = StringTable.GetString(-1388884908)
+        Me.HelpTip.SetToolTip(Me.DsmProtocolCheckBox, StringTable.GetString(-1388884918))
         '
-        'OptionCheckBox57
+        'ObdiiProtocolCheckBox
         '
-        Me.OptionCheckBox57.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.OptionCheckBox57.Location = New System.Drawing.Point(6, 93)
-        Me.OptionCheckBox57.Name = StringTable.GetString(-1388884930)
-        Me.OptionCheckBox57.Size = New System.Drawing.Size(94, 18)
-        Me.OptionCheckBox57.TabIndex = 9
-        Me.OptionCheckBox57.Text = StringTable.GetString(-1388884959)
-        Me.HelpTip.SetToolTip(Me.OptionCheckBox57, StringTable.GetString(-1388884001))
+        Me.ObdiiProtocolCheckBox.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.ObdiiProtocolCheckBox.Location = New System.Drawing.Point(6, 93)
+        Me.ObdiiProtocolCheckBox.Name = StringTable.GetString(-1388884930)
+        Me.ObdiiProtocolCheckBox.Size = New System.Drawing.Size(94, 18)
+        Me.ObdiiProtocolCheckBox.TabIndex = 9
+        Me.ObdiiProtocolCheckBox.Text = StringTable.GetString(-1388884959)
+        Me.HelpTip.SetToolTip(Me.ObdiiProtocolCheckBox, StringTable.GetString(-1388884001))
         '
-        'OptionCheckBox58
+        'SsmProtocolCheckBox
         '
-        Me.OptionCheckBox58.Location = New System.Drawing.Point(6, 111)
-        Me.OptionCheckBox58.Name = StringTable.GetString(-1388883985)
-        Me.OptionCheckBox58.Size = New System.Drawing.Size(80, 18)
-        Me.OptionCheckBox58.TabIndex = 10
-        Me.OptionCheckBox58.Text = StringTable.GetString(-1388884080)
-        Me.HelpTip.SetToolTip(Me.OptionCheckBox58, StringTable.GetString(-1388884082))
+        Me.SsmProtocolCheckBox.Location = New System.Drawing.Point(6, 111)
+        Me.SsmProtocolCheckBox.Name = StringTable.GetString(-1388883985)
+        Me.SsmProtocolCheckBox.Size = New System.Drawing.Size(80, 18)
+        Me.SsmProtocolCheckBox.TabIndex = 10
+        Me.SsmProtocolCheckBox.Text = StringTable.GetString(-1388884080)
+        Me.HelpTip.SetToolTip(Me.SsmProtocolCheckBox, StringTable.GetString(-1388884082))
         '
-        'OptionCheckBox59
+        'NissanProtocolCheckBox
         '
-        Me.OptionCheckBox59.ForeColor = System.Drawing.SystemColors.ButtonShadow
-        Me.OptionCheckBox59.Location = New System.Drawing.Point(464, 19)
-        Me.OptionCheckBox59.Name = StringTable.GetString(-1388884262)
-        Me.OptionCheckBox59.Size = New System.Drawing.Size(66, 18)
-        Me.OptionCheckBox59.TabIndex = 12
-        Me.OptionCheckBox59.Text = StringTable.GetString(-1388884278)
-        Me.HelpTip.SetToolTip(Me.OptionCheckBox59, StringTable.GetString(-1388884225))
-        Me.OptionCheckBox59.Visible = False
+        Me.NissanProtocolCheckBox.ForeColor = System.Drawing.SystemColors.ButtonShadow
+        Me.NissanProtocolCheckBox.Location = New System.Drawing.Point(464, 19)
+        Me.NissanProtocolCheckBox.Name = StringTable.GetString(-1388884262)
+        Me.NissanProtocolCheckBox.Size = New System.Drawing.Size(66, 18)
+        Me.NissanProtocolCheckBox.TabIndex = 12
+        Me.NissanProtocolCheckBox.Text = StringTable.GetString(-1388884278)
+        Me.HelpTip.SetToolTip(Me.NissanProtocolCheckBox, StringTable.GetString(-1388884225))
+        Me.NissanProtocolCheckBox.Visible = False
         '
         'ExportCheckBox
         '
@@ -308,14 +308,14 @@ Partial NotInheritable Class MainForm2
         Me.HelpTip.SetToolTip(Me.OptionCheckBox60, StringTable.GetString(-1388884426))
         Me.OptionCheckBox60.UseCompatibleTextRendering = True
         '
-        'CheckBoxSlot12
+        'CanProtocolCheckBox
         '
-        Me.CheckBoxSlot12.Location = New System.Drawing.Point(91, 129)
-        Me.CheckBoxSlot12.Name = StringTable.GetString(-1388858941)
-        Me.CheckBoxSlot12.Size = New System.Drawing.Size(118, 18)
-        Me.CheckBoxSlot12.TabIndex = 17
-        Me.CheckBoxSlot12.Text = StringTable.GetString(-1388858892)
-        Me.HelpTip.SetToolTip(Me.CheckBoxSlot12, StringTable.GetString(-1388858897))
+        Me.CanProtocolCheckBox.Location = New System.Drawing.Point(91, 129)
+        Me.CanProtocolCheckBox.Name = StringTable.GetString(-1388858941)
+        Me.CanProtocolCheckBox.Size = New System.Drawing.Size(118, 18)
+        Me.CanProtocolCheckBox.TabIndex = 17
+        Me.CanProtocolCheckBox.Text = StringTable.GetString(-1388858892)
+        Me.HelpTip.SetToolTip(Me.CanProtocolCheckBox, StringTable.GetString(-1388858897))
         '
         'FilterBox
         '
@@ -338,65 +338,65 @@ Partial NotInheritable Class MainForm2
         Me.CountLabel.Text = StringTable.GetString(-1388859025)
         Me.HelpTip.SetToolTip(Me.CountLabel, StringTable.GetString(-1388858969))
         '
-        'ActionButton05
+        'LoadPlaybackButton
         '
-        Me.ActionButton05.Location = New System.Drawing.Point(224, 60)
-        Me.ActionButton05.Name = StringTable.GetString(-1388859129)
-        Me.ActionButton05.Size = New System.Drawing.Size(126, 50)
-        Me.ActionButton05.TabIndex = 1
-        Me.ActionButton05.Tag = StringTable.GetString(-1388889634)
-        Me.ActionButton05.Text = StringTable.GetString(-1388859080)
-        Me.HelpTip.SetToolTip(Me.ActionButton05, StringTable.GetString(-1388859168))
+        Me.LoadPlaybackButton.Location = New System.Drawing.Point(224, 60)
+        Me.LoadPlaybackButton.Name = StringTable.GetString(-1388859129)
+        Me.LoadPlaybackButton.Size = New System.Drawing.Size(126, 50)
+        Me.LoadPlaybackButton.TabIndex = 1
+        Me.LoadPlaybackButton.Tag = StringTable.GetString(-1388889634)
+        Me.LoadPlaybackButton.Text = StringTable.GetString(-1388859080)
+        Me.HelpTip.SetToolTip(Me.LoadPlaybackButton, StringTable.GetString(-1388859168))
         '
-        'ComboBoxSlot11
+        'TroubleCodeEcuComboBox
         '
-        Me.ComboBoxSlot11.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ComboBoxSlot11.Items.AddRange(New Object() {"", StringTable.GetString(-1388859227), StringTable.GetString(-1388859274), StringTable.GetString(-1388859364), StringTable.GetString(-1388859347), StringTable.GetString(-1388858374), StringTable.GetString(-1388858484), StringTable.GetString(-1388858531), StringTable.GetString(-1388858515), StringTable.GetString(-1388858563)})
-        Me.ComboBoxSlot11.Location = New System.Drawing.Point(511, 460)
-        Me.ComboBoxSlot11.MaxDropDownItems = 50
-        Me.ComboBoxSlot11.Name = StringTable.GetString(-1388858664)
-        Me.ComboBoxSlot11.Size = New System.Drawing.Size(234, 21)
-        Me.ComboBoxSlot11.TabIndex = 66
-        Me.HelpTip.SetToolTip(Me.ComboBoxSlot11, StringTable.GetString(-1388858675))
+        Me.TroubleCodeEcuComboBox.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TroubleCodeEcuComboBox.Items.AddRange(New Object() {"", StringTable.GetString(-1388859227), StringTable.GetString(-1388859274), StringTable.GetString(-1388859364), StringTable.GetString(-1388859347), StringTable.GetString(-1388858374), StringTable.GetString(-1388858484), StringTable.GetString(-1388858531), StringTable.GetString(-1388858515), StringTable.GetString(-1388858563)})
+        Me.TroubleCodeEcuComboBox.Location = New System.Drawing.Point(511, 460)
+        Me.TroubleCodeEcuComboBox.MaxDropDownItems = 50
+        Me.TroubleCodeEcuComboBox.Name = StringTable.GetString(-1388858664)
+        Me.TroubleCodeEcuComboBox.Size = New System.Drawing.Size(234, 21)
+        Me.TroubleCodeEcuComboBox.TabIndex = 66
+        Me.HelpTip.SetToolTip(Me.TroubleCodeEcuComboBox, StringTable.GetString(-1388858675))
         '
-        'RadioButtonSlot8
+        'PassThruRadioButton
         '
-        Me.RadioButtonSlot8.Location = New System.Drawing.Point(6, 52)
-        Me.RadioButtonSlot8.Name = StringTable.GetString(-1388858784)
-        Me.RadioButtonSlot8.Size = New System.Drawing.Size(188, 22)
-        Me.RadioButtonSlot8.TabIndex = 16
-        Me.RadioButtonSlot8.Text = StringTable.GetString(-1388858861)
-        Me.HelpTip.SetToolTip(Me.RadioButtonSlot8, StringTable.GetString(-1388858817))
+        Me.PassThruRadioButton.Location = New System.Drawing.Point(6, 52)
+        Me.PassThruRadioButton.Name = StringTable.GetString(-1388858784)
+        Me.PassThruRadioButton.Size = New System.Drawing.Size(188, 22)
+        Me.PassThruRadioButton.TabIndex = 16
+        Me.PassThruRadioButton.Text = StringTable.GetString(-1388858861)
+        Me.HelpTip.SetToolTip(Me.PassThruRadioButton, StringTable.GetString(-1388858817))
         '
-        'RadioButtonSlot50
+        'UsbDirectRadioButton
         '
-        Me.RadioButtonSlot50.Location = New System.Drawing.Point(6, 33)
-        Me.RadioButtonSlot50.Name = StringTable.GetString(-1388857886)
-        Me.RadioButtonSlot50.Size = New System.Drawing.Size(195, 24)
-        Me.RadioButtonSlot50.TabIndex = 2
-        Me.RadioButtonSlot50.TabStop = True
-        Me.RadioButtonSlot50.Text = StringTable.GetString(-1388857964)
-        Me.HelpTip.SetToolTip(Me.RadioButtonSlot50, StringTable.GetString(-1388857935))
+        Me.UsbDirectRadioButton.Location = New System.Drawing.Point(6, 33)
+        Me.UsbDirectRadioButton.Name = StringTable.GetString(-1388857886)
+        Me.UsbDirectRadioButton.Size = New System.Drawing.Size(195, 24)
+        Me.UsbDirectRadioButton.TabIndex = 2
+        Me.UsbDirectRadioButton.TabStop = True
+        Me.UsbDirectRadioButton.Text = StringTable.GetString(-1388857964)
+        Me.HelpTip.SetToolTip(Me.UsbDirectRadioButton, StringTable.GetString(-1388857935))
         '
-        'CheckBoxSlot38
+        'ObdiProtocolCheckBox
         '
-        Me.CheckBoxSlot38.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CheckBoxSlot38.Location = New System.Drawing.Point(6, 147)
-        Me.CheckBoxSlot38.Name = StringTable.GetString(-1388858087)
-        Me.CheckBoxSlot38.Size = New System.Drawing.Size(54, 18)
-        Me.CheckBoxSlot38.TabIndex = 19
-        Me.CheckBoxSlot38.Text = StringTable.GetString(-1388858101)
-        Me.HelpTip.SetToolTip(Me.CheckBoxSlot38, StringTable.GetString(-1388884396))
-        Me.CheckBoxSlot38.Visible = False
+        Me.ObdiProtocolCheckBox.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.ObdiProtocolCheckBox.Location = New System.Drawing.Point(6, 147)
+        Me.ObdiProtocolCheckBox.Name = StringTable.GetString(-1388858087)
+        Me.ObdiProtocolCheckBox.Size = New System.Drawing.Size(54, 18)
+        Me.ObdiProtocolCheckBox.TabIndex = 19
+        Me.ObdiProtocolCheckBox.Text = StringTable.GetString(-1388858101)
+        Me.HelpTip.SetToolTip(Me.ObdiProtocolCheckBox, StringTable.GetString(-1388884396))
+        Me.ObdiProtocolCheckBox.Visible = False
         '
-        'CheckBoxSlot15
+        'ChryslerProtocolCheckBox
         '
-        Me.CheckBoxSlot15.Location = New System.Drawing.Point(91, 146)
-        Me.CheckBoxSlot15.Name = StringTable.GetString(-1388858050)
-        Me.CheckBoxSlot15.Size = New System.Drawing.Size(119, 21)
-        Me.CheckBoxSlot15.TabIndex = 18
-        Me.CheckBoxSlot15.Text = StringTable.GetString(-1388858066)
-        Me.CheckBoxSlot15.Visible = False
+        Me.ChryslerProtocolCheckBox.Location = New System.Drawing.Point(91, 146)
+        Me.ChryslerProtocolCheckBox.Name = StringTable.GetString(-1388858050)
+        Me.ChryslerProtocolCheckBox.Size = New System.Drawing.Size(119, 21)
+        Me.ChryslerProtocolCheckBox.TabIndex = 18
+        Me.ChryslerProtocolCheckBox.Text = StringTable.GetString(-1388858066)
+        Me.ChryslerProtocolCheckBox.Visible = False
         '
         'HintLabel
         '
@@ -426,22 +426,22 @@ Partial NotInheritable Class MainForm2
         '
         'OptionsGroup
         '
-        Me.OptionsGroup.Controls.Add(Me.CheckBoxSlot38)
-        Me.OptionsGroup.Controls.Add(Me.CheckBoxSlot12)
+        Me.OptionsGroup.Controls.Add(Me.ObdiProtocolCheckBox)
+        Me.OptionsGroup.Controls.Add(Me.CanProtocolCheckBox)
         Me.OptionsGroup.Controls.Add(Me.ExportCheckBox)
-        Me.OptionsGroup.Controls.Add(Me.OptionCheckBox55)
+        Me.OptionsGroup.Controls.Add(Me.DsmProtocolCheckBox)
         Me.OptionsGroup.Controls.Add(Me.OptionCheckBox60)
-        Me.OptionsGroup.Controls.Add(Me.OptionCheckBox56)
+        Me.OptionsGroup.Controls.Add(Me.MutiiProtocolCheckBox)
         Me.OptionsGroup.Controls.Add(Me.SearchBox)
         Me.OptionsGroup.Controls.Add(Me.InputBox)
         Me.OptionsGroup.Controls.Add(Me.HintLabel)
         Me.OptionsGroup.Controls.Add(Me.TitleLabel)
-        Me.OptionsGroup.Controls.Add(Me.RadioButtonSlot8)
+        Me.OptionsGroup.Controls.Add(Me.PassThruRadioButton)
         Me.OptionsGroup.Controls.Add(Me.AltRadio)
-        Me.OptionsGroup.Controls.Add(Me.OptionCheckBox58)
-        Me.OptionsGroup.Controls.Add(Me.OptionCheckBox57)
-        Me.OptionsGroup.Controls.Add(Me.RadioButtonSlot50)
-        Me.OptionsGroup.Controls.Add(Me.CheckBoxSlot15)
+        Me.OptionsGroup.Controls.Add(Me.SsmProtocolCheckBox)
+        Me.OptionsGroup.Controls.Add(Me.ObdiiProtocolCheckBox)
+        Me.OptionsGroup.Controls.Add(Me.UsbDirectRadioButton)
+        Me.OptionsGroup.Controls.Add(Me.ChryslerProtocolCheckBox)
         Me.OptionsGroup.Location = New System.Drawing.Point(6, 4)
         Me.OptionsGroup.Name = StringTable.GetString(-1388901004)
         Me.OptionsGroup.Size = New System.Drawing.Size(215, 190)
@@ -458,14 +458,14 @@ Partial NotInheritable Class MainForm2
         Me.AltRadio.Text = StringTable.GetString(-1388858282)
         Me.AltRadio.Visible = False
         '
-        'ListBoxSlot40
+        'AlarmListBox
         '
-        Me.ListBoxSlot40.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ListBoxSlot40.Location = New System.Drawing.Point(413, 141)
-        Me.ListBoxSlot40.Name = StringTable.GetString(-1388858291)
-        Me.ListBoxSlot40.Size = New System.Drawing.Size(42, 17)
-        Me.ListBoxSlot40.TabIndex = 9
-        Me.ListBoxSlot40.Visible = False
+        Me.AlarmListBox.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.AlarmListBox.Location = New System.Drawing.Point(413, 141)
+        Me.AlarmListBox.Name = StringTable.GetString(-1388858291)
+        Me.AlarmListBox.Size = New System.Drawing.Size(42, 17)
+        Me.AlarmListBox.TabIndex = 9
+        Me.AlarmListBox.Visible = False
         '
         'LabelSlot52
         '
@@ -476,14 +476,14 @@ Partial NotInheritable Class MainForm2
         Me.LabelSlot52.TabIndex = 17
         Me.LabelSlot52.Text = StringTable.GetString(-1388858261)
         '
-        'TextBoxSlot41
+        'ReadRateTextBox
         '
-        Me.TextBoxSlot41.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBoxSlot41.Location = New System.Drawing.Point(512, 153)
-        Me.TextBoxSlot41.Multiline = True
-        Me.TextBoxSlot41.Name = StringTable.GetString(-1388883303)
-        Me.TextBoxSlot41.Size = New System.Drawing.Size(233, 136)
-        Me.TextBoxSlot41.TabIndex = 10
+        Me.ReadRateTextBox.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ReadRateTextBox.Location = New System.Drawing.Point(512, 153)
+        Me.ReadRateTextBox.Multiline = True
+        Me.ReadRateTextBox.Name = StringTable.GetString(-1388883303)
+        Me.ReadRateTextBox.Size = New System.Drawing.Size(233, 136)
+        Me.ReadRateTextBox.TabIndex = 10
         '
         'LabelSlot51
         '
@@ -494,46 +494,46 @@ Partial NotInheritable Class MainForm2
         Me.LabelSlot51.TabIndex = 35
         Me.LabelSlot51.Text = StringTable.GetString(-1388858318)
         '
-        'MainMenuSlot43
+        'AppMainMenu
         '
-        Me.MainMenuSlot43.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuCommand15, Me.MenuCommand21, Me.MenuCommand48, Me.MenuNode02, Me.MenuCommand16, Me.MenuItemSlot9, Me.MenuEntry18, Me.MenuCommand24, Me.MenuCommand23, Me.MenuEntry38, Me.MenuCommand22})
+        Me.AppMainMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.FileMenuItem, Me.ScanOptionsMenuItem, Me.ChartsMenuItem, Me.MenuNode02, Me.WindowMenuItem, Me.MenuItemSlot9, Me.MenuEntry18, Me.InterfaceMenuItem, Me.ToolsMenuItem, Me.HelpMenuItem, Me.RtsLineMenuItem})
         '
-        'MenuCommand15
+        'FileMenuItem
         '
-        Me.MenuCommand15.Index = 0
-        Me.MenuCommand15.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemSlot62, Me.MenuItemSlot66, Me.MenuEntry29, Me.MenuNode01, Me.MenuItemSlot63})
-        Me.MenuCommand15.Text = StringTable.GetString(-1388887210)
+        Me.FileMenuItem.Index = 0
+        Me.FileMenuItem.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.OpenSessionMenuItem, Me.SaveSessionMenuItem, Me.SaveSessionAsMenuItem, Me.MenuNode01, Me.ExitMenuItem})
+        Me.FileMenuItem.Text = StringTable.GetString(-1388887210)
         '
-        'MenuItemSlot62
+        'OpenSessionMenuItem
         '
-        Me.MenuItemSlot62.Index = 0
-        Me.MenuItemSlot62.Text = StringTable.GetString(-1388858333)
+        Me.OpenSessionMenuItem.Index = 0
+        Me.OpenSessionMenuItem.Text = StringTable.GetString(-1388858333)
         '
-        'MenuItemSlot66
+        'SaveSessionMenuItem
         '
-        Me.MenuItemSlot66.Index = 1
-        Me.MenuItemSlot66.Text = StringTable.GetString(-1388857396)
+        Me.SaveSessionMenuItem.Index = 1
+        Me.SaveSessionMenuItem.Text = StringTable.GetString(-1388857396)
         '
-        'MenuEntry29
+        'SaveSessionAsMenuItem
         '
-        Me.MenuEntry29.Index = 2
-        Me.MenuEntry29.Text = StringTable.GetString(-1388857368)
+        Me.SaveSessionAsMenuItem.Index = 2
+        Me.SaveSessionAsMenuItem.Text = StringTable.GetString(-1388857368)
         '
         'MenuNode01
         '
         Me.MenuNode01.Index = 3
         Me.MenuNode01.Text = StringTable.GetString(-1388889366)
         '
-        'MenuItemSlot63
+        'ExitMenuItem
         '
-        Me.MenuItemSlot63.Index = 4
-        Me.MenuItemSlot63.Text = StringTable.GetString(-1388857423)
+        Me.ExitMenuItem.Index = 4
+        Me.ExitMenuItem.Text = StringTable.GetString(-1388857423)
         '
-        'MenuCommand21
+        'ScanOptionsMenuItem
         '
-        Me.MenuCommand21.Index = 1
-        Me.MenuCommand21.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuCommand42, Me.MenuEntry13, Me.MenuEntry14, Me.MenuCommand46, Me.MenuEntry03, Me.MenuCommand04, Me.MenuCommand47, Me.MenuItemSlot60, Me.MenuItemSlot19, Me.MenuCommand26, Me.MenuItemSlot68, Me.MenuEntry36, Me.MenuItemSlot18, Me.MenuItemSlot33, Me.MenuItemSlot59, Me.MenuEntry17, Me.MenuItemSlot67, Me.MenuItemSlot61, Me.MenuEntry37, Me.MenuCommand27, Me.MenuCommand40, Me.MenuEntry32, Me.MenuEntry16, Me.MenuCommand35, Me.MenuCommand49, Me.MenuEntry04, Me.MenuCommand39, Me.MenuCommand37, Me.MenuCommand38, Me.MenuEntry05, Me.MenuEntry02, Me.MenuItemSlot37})
-        Me.MenuCommand21.Text = StringTable.GetString(-1388857435)
+        Me.ScanOptionsMenuItem.Index = 1
+        Me.ScanOptionsMenuItem.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuCommand42, Me.MenuEntry13, Me.MenuEntry14, Me.MenuCommand46, Me.InlineScanMenuItem, Me.MenuCommand04, Me.MenuCommand47, Me.MenuItemSlot60, Me.MenuItemSlot19, Me.MenuCommand26, Me.MenuItemSlot68, Me.RawDataLogMenuItem, Me.MenuItemSlot18, Me.MenuItemSlot33, Me.LogToFileMenuItem, Me.MenuEntry17, Me.LiveGridValuesMenuItem, Me.MenuItemSlot61, Me.MenuEntry37, Me.MenuCommand27, Me.AutoReconnectMenuItem, Me.MenuEntry32, Me.BaudFallbackMenuItem, Me.MenuCommand35, Me.PlaySoundsMenuItem, Me.MenuEntry04, Me.MenuCommand39, Me.AdvancedModeMenuItem, Me.StandardModeMenuItem, Me.MenuEntry05, Me.MenuEntry02, Me.MenuItemSlot37})
+        Me.ScanOptionsMenuItem.Text = StringTable.GetString(-1388857435)
         '
         'MenuCommand42
         '
@@ -572,11 +572,11 @@ Partial NotInheritable Class MainForm2
         Me.MenuCommand46.Index = 3
         Me.MenuCommand46.Text = StringTable.GetString(-1388889366)
         '
-        'MenuEntry03
+        'InlineScanMenuItem
         '
-        Me.MenuEntry03.Index = 4
-        Me.MenuEntry03.Text = StringTable.GetString(-1388857846)
-        Me.MenuEntry03.Visible = False
+        Me.InlineScanMenuItem.Index = 4
+        Me.InlineScanMenuItem.Text = StringTable.GetString(-1388857846)
+        Me.InlineScanMenuItem.Visible = False
         '
         'MenuCommand04
         '
@@ -612,10 +612,10 @@ Partial NotInheritable Class MainForm2
         Me.MenuItemSlot68.Text = StringTable.GetString(-1388857061)
         Me.MenuItemSlot68.Visible = False
         '
-        'MenuEntry36
+        'RawDataLogMenuItem
         '
-        Me.MenuEntry36.Index = 11
-        Me.MenuEntry36.Text = StringTable.GetString(-1388857040)
+        Me.RawDataLogMenuItem.Index = 11
+        Me.RawDataLogMenuItem.Text = StringTable.GetString(-1388857040)
         '
         'MenuItemSlot18
         '
@@ -627,11 +627,11 @@ Partial NotInheritable Class MainForm2
         Me.MenuItemSlot33.Index = 13
         Me.MenuItemSlot33.Text = StringTable.GetString(-1388889366)
         '
-        'MenuItemSlot59
+        'LogToFileMenuItem
         '
-        Me.MenuItemSlot59.Checked = True
-        Me.MenuItemSlot59.Index = 14
-        Me.MenuItemSlot59.Text = StringTable.GetString(-1388887821)
+        Me.LogToFileMenuItem.Checked = True
+        Me.LogToFileMenuItem.Index = 14
+        Me.LogToFileMenuItem.Text = StringTable.GetString(-1388887821)
         '
         'MenuEntry17
         '
@@ -639,11 +639,11 @@ Partial NotInheritable Class MainForm2
         Me.MenuEntry17.Text = StringTable.GetString(-1388857157)
         Me.MenuEntry17.Visible = False
         '
-        'MenuItemSlot67
+        'LiveGridValuesMenuItem
         '
-        Me.MenuItemSlot67.Checked = True
-        Me.MenuItemSlot67.Index = 16
-        Me.MenuItemSlot67.Text = StringTable.GetString(-1388887829)
+        Me.LiveGridValuesMenuItem.Checked = True
+        Me.LiveGridValuesMenuItem.Index = 16
+        Me.LiveGridValuesMenuItem.Text = StringTable.GetString(-1388887829)
         '
         'MenuItemSlot61
         '
@@ -662,11 +662,11 @@ Partial NotInheritable Class MainForm2
         Me.MenuCommand27.Index = 19
         Me.MenuCommand27.Text = StringTable.GetString(-1388889366)
         '
-        'MenuCommand40
+        'AutoReconnectMenuItem
         '
-        Me.MenuCommand40.Checked = True
-        Me.MenuCommand40.Index = 20
-        Me.MenuCommand40.Text = StringTable.GetString(-1388857340)
+        Me.AutoReconnectMenuItem.Checked = True
+        Me.AutoReconnectMenuItem.Index = 20
+        Me.AutoReconnectMenuItem.Text = StringTable.GetString(-1388857340)
         '
         'MenuEntry32
         '
@@ -674,21 +674,21 @@ Partial NotInheritable Class MainForm2
         Me.MenuEntry32.Index = 21
         Me.MenuEntry32.Text = StringTable.GetString(-1388857305)
         '
-        'MenuEntry16
+        'BaudFallbackMenuItem
         '
-        Me.MenuEntry16.Index = 22
-        Me.MenuEntry16.Text = StringTable.GetString(-1388856382)
-        Me.MenuEntry16.Visible = False
+        Me.BaudFallbackMenuItem.Index = 22
+        Me.BaudFallbackMenuItem.Text = StringTable.GetString(-1388856382)
+        Me.BaudFallbackMenuItem.Visible = False
         '
         'MenuCommand35
         '
         Me.MenuCommand35.Index = 23
         Me.MenuCommand35.Text = StringTable.GetString(-1388856328)
         '
-        'MenuCommand49
+        'PlaySoundsMenuItem
         '
-        Me.MenuCommand49.Index = 24
-        Me.MenuCommand49.Text = StringTable.GetString(-1388856441)
+        Me.PlaySoundsMenuItem.Index = 24
+        Me.PlaySoundsMenuItem.Text = StringTable.GetString(-1388856441)
         '
         'MenuEntry04
         '
@@ -700,16 +700,16 @@ Partial NotInheritable Class MainForm2
         Me.MenuCommand39.Index = 26
         Me.MenuCommand39.Text = StringTable.GetString(-1388889366)
         '
-        'MenuCommand37
+        'AdvancedModeMenuItem
         '
-        Me.MenuCommand37.Index = 27
-        Me.MenuCommand37.Text = StringTable.GetString(-1388856499)
+        Me.AdvancedModeMenuItem.Index = 27
+        Me.AdvancedModeMenuItem.Text = StringTable.GetString(-1388856499)
         '
-        'MenuCommand38
+        'StandardModeMenuItem
         '
-        Me.MenuCommand38.Checked = True
-        Me.MenuCommand38.Index = 28
-        Me.MenuCommand38.Text = StringTable.GetString(-1388856472)
+        Me.StandardModeMenuItem.Checked = True
+        Me.StandardModeMenuItem.Index = 28
+        Me.StandardModeMenuItem.Text = StringTable.GetString(-1388856472)
         '
         'MenuEntry05
         '
@@ -727,26 +727,26 @@ Partial NotInheritable Class MainForm2
         Me.MenuItemSlot37.Text = StringTable.GetString(-1388856627)
         Me.MenuItemSlot37.Visible = False
         '
-        'MenuCommand48
+        'ChartsMenuItem
         '
-        Me.MenuCommand48.Index = 2
-        Me.MenuCommand48.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuCommand45, Me.MenuCommand50, Me.MenuCommand51})
-        Me.MenuCommand48.Text = StringTable.GetString(-1388856647)
+        Me.ChartsMenuItem.Index = 2
+        Me.ChartsMenuItem.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.NewLiveChartMenuItem, Me.MenuCommand50, Me.LogChartMenuItem})
+        Me.ChartsMenuItem.Text = StringTable.GetString(-1388856647)
         '
-        'MenuCommand45
+        'NewLiveChartMenuItem
         '
-        Me.MenuCommand45.Index = 0
-        Me.MenuCommand45.Text = StringTable.GetString(-1388856661)
+        Me.NewLiveChartMenuItem.Index = 0
+        Me.NewLiveChartMenuItem.Text = StringTable.GetString(-1388856661)
         '
         'MenuCommand50
         '
         Me.MenuCommand50.Index = 1
         Me.MenuCommand50.Text = StringTable.GetString(-1388889366)
         '
-        'MenuCommand51
+        'LogChartMenuItem
         '
-        Me.MenuCommand51.Index = 2
-        Me.MenuCommand51.Text = StringTable.GetString(-1388856764)
+        Me.LogChartMenuItem.Index = 2
+        Me.LogChartMenuItem.Text = StringTable.GetString(-1388856764)
         '
         'MenuNode02
         '
@@ -824,52 +824,52 @@ Partial NotInheritable Class MainForm2
         Me.MenuEntry20.Text = StringTable.GetString(-1388856153)
         Me.MenuEntry20.Visible = False
         '
-        'MenuCommand16
+        'WindowMenuItem
         '
-        Me.MenuCommand16.Index = 4
-        Me.MenuCommand16.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemSlot58, Me.MenuCommand17, Me.MenuCommand18, Me.MenuCommand19, Me.MenuEntry28, Me.MenuEntry26})
-        Me.MenuCommand16.Text = StringTable.GetString(-1388856290)
+        Me.WindowMenuItem.Index = 4
+        Me.WindowMenuItem.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.ShowGaugeWindowsMenuItem, Me.HideGaugeWindowsMenuItem, Me.ToggleGaugeWindowsMenuItem, Me.ToggleChartWindowsMenuItem, Me.MenuEntry28, Me.MinimizeMenuItem})
+        Me.WindowMenuItem.Text = StringTable.GetString(-1388856290)
         '
-        'MenuItemSlot58
+        'ShowGaugeWindowsMenuItem
         '
-        Me.MenuItemSlot58.Index = 0
-        Me.MenuItemSlot58.Text = StringTable.GetString(-1388856265)
+        Me.ShowGaugeWindowsMenuItem.Index = 0
+        Me.ShowGaugeWindowsMenuItem.Text = StringTable.GetString(-1388856265)
         '
-        'MenuCommand17
+        'HideGaugeWindowsMenuItem
         '
-        Me.MenuCommand17.Index = 1
-        Me.MenuCommand17.Text = StringTable.GetString(-1388887622)
+        Me.HideGaugeWindowsMenuItem.Index = 1
+        Me.HideGaugeWindowsMenuItem.Text = StringTable.GetString(-1388887622)
         '
-        'MenuCommand18
+        'ToggleGaugeWindowsMenuItem
         '
-        Me.MenuCommand18.Index = 2
-        Me.MenuCommand18.Text = StringTable.GetString(-1388887719)
+        Me.ToggleGaugeWindowsMenuItem.Index = 2
+        Me.ToggleGaugeWindowsMenuItem.Text = StringTable.GetString(-1388887719)
         '
-        'MenuCommand19
+        'ToggleChartWindowsMenuItem
         '
-        Me.MenuCommand19.Index = 3
-        Me.MenuCommand19.Text = StringTable.GetString(-1388887706)
+        Me.ToggleChartWindowsMenuItem.Index = 3
+        Me.ToggleChartWindowsMenuItem.Text = StringTable.GetString(-1388887706)
         '
         'MenuEntry28
         '
         Me.MenuEntry28.Index = 4
         Me.MenuEntry28.Text = StringTable.GetString(-1388889366)
         '
-        'MenuEntry26
+        'MinimizeMenuItem
         '
-        Me.MenuEntry26.Index = 5
-        Me.MenuEntry26.Text = StringTable.GetString(-1388855337)
+        Me.MinimizeMenuItem.Index = 5
+        Me.MinimizeMenuItem.Text = StringTable.GetString(-1388855337)
         '
         'MenuItemSlot9
         '
         Me.MenuItemSlot9.Index = 5
-        Me.MenuItemSlot9.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemSlot10})
+        Me.MenuItemSlot9.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.LiveDataWindowMenuItem})
         Me.MenuItemSlot9.Text = StringTable.GetString(-1388855301)
         '
-        'MenuItemSlot10
+        'LiveDataWindowMenuItem
         '
-        Me.MenuItemSlot10.Index = 0
-        Me.MenuItemSlot10.Text = StringTable.GetString(-1388855402)
+        Me.LiveDataWindowMenuItem.Index = 0
+        Me.LiveDataWindowMenuItem.Text = StringTable.GetString(-1388855402)
         '
         'MenuEntry18
         '
@@ -888,83 +888,83 @@ Partial NotInheritable Class MainForm2
         Me.MenuItemSlot20.Text = StringTable.GetString(-1388855432)
         Me.MenuItemSlot20.Visible = False
         '
-        'MenuCommand24
+        'InterfaceMenuItem
         '
-        Me.MenuCommand24.Index = 7
-        Me.MenuCommand24.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuCommand28, Me.MenuEntry34, Me.MenuEntry30, Me.MenuEntry33, Me.MenuCommand29, Me.MenuItemSlot27, Me.MenuItemSlot29, Me.MenuCommand30, Me.MenuItemSlot30, Me.MenuItemSlot34, Me.MenuEntry35, Me.MenuEntry09, Me.MenuEntry31, Me.MenuEntry21, Me.MenuEntry23, Me.MenuItemSlot7, Me.MenuEntry10, Me.MenuCommand36})
-        Me.MenuCommand24.Text = StringTable.GetString(-1388855537)
+        Me.InterfaceMenuItem.Index = 7
+        Me.InterfaceMenuItem.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.SerialPortsMenuItem, Me.MenuEntry34, Me.StatusFrameParserMenuItem, Me.MenuEntry33, Me.TextStream9600MenuItem, Me.TextStream19200MenuItem, Me.TextStream115200MenuItem, Me.MultiFrameMenuItem, Me.ExtendedFrameMenuItem, Me.LegacyFrameMenuItem, Me.MenuEntry35, Me.NoSerialParserMenuItem, Me.MenuEntry31, Me.MenuEntry21, Me.MenuEntry23, Me.MenuItemSlot7, Me.VerboseLoggingMenuItem, Me.SerialMonitorMenuItem})
+        Me.InterfaceMenuItem.Text = StringTable.GetString(-1388855537)
         '
-        'MenuCommand28
+        'SerialPortsMenuItem
         '
-        Me.MenuCommand28.Index = 0
-        Me.MenuCommand28.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuCommand06, Me.MenuCommand07, Me.MenuCommand08, Me.MenuCommand09, Me.MenuCommand10, Me.MenuCommand11, Me.MenuCommand12, Me.MenuCommand13, Me.MenuCommand14})
-        Me.MenuCommand28.Text = StringTable.GetString(-1388855495)
+        Me.SerialPortsMenuItem.Index = 0
+        Me.SerialPortsMenuItem.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.PortChoice1MenuItem, Me.PortChoice2MenuItem, Me.PortChoice3MenuItem, Me.PortChoice4MenuItem, Me.PortChoice5MenuItem, Me.PortChoice6MenuItem, Me.PortChoice7MenuItem, Me.PortChoice8MenuItem, Me.PortChoice9MenuItem})
+        Me.SerialPortsMenuItem.Text = StringTable.GetString(-1388855495)
         '
-        'MenuCommand06
+        'PortChoice1MenuItem
         '
-        Me.MenuCommand06.Checked = True
-        Me.MenuCommand06.Index = 0
-        Me.MenuCommand06.RadioCheck = True
-        Me.MenuCommand06.Text = StringTable.GetString(-1388855614)
+        Me.PortChoice1MenuItem.Checked = True
+        Me.PortChoice1MenuItem.Index = 0
+        Me.PortChoice1MenuItem.RadioCheck = True
+        Me.PortChoice1MenuItem.Text = StringTable.GetString(-1388855614)
         '
-        'MenuCommand07
+        'PortChoice2MenuItem
         '
-        Me.MenuCommand07.Index = 1
-        Me.MenuCommand07.RadioCheck = True
-        Me.MenuCommand07.Text = StringTable.GetString(-1388855566)
+        Me.PortChoice2MenuItem.Index = 1
+        Me.PortChoice2MenuItem.RadioCheck = True
+        Me.PortChoice2MenuItem.Text = StringTable.GetString(-1388855566)
         '
-        'MenuCommand08
+        'PortChoice3MenuItem
         '
-        Me.MenuCommand08.Index = 2
-        Me.MenuCommand08.RadioCheck = True
-        Me.MenuCommand08.Text = StringTable.GetString(-1388855582)
+        Me.PortChoice3MenuItem.Index = 2
+        Me.PortChoice3MenuItem.RadioCheck = True
+        Me.PortChoice3MenuItem.Text = StringTable.GetString(-1388855582)
         '
-        'MenuCommand09
+        'PortChoice4MenuItem
         '
-        Me.MenuCommand09.Index = 3
-        Me.MenuCommand09.RadioCheck = True
-        Me.MenuCommand09.Text = StringTable.GetString(-1388855662)
+        Me.PortChoice4MenuItem.Index = 3
+        Me.PortChoice4MenuItem.RadioCheck = True
+        Me.PortChoice4MenuItem.Text = StringTable.GetString(-1388855662)
         '
-        'MenuCommand10
+        'PortChoice5MenuItem
         '
-        Me.MenuCommand10.Index = 4
-        Me.MenuCommand10.RadioCheck = True
-        Me.MenuCommand10.Text = StringTable.GetString(-1388855678)
+        Me.PortChoice5MenuItem.Index = 4
+        Me.PortChoice5MenuItem.RadioCheck = True
+        Me.PortChoice5MenuItem.Text = StringTable.GetString(-1388855678)
         '
-        'MenuCommand11
+        'PortChoice6MenuItem
         '
-        Me.MenuCommand11.Index = 5
-        Me.MenuCommand11.RadioCheck = True
-        Me.MenuCommand11.Text = StringTable.GetString(-1388855630)
+        Me.PortChoice6MenuItem.Index = 5
+        Me.PortChoice6MenuItem.RadioCheck = True
+        Me.PortChoice6MenuItem.Text = StringTable.GetString(-1388855630)
         '
-        'MenuCommand12
+        'PortChoice7MenuItem
         '
-        Me.MenuCommand12.Index = 6
-        Me.MenuCommand12.RadioCheck = True
-        Me.MenuCommand12.Text = StringTable.GetString(-1388855646)
+        Me.PortChoice7MenuItem.Index = 6
+        Me.PortChoice7MenuItem.RadioCheck = True
+        Me.PortChoice7MenuItem.Text = StringTable.GetString(-1388855646)
         '
-        'MenuCommand13
+        'PortChoice8MenuItem
         '
-        Me.MenuCommand13.Index = 7
-        Me.MenuCommand13.RadioCheck = True
-        Me.MenuCommand13.Text = StringTable.GetString(-1388855726)
+        Me.PortChoice8MenuItem.Index = 7
+        Me.PortChoice8MenuItem.RadioCheck = True
+        Me.PortChoice8MenuItem.Text = StringTable.GetString(-1388855726)
         '
-        'MenuCommand14
+        'PortChoice9MenuItem
         '
-        Me.MenuCommand14.Index = 8
-        Me.MenuCommand14.RadioCheck = True
-        Me.MenuCommand14.Text = StringTable.GetString(-1388855742)
+        Me.PortChoice9MenuItem.Index = 8
+        Me.PortChoice9MenuItem.RadioCheck = True
+        Me.PortChoice9MenuItem.Text = StringTable.GetString(-1388855742)
         '
         'MenuEntry34
         '
         Me.MenuEntry34.Index = 1
         Me.MenuEntry34.Text = StringTable.GetString(-1388889366)
         '
-        'MenuEntry30
+        'StatusFrameParserMenuItem
         '
-        Me.MenuEntry30.Index = 2
-        Me.MenuEntry30.RadioCheck = True
-        Me.MenuEntry30.Text = StringTable.GetString(-1388855694)
+        Me.StatusFrameParserMenuItem.Index = 2
+        Me.StatusFrameParserMenuItem.RadioCheck = True
+        Me.StatusFrameParserMenuItem.Text = StringTable.GetString(-1388855694)
         '
         'MenuEntry33
         '
@@ -972,41 +972,41 @@ Partial NotInheritable Class MainForm2
         Me.MenuEntry33.RadioCheck = True
         Me.MenuEntry33.Text = StringTable.GetString(-1388863024)
         '
-        'MenuCommand29
+        'TextStream9600MenuItem
         '
-        Me.MenuCommand29.Index = 4
-        Me.MenuCommand29.RadioCheck = True
-        Me.MenuCommand29.Text = StringTable.GetString(-1388863094)
+        Me.TextStream9600MenuItem.Index = 4
+        Me.TextStream9600MenuItem.RadioCheck = True
+        Me.TextStream9600MenuItem.Text = StringTable.GetString(-1388863094)
         '
-        'MenuItemSlot27
+        'TextStream19200MenuItem
         '
-        Me.MenuItemSlot27.Index = 5
-        Me.MenuItemSlot27.RadioCheck = True
-        Me.MenuItemSlot27.Text = StringTable.GetString(-1388863112)
+        Me.TextStream19200MenuItem.Index = 5
+        Me.TextStream19200MenuItem.RadioCheck = True
+        Me.TextStream19200MenuItem.Text = StringTable.GetString(-1388863112)
         '
-        'MenuItemSlot29
+        'TextStream115200MenuItem
         '
-        Me.MenuItemSlot29.Index = 6
-        Me.MenuItemSlot29.RadioCheck = True
-        Me.MenuItemSlot29.Text = StringTable.GetString(-1388863268)
+        Me.TextStream115200MenuItem.Index = 6
+        Me.TextStream115200MenuItem.RadioCheck = True
+        Me.TextStream115200MenuItem.Text = StringTable.GetString(-1388863268)
         '
-        'MenuCommand30
+        'MultiFrameMenuItem
         '
-        Me.MenuCommand30.Index = 7
-        Me.MenuCommand30.RadioCheck = True
-        Me.MenuCommand30.Text = StringTable.GetString(-1388863300)
+        Me.MultiFrameMenuItem.Index = 7
+        Me.MultiFrameMenuItem.RadioCheck = True
+        Me.MultiFrameMenuItem.Text = StringTable.GetString(-1388863300)
         '
-        'MenuItemSlot30
+        'ExtendedFrameMenuItem
         '
-        Me.MenuItemSlot30.Index = 8
-        Me.MenuItemSlot30.RadioCheck = True
-        Me.MenuItemSlot30.Text = StringTable.GetString(-1388863457)
+        Me.ExtendedFrameMenuItem.Index = 8
+        Me.ExtendedFrameMenuItem.RadioCheck = True
+        Me.ExtendedFrameMenuItem.Text = StringTable.GetString(-1388863457)
         '
-        'MenuItemSlot34
+        'LegacyFrameMenuItem
         '
-        Me.MenuItemSlot34.Index = 9
-        Me.MenuItemSlot34.RadioCheck = True
-        Me.MenuItemSlot34.Text = StringTable.GetString(-1388862494)
+        Me.LegacyFrameMenuItem.Index = 9
+        Me.LegacyFrameMenuItem.RadioCheck = True
+        Me.LegacyFrameMenuItem.Text = StringTable.GetString(-1388862494)
         '
         'MenuEntry35
         '
@@ -1014,11 +1014,11 @@ Partial NotInheritable Class MainForm2
         Me.MenuEntry35.Text = StringTable.GetString(-1388889366)
         Me.MenuEntry35.Visible = False
         '
-        'MenuEntry09
+        'NoSerialParserMenuItem
         '
-        Me.MenuEntry09.Index = 11
-        Me.MenuEntry09.Text = StringTable.GetString(-1388862583)
-        Me.MenuEntry09.Visible = False
+        Me.NoSerialParserMenuItem.Index = 11
+        Me.NoSerialParserMenuItem.Text = StringTable.GetString(-1388862583)
+        Me.NoSerialParserMenuItem.Visible = False
         '
         'MenuEntry31
         '
@@ -1042,78 +1042,78 @@ Partial NotInheritable Class MainForm2
         Me.MenuItemSlot7.Index = 15
         Me.MenuItemSlot7.Text = StringTable.GetString(-1388862784)
         '
-        'MenuEntry10
+        'VerboseLoggingMenuItem
         '
-        Me.MenuEntry10.Index = 16
-        Me.MenuEntry10.Text = StringTable.GetString(-1388862749)
-        Me.MenuEntry10.Visible = False
+        Me.VerboseLoggingMenuItem.Index = 16
+        Me.VerboseLoggingMenuItem.Text = StringTable.GetString(-1388862749)
+        Me.VerboseLoggingMenuItem.Visible = False
         '
-        'MenuCommand36
+        'SerialMonitorMenuItem
         '
-        Me.MenuCommand36.Index = 17
-        Me.MenuCommand36.Text = StringTable.GetString(-1388862793)
+        Me.SerialMonitorMenuItem.Index = 17
+        Me.SerialMonitorMenuItem.Text = StringTable.GetString(-1388862793)
         '
-        'MenuCommand23
+        'ToolsMenuItem
         '
-        Me.MenuCommand23.Index = 8
-        Me.MenuCommand23.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuEntry06, Me.MenuEntry07, Me.MenuCommand31, Me.MenuCommand32, Me.MenuCommand33, Me.MenuCommand34, Me.MenuEntry25})
-        Me.MenuCommand23.Text = StringTable.GetString(-1388862910)
+        Me.ToolsMenuItem.Index = 8
+        Me.ToolsMenuItem.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.OptionsMenuItem, Me.MenuEntry07, Me.ToolWindowMenuItem, Me.OpenDataChartMenuItem, Me.XmlGridEditorMenuItem, Me.NewRowMenuItem, Me.GraphPanelMenuItem})
+        Me.ToolsMenuItem.Text = StringTable.GetString(-1388862910)
         '
-        'MenuEntry06
+        'OptionsMenuItem
         '
-        Me.MenuEntry06.Index = 0
-        Me.MenuEntry06.Text = StringTable.GetString(-1388862862)
+        Me.OptionsMenuItem.Index = 0
+        Me.OptionsMenuItem.Text = StringTable.GetString(-1388862862)
         '
         'MenuEntry07
         '
         Me.MenuEntry07.Index = 1
         Me.MenuEntry07.Text = StringTable.GetString(-1388889366)
         '
-        'MenuCommand31
+        'ToolWindowMenuItem
         '
-        Me.MenuCommand31.Index = 2
-        Me.MenuCommand31.Text = StringTable.GetString(-1388862974)
+        Me.ToolWindowMenuItem.Index = 2
+        Me.ToolWindowMenuItem.Text = StringTable.GetString(-1388862974)
         '
-        'MenuCommand32
+        'OpenDataChartMenuItem
         '
-        Me.MenuCommand32.Index = 3
-        Me.MenuCommand32.Text = StringTable.GetString(-1388857368)
+        Me.OpenDataChartMenuItem.Index = 3
+        Me.OpenDataChartMenuItem.Text = StringTable.GetString(-1388857368)
         '
-        'MenuCommand33
+        'XmlGridEditorMenuItem
         '
-        Me.MenuCommand33.Index = 4
-        Me.MenuCommand33.Text = StringTable.GetString(-1388862935)
+        Me.XmlGridEditorMenuItem.Index = 4
+        Me.XmlGridEditorMenuItem.Text = StringTable.GetString(-1388862935)
         '
-        'MenuCommand34
+        'NewRowMenuItem
         '
-        Me.MenuCommand34.Index = 5
-        Me.MenuCommand34.Text = StringTable.GetString(-1388861967)
+        Me.NewRowMenuItem.Index = 5
+        Me.NewRowMenuItem.Text = StringTable.GetString(-1388861967)
         '
-        'MenuEntry25
+        'GraphPanelMenuItem
         '
-        Me.MenuEntry25.Index = 6
-        Me.MenuEntry25.Text = StringTable.GetString(-1388862055)
+        Me.GraphPanelMenuItem.Index = 6
+        Me.GraphPanelMenuItem.Text = StringTable.GetString(-1388862055)
         '
-        'MenuEntry38
+        'HelpMenuItem
         '
-        Me.MenuEntry38.Index = 9
-        Me.MenuEntry38.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemSlot1, Me.MenuItemSlot32, Me.MenuItemSlot5, Me.MenuItemSlot2, Me.MenuItemSlot3, Me.MenuItemSlot6, Me.MenuItemSlot4})
-        Me.MenuEntry38.Text = StringTable.GetString(-1388886704)
+        Me.HelpMenuItem.Index = 9
+        Me.HelpMenuItem.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.WebsiteMenuItem, Me.MenuItemSlot32, Me.VideoWorkspaceMenuItem, Me.MenuItemSlot2, Me.MenuItemSlot3, Me.MenuItemSlot6, Me.MenuItemSlot4})
+        Me.HelpMenuItem.Text = StringTable.GetString(-1388886704)
         '
-        'MenuItemSlot1
+        'WebsiteMenuItem
         '
-        Me.MenuItemSlot1.Index = 0
-        Me.MenuItemSlot1.Text = StringTable.GetString(-1388862022)
+        Me.WebsiteMenuItem.Index = 0
+        Me.WebsiteMenuItem.Text = StringTable.GetString(-1388862022)
         '
         'MenuItemSlot32
         '
         Me.MenuItemSlot32.Index = 1
         Me.MenuItemSlot32.Text = StringTable.GetString(-1388862123)
         '
-        'MenuItemSlot5
+        'VideoWorkspaceMenuItem
         '
-        Me.MenuItemSlot5.Index = 2
-        Me.MenuItemSlot5.Text = StringTable.GetString(-1388862131)
+        Me.VideoWorkspaceMenuItem.Index = 2
+        Me.VideoWorkspaceMenuItem.Text = StringTable.GetString(-1388862131)
         '
         'MenuItemSlot2
         '
@@ -1139,29 +1139,29 @@ Partial NotInheritable Class MainForm2
         Me.MenuItemSlot4.Text = StringTable.GetString(-1388889366)
         Me.MenuItemSlot4.Visible = False
         '
-        'MenuCommand22
+        'RtsLineMenuItem
         '
-        Me.MenuCommand22.Index = 10
-        Me.MenuCommand22.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuNode03, Me.MenuEntry12, Me.MenuEntry01, Me.MenuCommand54})
-        Me.MenuCommand22.Text = StringTable.GetString(-1388862167)
-        Me.MenuCommand22.Visible = False
+        Me.RtsLineMenuItem.Index = 10
+        Me.RtsLineMenuItem.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuNode03, Me.RtsOnMenuItem, Me.RtsOffMenuItem, Me.MenuCommand54})
+        Me.RtsLineMenuItem.Text = StringTable.GetString(-1388862167)
+        Me.RtsLineMenuItem.Visible = False
         '
         'MenuNode03
         '
         Me.MenuNode03.Index = 0
         Me.MenuNode03.Text = StringTable.GetString(-1388862247)
         '
-        'MenuEntry12
+        'RtsOnMenuItem
         '
-        Me.MenuEntry12.Enabled = False
-        Me.MenuEntry12.Index = 1
-        Me.MenuEntry12.Text = StringTable.GetString(-1388862239)
+        Me.RtsOnMenuItem.Enabled = False
+        Me.RtsOnMenuItem.Index = 1
+        Me.RtsOnMenuItem.Text = StringTable.GetString(-1388862239)
         '
-        'MenuEntry01
+        'RtsOffMenuItem
         '
-        Me.MenuEntry01.Enabled = False
-        Me.MenuEntry01.Index = 2
-        Me.MenuEntry01.Text = StringTable.GetString(-1388862400)
+        Me.RtsOffMenuItem.Enabled = False
+        Me.RtsOffMenuItem.Index = 2
+        Me.RtsOffMenuItem.Text = StringTable.GetString(-1388862400)
         '
         'MenuCommand54
         '
@@ -1200,14 +1200,14 @@ Partial NotInheritable Class MainForm2
         Me.LabelSlot44.TabIndex = 47
         Me.LabelSlot44.Text = StringTable.GetString(-1388861548)
         '
-        'LabelSlot47
+        'StatusCaptionLabel
         '
-        Me.LabelSlot47.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.LabelSlot47.Location = New System.Drawing.Point(510, 292)
-        Me.LabelSlot47.Name = StringTable.GetString(-1388883842)
-        Me.LabelSlot47.Size = New System.Drawing.Size(233, 14)
-        Me.LabelSlot47.TabIndex = 49
-        Me.LabelSlot47.Text = StringTable.GetString(-1388861529)
+        Me.StatusCaptionLabel.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.StatusCaptionLabel.Location = New System.Drawing.Point(510, 292)
+        Me.StatusCaptionLabel.Name = StringTable.GetString(-1388883842)
+        Me.StatusCaptionLabel.Size = New System.Drawing.Size(233, 14)
+        Me.StatusCaptionLabel.TabIndex = 49
+        Me.StatusCaptionLabel.Text = StringTable.GetString(-1388861529)
         '
         'LabelSlot48
         '
@@ -1217,26 +1217,26 @@ Partial NotInheritable Class MainForm2
         Me.LabelSlot48.TabIndex = 50
         Me.LabelSlot48.Text = StringTable.GetString(-1388861631)
         '
-        'ComboBoxSlot49
+        'EcuComboBox
         '
-        Me.ComboBoxSlot49.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.EcuComboBox.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ComboBoxSlot49.ItemHeight = 13
-        Me.ComboBoxSlot49.Items.AddRange(New Object() {StringTable.GetString(-1388861572), StringTable.GetString(-1388861598), StringTable.GetString(-1388861592), StringTable.GetString(-1388861666), StringTable.GetString(-1388861692), StringTable.GetString(-1388861686), StringTable.GetString(-1388861634), StringTable.GetString(-1388861659)})
-        Me.ComboBoxSlot49.Location = New System.Drawing.Point(283, 114)
-        Me.ComboBoxSlot49.MaxDropDownItems = 50
-        Me.ComboBoxSlot49.Name = StringTable.GetString(-1388882761)
-        Me.ComboBoxSlot49.Size = New System.Drawing.Size(135, 21)
-        Me.ComboBoxSlot49.TabIndex = 2
+        Me.EcuComboBox.ItemHeight = 13
+        Me.EcuComboBox.Items.AddRange(New Object() {StringTable.GetString(-1388861572), StringTable.GetString(-1388861598), StringTable.GetString(-1388861592), StringTable.GetString(-1388861666), StringTable.GetString(-1388861692), StringTable.GetString(-1388861686), StringTable.GetString(-1388861634), StringTable.GetString(-1388861659)})
+        Me.EcuComboBox.Location = New System.Drawing.Point(283, 114)
+        Me.EcuComboBox.MaxDropDownItems = 50
+        Me.EcuComboBox.Name = StringTable.GetString(-1388882761)
+        Me.EcuComboBox.Size = New System.Drawing.Size(135, 21)
+        Me.EcuComboBox.TabIndex = 2
         '
-        'TextBoxSlot53
+        'HexRequestTextBox
         '
-        Me.TextBoxSlot53.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.TextBoxSlot53.Location = New System.Drawing.Point(96, 484)
-        Me.TextBoxSlot53.Name = StringTable.GetString(-1388861655)
-        Me.TextBoxSlot53.Size = New System.Drawing.Size(24, 21)
-        Me.TextBoxSlot53.TabIndex = 6
-        Me.TextBoxSlot53.Visible = False
+        Me.HexRequestTextBox.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.HexRequestTextBox.Location = New System.Drawing.Point(96, 484)
+        Me.HexRequestTextBox.Name = StringTable.GetString(-1388861655)
+        Me.HexRequestTextBox.Size = New System.Drawing.Size(24, 21)
+        Me.HexRequestTextBox.TabIndex = 6
+        Me.HexRequestTextBox.Visible = False
         '
         'TextBoxSlot54
         '
@@ -1277,77 +1277,77 @@ Partial NotInheritable Class MainForm2
         Me.CheckBoxSlot57.Text = StringTable.GetString(-1388861823)
         Me.CheckBoxSlot57.Visible = False
         '
-        'TextBoxSlot64
+        'TroubleCodeTextBox
         '
-        Me.TextBoxSlot64.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+        Me.TroubleCodeTextBox.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.TextBoxSlot64.Font = New System.Drawing.Font(StringTable.GetString(-1388861774), 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.TextBoxSlot64.Location = New System.Drawing.Point(513, 309)
-        Me.TextBoxSlot64.Multiline = True
-        Me.TextBoxSlot64.Name = StringTable.GetString(-1388861785)
-        Me.TextBoxSlot64.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.TextBoxSlot64.Size = New System.Drawing.Size(233, 132)
-        Me.TextBoxSlot64.TabIndex = 11
+        Me.TroubleCodeTextBox.Font = New System.Drawing.Font(StringTable.GetString(-1388861774), 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.TroubleCodeTextBox.Location = New System.Drawing.Point(513, 309)
+        Me.TroubleCodeTextBox.Multiline = True
+        Me.TroubleCodeTextBox.Name = StringTable.GetString(-1388861785)
+        Me.TroubleCodeTextBox.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.TroubleCodeTextBox.Size = New System.Drawing.Size(233, 132)
+        Me.TroubleCodeTextBox.TabIndex = 11
         '
-        'InputBox02
+        'MessageTextBox
         '
-        Me.InputBox02.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.MessageTextBox.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.InputBox02.Location = New System.Drawing.Point(6, 485)
-        Me.InputBox02.Name = StringTable.GetString(-1388861871)
-        Me.InputBox02.Size = New System.Drawing.Size(373, 21)
-        Me.InputBox02.TabIndex = 4
+        Me.MessageTextBox.Location = New System.Drawing.Point(6, 485)
+        Me.MessageTextBox.Name = StringTable.GetString(-1388861871)
+        Me.MessageTextBox.Size = New System.Drawing.Size(373, 21)
+        Me.MessageTextBox.TabIndex = 4
         '
-        'ActionButton03
+        'SendMessageButton
         '
-        Me.ActionButton03.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.ActionButton03.Location = New System.Drawing.Point(384, 484)
-        Me.ActionButton03.Name = StringTable.GetString(-1388861874)
-        Me.ActionButton03.Size = New System.Drawing.Size(122, 24)
-        Me.ActionButton03.TabIndex = 5
-        Me.ActionButton03.Text = StringTable.GetString(-1388861831)
+        Me.SendMessageButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.SendMessageButton.Location = New System.Drawing.Point(384, 484)
+        Me.SendMessageButton.Name = StringTable.GetString(-1388861874)
+        Me.SendMessageButton.Size = New System.Drawing.Size(122, 24)
+        Me.SendMessageButton.TabIndex = 5
+        Me.SendMessageButton.Text = StringTable.GetString(-1388861831)
         '
         'RowContextMenu
         '
-        Me.RowContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.StripEntry01, Me.StripEntry02, Me.StripEntry03})
+        Me.RowContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EditRowMenuItem, Me.MoveRowUpMenuItem, Me.MoveRowDownMenuItem})
         Me.RowContextMenu.Name = StringTable.GetString(-1388861926)
         Me.RowContextMenu.Size = New System.Drawing.Size(446, 70)
         '
-        'StripEntry01
+        'EditRowMenuItem
         '
-        Me.StripEntry01.Name = StringTable.GetString(-1388861889)
-        Me.StripEntry01.Size = New System.Drawing.Size(445, 22)
-        Me.StripEntry01.Text = StringTable.GetString(-1388860973)
+        Me.EditRowMenuItem.Name = StringTable.GetString(-1388861889)
+        Me.EditRowMenuItem.Size = New System.Drawing.Size(445, 22)
+        Me.EditRowMenuItem.Text = StringTable.GetString(-1388860973)
         '
-        'StripEntry02
+        'MoveRowUpMenuItem
         '
-        Me.StripEntry02.Name = StringTable.GetString(-1388861052)
-        Me.StripEntry02.Size = New System.Drawing.Size(445, 22)
-        Me.StripEntry02.Text = StringTable.GetString(-1388861018)
+        Me.MoveRowUpMenuItem.Name = StringTable.GetString(-1388861052)
+        Me.MoveRowUpMenuItem.Size = New System.Drawing.Size(445, 22)
+        Me.MoveRowUpMenuItem.Text = StringTable.GetString(-1388861018)
         '
-        'StripEntry03
+        'MoveRowDownMenuItem
         '
-        Me.StripEntry03.Name = StringTable.GetString(-1388861068)
-        Me.StripEntry03.Size = New System.Drawing.Size(445, 22)
-        Me.StripEntry03.Text = StringTable.GetString(-1388861164)
+        Me.MoveRowDownMenuItem.Name = StringTable.GetString(-1388861068)
+        Me.MoveRowDownMenuItem.Size = New System.Drawing.Size(445, 22)
+        Me.MoveRowDownMenuItem.Text = StringTable.GetString(-1388861164)
         '
-        'ToolStripMenuItemSlot21
+        'ProfilesMenuItem
         '
-        Me.ToolStripMenuItemSlot21.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItemSlot22, Me.ToolStripSeparatorSlot23, Me.ToolStripMenuItemSlot24, Me.ToolStripMenuItemSlot25})
-        Me.ToolStripMenuItemSlot21.Name = StringTable.GetString(-1388861137)
-        Me.ToolStripMenuItemSlot21.Size = New System.Drawing.Size(396, 22)
-        Me.ToolStripMenuItemSlot21.Text = StringTable.GetString(-1388861240)
+        Me.ProfilesMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DefaultProfileMenuItem, Me.ProfileListSeparator, Me.ToolStripMenuItemSlot24, Me.DeleteProfileMenuItem})
+        Me.ProfilesMenuItem.Name = StringTable.GetString(-1388861137)
+        Me.ProfilesMenuItem.Size = New System.Drawing.Size(396, 22)
+        Me.ProfilesMenuItem.Text = StringTable.GetString(-1388861240)
         '
-        'ToolStripMenuItemSlot22
+        'DefaultProfileMenuItem
         '
-        Me.ToolStripMenuItemSlot22.Name = StringTable.GetString(-1388861211)
-        Me.ToolStripMenuItemSlot22.Size = New System.Drawing.Size(139, 22)
-        Me.ToolStripMenuItemSlot22.Text = StringTable.GetString(-1388861312)
+        Me.DefaultProfileMenuItem.Name = StringTable.GetString(-1388861211)
+        Me.DefaultProfileMenuItem.Size = New System.Drawing.Size(139, 22)
+        Me.DefaultProfileMenuItem.Text = StringTable.GetString(-1388861312)
         '
-        'ToolStripSeparatorSlot23
+        'ProfileListSeparator
         '
-        Me.ToolStripSeparatorSlot23.Name = StringTable.GetString(-1388861249)
-        Me.ToolStripSeparatorSlot23.Size = New System.Drawing.Size(136, 6)
+        Me.ProfileListSeparator.Name = StringTable.GetString(-1388861249)
+        Me.ProfileListSeparator.Size = New System.Drawing.Size(136, 6)
         '
         'ToolStripMenuItemSlot24
         '
@@ -1355,17 +1355,17 @@ Partial NotInheritable Class MainForm2
         Me.ToolStripMenuItemSlot24.Size = New System.Drawing.Size(139, 22)
         Me.ToolStripMenuItemSlot24.Text = StringTable.GetString(-1388861326)
         '
-        'ToolStripMenuItemSlot25
+        'DeleteProfileMenuItem
         '
-        Me.ToolStripMenuItemSlot25.Name = StringTable.GetString(-1388861343)
-        Me.ToolStripMenuItemSlot25.Size = New System.Drawing.Size(139, 22)
-        Me.ToolStripMenuItemSlot25.Text = StringTable.GetString(-1388861425)
+        Me.DeleteProfileMenuItem.Name = StringTable.GetString(-1388861343)
+        Me.DeleteProfileMenuItem.Size = New System.Drawing.Size(139, 22)
+        Me.DeleteProfileMenuItem.Text = StringTable.GetString(-1388861425)
         '
-        'StripEntry04
+        'SelectAllRowsMenuItem
         '
-        Me.StripEntry04.Name = StringTable.GetString(-1388887381)
-        Me.StripEntry04.Size = New System.Drawing.Size(396, 22)
-        Me.StripEntry04.Text = StringTable.GetString(-1388861379)
+        Me.SelectAllRowsMenuItem.Name = StringTable.GetString(-1388887381)
+        Me.SelectAllRowsMenuItem.Size = New System.Drawing.Size(396, 22)
+        Me.SelectAllRowsMenuItem.Text = StringTable.GetString(-1388861379)
         '
         'RunButton
         '
@@ -1482,15 +1482,15 @@ Partial NotInheritable Class MainForm2
         Me.LabelSlot26.TabIndex = 67
         Me.LabelSlot26.Text = StringTable.GetString(-1388860779)
         '
-        'CheckBoxSlot16
+        'CustomOrderCheckBox
         '
-        Me.CheckBoxSlot16.AutoSize = True
-        Me.CheckBoxSlot16.Location = New System.Drawing.Point(225, 156)
-        Me.CheckBoxSlot16.Name = StringTable.GetString(-1388860768)
-        Me.CheckBoxSlot16.Size = New System.Drawing.Size(159, 17)
-        Me.CheckBoxSlot16.TabIndex = 68
-        Me.CheckBoxSlot16.Text = StringTable.GetString(-1388860859)
-        Me.CheckBoxSlot16.UseVisualStyleBackColor = True
+        Me.CustomOrderCheckBox.AutoSize = True
+        Me.CustomOrderCheckBox.Location = New System.Drawing.Point(225, 156)
+        Me.CustomOrderCheckBox.Name = StringTable.GetString(-1388860768)
+        Me.CustomOrderCheckBox.Size = New System.Drawing.Size(159, 17)
+        Me.CustomOrderCheckBox.TabIndex = 68
+        Me.CustomOrderCheckBox.Text = StringTable.GetString(-1388860859)
+        Me.CustomOrderCheckBox.UseVisualStyleBackColor = True
         '
         'CheckBoxSlot31
         '
@@ -1543,25 +1543,25 @@ Partial NotInheritable Class MainForm2
         Me.DisplayOptions.TabStop = True
         Me.DisplayOptions.ToolTipText = ""
         '
-        'PictureBoxSlot65
+        'ProtocolPictureBox
         '
-        Me.PictureBoxSlot65.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.ProtocolPictureBox.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.PictureBoxSlot65.Image = CType(resources.GetObject(StringTable.GetString(-1388882375)), System.Drawing.Image)
-        Me.PictureBoxSlot65.Location = New System.Drawing.Point(356, 15)
-        Me.PictureBoxSlot65.Name = StringTable.GetString(-1388881455)
-        Me.PictureBoxSlot65.Size = New System.Drawing.Size(399, 94)
-        Me.PictureBoxSlot65.TabIndex = 57
-        Me.PictureBoxSlot65.TabStop = False
+        Me.ProtocolPictureBox.Image = CType(resources.GetObject(StringTable.GetString(-1388882375)), System.Drawing.Image)
+        Me.ProtocolPictureBox.Location = New System.Drawing.Point(356, 15)
+        Me.ProtocolPictureBox.Name = StringTable.GetString(-1388881455)
+        Me.ProtocolPictureBox.Size = New System.Drawing.Size(399, 94)
+        Me.ProtocolPictureBox.TabIndex = 57
+        Me.ProtocolPictureBox.TabStop = False
         '
-        'LabelSlot39
+        'StatusColorLabel
         '
-        Me.LabelSlot39.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.LabelSlot39.Location = New System.Drawing.Point(-3, 494)
-        Me.LabelSlot39.Name = StringTable.GetString(-1388889953)
-        Me.LabelSlot39.Size = New System.Drawing.Size(22, 18)
-        Me.LabelSlot39.TabIndex = 72
-        Me.LabelSlot39.Text = StringTable.GetString(-1388859910)
+        Me.StatusColorLabel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.StatusColorLabel.Location = New System.Drawing.Point(-3, 494)
+        Me.StatusColorLabel.Name = StringTable.GetString(-1388889953)
+        Me.StatusColorLabel.Size = New System.Drawing.Size(22, 18)
+        Me.StatusColorLabel.TabIndex = 72
+        Me.StatusColorLabel.Text = StringTable.GetString(-1388859910)
         '
         'MainForm2
         '
@@ -1570,45 +1570,45 @@ Partial NotInheritable Class MainForm2
         Me.Controls.Add(Me.LabelSlot52)
         Me.Controls.Add(Me.LabelSlot51)
         Me.Controls.Add(Me.ButtonSlot36)
-        Me.Controls.Add(Me.InputBox02)
-        Me.Controls.Add(Me.LabelSlot39)
+        Me.Controls.Add(Me.MessageTextBox)
+        Me.Controls.Add(Me.StatusColorLabel)
         Me.Controls.Add(Me.TextBoxSlot35)
         Me.Controls.Add(Me.DisplayOptions)
         Me.Controls.Add(Me.CheckBoxSlot31)
-        Me.Controls.Add(Me.ComboBoxSlot49)
+        Me.Controls.Add(Me.EcuComboBox)
         Me.Controls.Add(Me.MainStatusBar)
-        Me.Controls.Add(Me.OptionCheckBox59)
-        Me.Controls.Add(Me.ButtonSlot42)
+        Me.Controls.Add(Me.NissanProtocolCheckBox)
+        Me.Controls.Add(Me.ScanButton)
         Me.Controls.Add(Me.PrimaryRadio)
         Me.Controls.Add(Me.ResultGrid)
-        Me.Controls.Add(Me.ActionButton05)
-        Me.Controls.Add(Me.TextBoxSlot41)
-        Me.Controls.Add(Me.PictureBoxSlot65)
-        Me.Controls.Add(Me.TextBoxSlot64)
-        Me.Controls.Add(Me.LabelSlot47)
+        Me.Controls.Add(Me.LoadPlaybackButton)
+        Me.Controls.Add(Me.ReadRateTextBox)
+        Me.Controls.Add(Me.ProtocolPictureBox)
+        Me.Controls.Add(Me.TroubleCodeTextBox)
+        Me.Controls.Add(Me.StatusCaptionLabel)
         Me.Controls.Add(Me.OptionsGroup)
         Me.Controls.Add(Me.SecondaryStatusBar)
         Me.Controls.Add(Me.LabelSlot44)
         Me.Controls.Add(Me.TextBoxSlot54)
         Me.Controls.Add(Me.LabelSlot55)
-        Me.Controls.Add(Me.ComboBoxSlot11)
+        Me.Controls.Add(Me.TroubleCodeEcuComboBox)
         Me.Controls.Add(Me.RunButton)
-        Me.Controls.Add(Me.ActionButton03)
-        Me.Controls.Add(Me.TextBoxSlot53)
+        Me.Controls.Add(Me.SendMessageButton)
+        Me.Controls.Add(Me.HexRequestTextBox)
         Me.Controls.Add(Me.CheckBoxSlot57)
         Me.Controls.Add(Me.LabelSlot56)
         Me.Controls.Add(Me.ButtonSlot45)
         Me.Controls.Add(Me.ButtonSlot46)
         Me.Controls.Add(Me.LabelSlot26)
         Me.Controls.Add(Me.LabelSlot48)
-        Me.Controls.Add(Me.CheckBoxSlot16)
+        Me.Controls.Add(Me.CustomOrderCheckBox)
         Me.Controls.Add(Me.CountLabel)
-        Me.Controls.Add(Me.ListBoxSlot40)
+        Me.Controls.Add(Me.AlarmListBox)
         Me.Controls.Add(Me.FilterBox)
         Me.Font = New System.Drawing.Font(StringTable.GetString(-1388861774), 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Icon = CType(resources.GetObject(StringTable.GetString(-1388889248)), System.Drawing.Icon)
         Me.KeyPreview = True
-        Me.Menu = Me.MainMenuSlot43
+        Me.Menu = Me.AppMainMenu
         Me.Name = StringTable.GetString(-1388859936)
         Me.Tag = ""
         Me.Text = StringTable.GetString(-1388860014)
@@ -1620,7 +1620,7 @@ Partial NotInheritable Class MainForm2
         CType(Me.ResultGrid, System.ComponentModel.ISupportInitialize).EndInit()
         Me.SecondaryStatusBar.ResumeLayout(False)
         Me.SecondaryStatusBar.PerformLayout()
-        CType(Me.PictureBoxSlot65, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.ProtocolPictureBox, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

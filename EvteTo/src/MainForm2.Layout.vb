@@ -2,45 +2,45 @@ Partial Friend NotInheritable Class MainForm2
     Inherits Form
 
     Friend WithEvents MenuItemSlot0 As MenuItem
-    Friend WithEvents MenuItemSlot1 As MenuItem
+    Friend WithEvents WebsiteMenuItem As MenuItem
     Friend WithEvents MenuItemSlot2 As MenuItem
     Friend WithEvents MenuItemSlot3 As MenuItem
     Friend WithEvents MenuItemSlot4 As MenuItem
-    Friend WithEvents MenuItemSlot5 As MenuItem
+    Friend WithEvents VideoWorkspaceMenuItem As MenuItem
     Friend WithEvents MenuItemSlot6 As MenuItem
     Friend WithEvents MenuItemSlot7 As MenuItem
-    Friend WithEvents RadioButtonSlot8 As RadioButton
+    Friend WithEvents PassThruRadioButton As RadioButton
     Friend WithEvents MenuItemSlot9 As MenuItem
-    Friend WithEvents MenuItemSlot10 As MenuItem
-    Friend WithEvents ComboBoxSlot11 As ComboBox
-    Friend WithEvents CheckBoxSlot12 As CheckBox
+    Friend WithEvents LiveDataWindowMenuItem As MenuItem
+    Friend WithEvents TroubleCodeEcuComboBox As ComboBox
+    Friend WithEvents CanProtocolCheckBox As CheckBox
     Friend WithEvents MenuItemSlot13 As MenuItem
     Friend WithEvents MenuItemSlot14 As MenuItem
-    Friend WithEvents CheckBoxSlot15 As CheckBox
-    Friend WithEvents CheckBoxSlot16 As CheckBox
+    Friend WithEvents ChryslerProtocolCheckBox As CheckBox
+    Friend WithEvents CustomOrderCheckBox As CheckBox
     Friend WithEvents MenuItemSlot17 As MenuItem
     Friend WithEvents MenuItemSlot18 As MenuItem
     Friend WithEvents MenuItemSlot19 As MenuItem
     Friend WithEvents MenuItemSlot20 As MenuItem
-    Friend WithEvents ToolStripMenuItemSlot21 As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItemSlot22 As ToolStripMenuItem
-    Friend WithEvents ToolStripSeparatorSlot23 As ToolStripSeparator
+    Friend WithEvents ProfilesMenuItem As ToolStripMenuItem
+    Friend WithEvents DefaultProfileMenuItem As ToolStripMenuItem
+    Friend WithEvents ProfileListSeparator As ToolStripSeparator
     Friend WithEvents ToolStripMenuItemSlot24 As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItemSlot25 As ToolStripMenuItem
+    Friend WithEvents DeleteProfileMenuItem As ToolStripMenuItem
     Friend WithEvents LabelSlot26 As Label
-    Friend WithEvents MenuItemSlot27 As MenuItem
+    Friend WithEvents TextStream19200MenuItem As MenuItem
     Friend WithEvents MenuItemSlot28 As MenuItem
-    Friend WithEvents MenuItemSlot29 As MenuItem
-    Friend WithEvents MenuItemSlot30 As MenuItem
+    Friend WithEvents TextStream115200MenuItem As MenuItem
+    Friend WithEvents ExtendedFrameMenuItem As MenuItem
     Friend WithEvents CheckBoxSlot31 As CheckBox
     Friend WithEvents MenuItemSlot32 As MenuItem
     Friend WithEvents MenuItemSlot33 As MenuItem
-    Friend WithEvents MenuItemSlot34 As MenuItem
+    Friend WithEvents LegacyFrameMenuItem As MenuItem
     Friend WithEvents TextBoxSlot35 As TextBox
     Friend WithEvents ButtonSlot36 As Button
     Friend WithEvents MenuItemSlot37 As MenuItem
-    Friend WithEvents CheckBoxSlot38 As CheckBox
-    Friend WithEvents LabelSlot39 As Label
+    Friend WithEvents ObdiProtocolCheckBox As CheckBox
+    Friend WithEvents StatusColorLabel As Label
     ''' <summary>
     ''' Writes the control directly with no marshaling, so call it only on the UI thread.
     ''' </summary>
@@ -96,34 +96,34 @@ Partial Friend NotInheritable Class MainForm2
         End If
         MyBase.Dispose(disposing)
     End Sub
-    Friend WithEvents ListBoxSlot40 As ListBox
-    Friend WithEvents TextBoxSlot41 As TextBox
-    Friend WithEvents ButtonSlot42 As Button
-    Friend WithEvents MainMenuSlot43 As MainMenu
+    Friend WithEvents AlarmListBox As ListBox
+    Friend WithEvents ReadRateTextBox As TextBox
+    Friend WithEvents ScanButton As Button
+    Friend WithEvents AppMainMenu As MainMenu
     Friend WithEvents LabelSlot44 As Label
     Friend WithEvents ButtonSlot45 As Button
     Friend WithEvents ButtonSlot46 As Button
-    Friend WithEvents LabelSlot47 As Label
+    Friend WithEvents StatusCaptionLabel As Label
     Friend WithEvents LabelSlot48 As Label
-    Friend WithEvents ComboBoxSlot49 As ComboBox
-    Friend WithEvents RadioButtonSlot50 As RadioButton
+    Friend WithEvents EcuComboBox As ComboBox
+    Friend WithEvents UsbDirectRadioButton As RadioButton
     Friend WithEvents LabelSlot51 As Label
     Friend WithEvents LabelSlot52 As Label
-    Friend WithEvents TextBoxSlot53 As TextBox
+    Friend WithEvents HexRequestTextBox As TextBox
     Friend WithEvents TextBoxSlot54 As TextBox
     Friend WithEvents LabelSlot55 As Label
     Friend WithEvents LabelSlot56 As Label
     Friend WithEvents CheckBoxSlot57 As CheckBox
-    Friend WithEvents MenuItemSlot58 As MenuItem
-    Friend WithEvents MenuItemSlot59 As MenuItem
+    Friend WithEvents ShowGaugeWindowsMenuItem As MenuItem
+    Friend WithEvents LogToFileMenuItem As MenuItem
     Friend WithEvents MenuItemSlot60 As MenuItem
     Friend WithEvents MenuItemSlot61 As MenuItem
-    Friend WithEvents MenuItemSlot62 As MenuItem
-    Friend WithEvents MenuItemSlot63 As MenuItem
-    Friend WithEvents TextBoxSlot64 As TextBox
-    Friend WithEvents PictureBoxSlot65 As PictureBox
-    Friend WithEvents MenuItemSlot66 As MenuItem
-    Friend WithEvents MenuItemSlot67 As MenuItem
+    Friend WithEvents OpenSessionMenuItem As MenuItem
+    Friend WithEvents ExitMenuItem As MenuItem
+    Friend WithEvents TroubleCodeTextBox As TextBox
+    Friend WithEvents ProtocolPictureBox As PictureBox
+    Friend WithEvents SaveSessionMenuItem As MenuItem
+    Friend WithEvents LiveGridValuesMenuItem As MenuItem
     Friend WithEvents MenuItemSlot68 As MenuItem
     Friend WithEvents MenuItemSlot69 As MenuItem
 End Class

@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class MainForm2
             _activeSession.SetSourceKey(GetInputBox().Text)
             _activeSession.SetCanOnly(GetCheckBoxSlot57().Checked)
             _activeSession.SetLogPath(ScanUtilities.LogFolder & StringTable.GetString(-1388865580))
-            _activeSession.SetVerbose(GetMenuEntry10().Checked)
+            _activeSession.SetVerbose(GetVerboseLoggingMenuItem().Checked)
             _activeSession.SetSampleCounter(New ObdLogger.LongGetter(AddressOf GetFrameCount))
             _activeSession.SetQueueSizeGetter(New ObdLogger.SizeGetter(AddressOf GetResponseCode))
             _activeSession.SetCounterGetter(New ObdLogger.CounterGetter(AddressOf GetAttempts))
@@ -36,21 +36,21 @@ Partial Friend NotInheritable Class MainForm2
             _activeSession.SetDelayCheck(New ObdLogger.DelayCheck(AddressOf TryConnect))
             _activeSession.SetStartTime(StartTime)
             _activeSession.SetCsvWriter(_logWriter)
-            _activeSession.SetRecordEnabled(GetMenuItemSlot59().Checked)
-            _activeSession.SetHasReference(GetMenuItemSlot67().Checked)
+            _activeSession.SetRecordEnabled(GetLogToFileMenuItem().Checked)
+            _activeSession.SetHasReference(GetLiveGridValuesMenuItem().Checked)
             _activeSession.SetDataSet(ScanUtilities.LogDataSet)
             _activeSession.SetResetAction(New ObdLogger.VoidAction(AddressOf ResetDevice))
-            _activeSession.SetUseDataSet(GetMenuCommand29().Checked)
-            _activeSession.SetUseSlowBaud(GetMenuItemSlot27().Checked)
-            _activeSession.SetUseFastBaud(GetMenuItemSlot29().Checked)
-            _activeSession.SetDevicePoll(GetMenuCommand36().Checked)
-            _activeSession.SetUseDualPass(GetMenuCommand30().Checked)
-            _activeSession.SetUseExtendedPass(GetMenuItemSlot30().Checked)
-            _activeSession.SetUseBlockRead(GetMenuItemSlot34().Checked)
+            _activeSession.SetUseDataSet(GetTextStream9600MenuItem().Checked)
+            _activeSession.SetUseSlowBaud(GetTextStream19200MenuItem().Checked)
+            _activeSession.SetUseFastBaud(GetTextStream115200MenuItem().Checked)
+            _activeSession.SetDevicePoll(GetSerialMonitorMenuItem().Checked)
+            _activeSession.SetUseDualPass(GetMultiFrameMenuItem().Checked)
+            _activeSession.SetUseExtendedPass(GetExtendedFrameMenuItem().Checked)
+            _activeSession.SetUseBlockRead(GetLegacyFrameMenuItem().Checked)
             _activeSession.SetSendSink(New ObdLogger.ItemSink2(AddressOf RefreshAllGridRows))
             _activeSession.SetItemSink(New ObdLogger.ItemSink(AddressOf RefreshAllTableRows))
             _activeSession.SetSendSink2(New ObdLogger.ItemSink4(AddressOf UpdatePopupView))
-            _activeSession.SetProtocolName(GetComboBoxSlot49().Text)
+            _activeSession.SetProtocolName(GetEcuComboBox().Text)
             _activeSession.SetPairSender(New ObdLogger.PairTextSource(AddressOf ReadData))
             _activeSession.SetRequestSender(New ObdLogger.RequestSender(AddressOf ReadValue))
             _activeSession.SetAckSender(New ObdLogger.AckSender(AddressOf SendFramedHex))
@@ -60,10 +60,10 @@ Partial Friend NotInheritable Class MainForm2
             _activeSession.SetProtocol(GetProtocol())
             _activeSession.SetByteWriter(New ObdLogger.ByteWriter(AddressOf SetErrorCount))
             _activeSession.SetArrayGetter(New ObdLogger.ArrayGetter(AddressOf GetSamples))
-            _activeSession.SetReadA(GetMenuEntry09().Checked)
+            _activeSession.SetReadA(GetNoSerialParserMenuItem().Checked)
             _activeSession.SetBusy(GetMenuEntry32().Checked)
             _activeSession.SetDiagnosticHandler(New ObdLogger.DiagnosticHandler(AddressOf ReportStatus))
-            _activeSession.SetReadB(GetMenuEntry30().Checked)
+            _activeSession.SetReadB(GetStatusFrameParserMenuItem().Checked)
             _activeSession.SetBypass(GetBypassMenuItem().Checked)
             _activeSession.SetSelectedName(GetSortModeName())
             ' Handlers for records, errors, progress and closing are attached last, after the
@@ -218,7 +218,7 @@ Partial Friend NotInheritable Class MainForm2
             GetDisplayOptions()(rowindex + 1, 3).Value = String.Empty
         Else
             If Not String.IsNullOrEmpty(logEventargs.GetGridText()) Then
-                If GetMenuItemSlot67().Checked Then
+                If GetLiveGridValuesMenuItem().Checked Then
 
                     ' The cell is rewritten only when its text differs, so repeated values do not
                     ' trigger a redraw.
@@ -245,12 +245,12 @@ Partial Friend NotInheritable Class MainForm2
     End Sub
     Private Sub UpdateSecondaryField(ByVal logEventargs As DataRecord)
         If logEventargs.IsSecondaryCleared() Then
-            GetLabelSlot47().Text = String.Empty
+            GetStatusCaptionLabel().Text = String.Empty
         Else
 
             If Not String.IsNullOrEmpty(logEventargs.GetSecondaryText()) Then
 
-                GetLabelSlot47().Text = logEventargs.GetSecondaryText()
+                GetStatusCaptionLabel().Text = logEventargs.GetSecondaryText()
             End If
 
         End If
@@ -289,20 +289,20 @@ Partial Friend NotInheritable Class MainForm2
     End Sub
     Private Sub UpdateThirdField(ByVal logEventargs As DataRecord)
         If logEventargs.IsThirdCleared() Then
-            GetTextBoxSlot64().Text = String.Empty
+            GetTroubleCodeTextBox().Text = String.Empty
         Else
             If Not String.IsNullOrEmpty(logEventargs.GetThirdText()) Then
 
-                GetTextBoxSlot64().Text = logEventargs.GetThirdText()
+                GetTroubleCodeTextBox().Text = logEventargs.GetThirdText()
             End If
         End If
 
     End Sub
     Private Sub SetSearchText(ByVal searchText As String)
-        GetComboBoxSlot49().Text = searchText
+        GetEcuComboBox().Text = searchText
     End Sub
     Private Function GetSearchText() As String
-        Return GetComboBoxSlot49().Text
+        Return GetEcuComboBox().Text
     End Function
     Private Function IsOptionChecked() As Boolean
         Return GetExtraOption2().Checked
@@ -311,7 +311,7 @@ Partial Friend NotInheritable Class MainForm2
         Return GetInputBox().Text
     End Function
     Private Function IsAutoCheckChecked() As Boolean
-        Return GetMenuEntry16().Checked
+        Return GetBaudFallbackMenuItem().Checked
     End Function
 
     Friend Sub UpdateRecordDisplay(ByVal args As DataRecord)
@@ -411,7 +411,7 @@ Partial Friend NotInheritable Class MainForm2
                 ' An automatic restart happens only when the user did not abort, the menu option
                 ' is checked, and the failure was a communication failure. PerfTicks is never
                 ' reset here, so after 10000 restarts the scan stops for good.
-                If (IsAborted = False) And (GetMenuCommand40().Checked = True) And (CommFailed) Then
+                If (IsAborted = False) And (GetAutoReconnectMenuItem().Checked = True) And (CommFailed) Then
                     ScanUtilities.PerfTicks = ScanUtilities.PerfTicks + 1
 
                     If ScanUtilities.PerfTicks <= 10000 Then
@@ -439,17 +439,17 @@ Partial Friend NotInheritable Class MainForm2
             ReportStatus(StringTable.GetString(-1388842365))
             ' These are the same menu and button updates that ApplyPlaybackState applies when a
             ' playback ends.
-            GetMenuItemSlot67().Checked = CType(e.GetSource(), ScanDoneArgs).GetReferenceFlag()
-            GetMenuItemSlot59().Checked = CType(e.GetSource(), ScanDoneArgs).GetRecordFlag()
+            GetLiveGridValuesMenuItem().Checked = CType(e.GetSource(), ScanDoneArgs).GetReferenceFlag()
+            GetLogToFileMenuItem().Checked = CType(e.GetSource(), ScanDoneArgs).GetRecordFlag()
             GetMenuItemSlot68().Checked = CType(e.GetSource(), ScanDoneArgs).GetOptionFlag()
             _playbackPending = False
             _loadState = StringTable.GetString(-1388884528)
-            Menu = GetMainMenuSlot43()
+            Menu = GetAppMainMenu()
             GetButtonSlot45().Enabled = True
             GetButtonSlot46().Enabled = True
             GetPlaybackButton().Enabled = True
-            GetButtonSlot42().Enabled = True
-            GetActionButton03().Enabled = True
+            GetScanButton().Enabled = True
+            GetSendMessageButton().Enabled = True
 
         Else
             StopScan()
@@ -483,17 +483,17 @@ Partial Friend NotInheritable Class MainForm2
     Friend Sub ApplyPlaybackState(ByVal userclass As MessageStyle, ByVal optionEndConnect As Boolean, ByVal optionSendDTC As Boolean, ByVal Playback As Boolean)
         If userclass = MessageStyle.PlayBack Then
             ReportStatus(StringTable.GetString(-1388842365))
-            GetMenuItemSlot67().Checked = Playback
-            GetMenuItemSlot59().Checked = optionEndConnect
+            GetLiveGridValuesMenuItem().Checked = Playback
+            GetLogToFileMenuItem().Checked = optionEndConnect
             GetMenuItemSlot68().Checked = optionSendDTC
             _playbackPending = False
             _loadState = StringTable.GetString(-1388884528)
-            Menu = GetMainMenuSlot43()
+            Menu = GetAppMainMenu()
             GetButtonSlot45().Enabled = True
             GetButtonSlot46().Enabled = True
             GetPlaybackButton().Enabled = True
-            GetButtonSlot42().Enabled = True
-            GetActionButton03().Enabled = True
+            GetScanButton().Enabled = True
+            GetSendMessageButton().Enabled = True
             If _completedHandlers IsNot Nothing Then
                 _completedHandlers.Invoke()
 
@@ -656,7 +656,7 @@ Partial Friend NotInheritable Class MainForm2
             End If
         Next
 
-        GetButtonSlot42().Text = StringTable.GetString(-1388891821)
+        GetScanButton().Text = StringTable.GetString(-1388891821)
 
         ' Resources are released last, after the status and controls have been reset.
         Call ReleaseResources()

@@ -81,15 +81,15 @@ Partial Friend NotInheritable Class MainForm2
 
     Private Sub OnPrimaryMenuClick(ByVal sender As Object, ByVal e As EventArgs)
 
-        GetMenuCommand29().Checked = False
-        GetMenuItemSlot27().Checked = False
-        GetMenuItemSlot29().Checked = False
-        GetMenuCommand30().Checked = False
-        GetMenuItemSlot30().Checked = False
-        GetMenuItemSlot34().Checked = False
-        GetMenuCommand36().Checked = False
-        GetMenuEntry09().Checked = False
-        GetMenuEntry30().Checked = False
+        GetTextStream9600MenuItem().Checked = False
+        GetTextStream19200MenuItem().Checked = False
+        GetTextStream115200MenuItem().Checked = False
+        GetMultiFrameMenuItem().Checked = False
+        GetExtendedFrameMenuItem().Checked = False
+        GetLegacyFrameMenuItem().Checked = False
+        GetSerialMonitorMenuItem().Checked = False
+        GetNoSerialParserMenuItem().Checked = False
+        GetStatusFrameParserMenuItem().Checked = False
         GetMenuEntry31().Checked = False
 
         CType(sender, MenuItem).Checked = True
@@ -99,34 +99,34 @@ Partial Friend NotInheritable Class MainForm2
 
     Private Sub SetPrimaryMenuByName(ByVal menuitem As String)
 
-        GetMenuCommand29().Checked = False
-        GetMenuItemSlot27().Checked = False
-        GetMenuItemSlot29().Checked = False
-        GetMenuCommand30().Checked = False
-        GetMenuItemSlot30().Checked = False
-        GetMenuItemSlot34().Checked = False
-        GetMenuCommand36().Checked = False
-        GetMenuEntry09().Checked = False
-        GetMenuEntry30().Checked = False
+        GetTextStream9600MenuItem().Checked = False
+        GetTextStream19200MenuItem().Checked = False
+        GetTextStream115200MenuItem().Checked = False
+        GetMultiFrameMenuItem().Checked = False
+        GetExtendedFrameMenuItem().Checked = False
+        GetLegacyFrameMenuItem().Checked = False
+        GetSerialMonitorMenuItem().Checked = False
+        GetNoSerialParserMenuItem().Checked = False
+        GetStatusFrameParserMenuItem().Checked = False
         GetMenuEntry31().Checked = False
 
         Select Case menuitem
             Case StringTable.GetString(-1388916089)
-                GetMenuCommand29().Checked = True
+                GetTextStream9600MenuItem().Checked = True
             Case StringTable.GetString(-1388916083)
-                GetMenuItemSlot27().Checked = True
+                GetTextStream19200MenuItem().Checked = True
             Case StringTable.GetString(-1388916036)
-                GetMenuItemSlot29().Checked = True
+                GetTextStream115200MenuItem().Checked = True
             Case StringTable.GetString(-1388860269)
-                GetMenuCommand30().Checked = True
+                GetMultiFrameMenuItem().Checked = True
             Case StringTable.GetString(-1388916052)
-                GetMenuItemSlot30().Checked = True
+                GetExtendedFrameMenuItem().Checked = True
             Case StringTable.GetString(-1388916130)
-                GetMenuItemSlot34().Checked = True
+                GetLegacyFrameMenuItem().Checked = True
             Case StringTable.GetString(-1388916156)
-                GetMenuEntry09().Checked = True
+                GetNoSerialParserMenuItem().Checked = True
             Case StringTable.GetString(-1388916105)
-                GetMenuEntry30().Checked = True
+                GetStatusFrameParserMenuItem().Checked = True
             Case StringTable.GetString(-1388916128)
                 GetMenuEntry31().Checked = True
         End Select
@@ -135,13 +135,13 @@ Partial Friend NotInheritable Class MainForm2
 
     Private Function GetPrimaryMenuName() As String
 
-        If GetMenuCommand29().Checked = True Then Return StringTable.GetString(-1388916089)
-        If GetMenuItemSlot27().Checked = True Then Return StringTable.GetString(-1388916083)
-        If GetMenuItemSlot29().Checked = True Then Return StringTable.GetString(-1388916036)
-        If GetMenuCommand30().Checked = True Then Return StringTable.GetString(-1388860269)
-        If GetMenuItemSlot30().Checked = True Then Return StringTable.GetString(-1388916052)
-        If GetMenuItemSlot34().Checked = True Then Return StringTable.GetString(-1388916130)
-        If GetMenuEntry09().Checked = True Then Return StringTable.GetString(-1388916156)
+        If GetTextStream9600MenuItem().Checked = True Then Return StringTable.GetString(-1388916089)
+        If GetTextStream19200MenuItem().Checked = True Then Return StringTable.GetString(-1388916083)
+        If GetTextStream115200MenuItem().Checked = True Then Return StringTable.GetString(-1388916036)
+        If GetMultiFrameMenuItem().Checked = True Then Return StringTable.GetString(-1388860269)
+        If GetExtendedFrameMenuItem().Checked = True Then Return StringTable.GetString(-1388916052)
+        If GetLegacyFrameMenuItem().Checked = True Then Return StringTable.GetString(-1388916130)
+        If GetNoSerialParserMenuItem().Checked = True Then Return StringTable.GetString(-1388916156)
         If GetMenuEntry31().Checked = True Then Return StringTable.GetString(-1388916128)
         Return StringTable.GetString(-1388916105)
 
@@ -151,15 +151,15 @@ Partial Friend NotInheritable Class MainForm2
     Private Sub OnColumnsModeClick(ByVal sender As Object, ByVal e As EventArgs)
 
         Try
-            GetMenuCommand29().Checked = False
-            GetMenuItemSlot27().Checked = False
-            GetMenuItemSlot29().Checked = False
-            GetMenuCommand30().Checked = False
-            GetMenuItemSlot30().Checked = False
-            GetMenuItemSlot34().Checked = False
-            GetMenuCommand36().Checked = False
-            GetMenuEntry09().Checked = False
-            GetMenuEntry30().Checked = False
+            GetTextStream9600MenuItem().Checked = False
+            GetTextStream19200MenuItem().Checked = False
+            GetTextStream115200MenuItem().Checked = False
+            GetMultiFrameMenuItem().Checked = False
+            GetExtendedFrameMenuItem().Checked = False
+            GetLegacyFrameMenuItem().Checked = False
+            GetSerialMonitorMenuItem().Checked = False
+            GetNoSerialParserMenuItem().Checked = False
+            GetStatusFrameParserMenuItem().Checked = False
 
             CType(sender, MenuItem).Checked = True
 
@@ -187,15 +187,15 @@ Partial Friend NotInheritable Class MainForm2
 
         Try
 
-            GetMenuCommand06().Checked = False
-            GetMenuCommand07().Checked = False
-            GetMenuCommand08().Checked = False
-            GetMenuCommand09().Checked = False
-            GetMenuCommand10().Checked = False
-            GetMenuCommand11().Checked = False
-            GetMenuCommand12().Checked = False
-            GetMenuCommand13().Checked = False
-            GetMenuCommand14().Checked = False
+            GetPortChoice1MenuItem().Checked = False
+            GetPortChoice2MenuItem().Checked = False
+            GetPortChoice3MenuItem().Checked = False
+            GetPortChoice4MenuItem().Checked = False
+            GetPortChoice5MenuItem().Checked = False
+            GetPortChoice6MenuItem().Checked = False
+            GetPortChoice7MenuItem().Checked = False
+            GetPortChoice8MenuItem().Checked = False
+            GetPortChoice9MenuItem().Checked = False
 
             CType(sender, MenuItem).Checked = True
 
@@ -210,50 +210,50 @@ Partial Friend NotInheritable Class MainForm2
 
     Private Sub SetSortModeByName(ByVal menuItem_ As String)
 
-        GetMenuCommand06().Checked = False
-        GetMenuCommand07().Checked = False
-        GetMenuCommand08().Checked = False
-        GetMenuCommand09().Checked = False
-        GetMenuCommand10().Checked = False
-        GetMenuCommand11().Checked = False
-        GetMenuCommand12().Checked = False
-        GetMenuCommand13().Checked = False
-        GetMenuCommand14().Checked = False
+        GetPortChoice1MenuItem().Checked = False
+        GetPortChoice2MenuItem().Checked = False
+        GetPortChoice3MenuItem().Checked = False
+        GetPortChoice4MenuItem().Checked = False
+        GetPortChoice5MenuItem().Checked = False
+        GetPortChoice6MenuItem().Checked = False
+        GetPortChoice7MenuItem().Checked = False
+        GetPortChoice8MenuItem().Checked = False
+        GetPortChoice9MenuItem().Checked = False
 
         Select Case menuItem_
             Case StringTable.GetString(-1388865276)
-                GetMenuCommand06().Checked = True
+                GetPortChoice1MenuItem().Checked = True
             Case StringTable.GetString(-1388865269)
-                GetMenuCommand07().Checked = True
+                GetPortChoice2MenuItem().Checked = True
             Case StringTable.GetString(-1388865218)
-                GetMenuCommand08().Checked = True
+                GetPortChoice3MenuItem().Checked = True
             Case StringTable.GetString(-1388865243)
-                GetMenuCommand09().Checked = True
+                GetPortChoice4MenuItem().Checked = True
             Case StringTable.GetString(-1388865240)
-                GetMenuCommand10().Checked = True
+                GetPortChoice5MenuItem().Checked = True
             Case StringTable.GetString(-1388865313)
-                GetMenuCommand11().Checked = True
+                GetPortChoice6MenuItem().Checked = True
             Case StringTable.GetString(-1388865342)
-                GetMenuCommand12().Checked = True
+                GetPortChoice7MenuItem().Checked = True
             Case StringTable.GetString(-1388865335)
-                GetMenuCommand13().Checked = True
+                GetPortChoice8MenuItem().Checked = True
             Case StringTable.GetString(-1388865284)
-                GetMenuCommand14().Checked = True
+                GetPortChoice9MenuItem().Checked = True
         End Select
     End Sub
 
 
     Private Function GetSortModeName() As String
 
-        If GetMenuCommand06().Checked = True Then Return StringTable.GetString(-1388865276)
-        If GetMenuCommand07().Checked = True Then Return StringTable.GetString(-1388865269)
-        If GetMenuCommand08().Checked = True Then Return StringTable.GetString(-1388865218)
-        If GetMenuCommand09().Checked = True Then Return StringTable.GetString(-1388865243)
-        If GetMenuCommand10().Checked = True Then Return StringTable.GetString(-1388865240)
-        If GetMenuCommand11().Checked = True Then Return StringTable.GetString(-1388865313)
-        If GetMenuCommand12().Checked = True Then Return StringTable.GetString(-1388865342)
-        If GetMenuCommand13().Checked = True Then Return StringTable.GetString(-1388865335)
-        If GetMenuCommand14().Checked = True Then Return StringTable.GetString(-1388865284)
+        If GetPortChoice1MenuItem().Checked = True Then Return StringTable.GetString(-1388865276)
+        If GetPortChoice2MenuItem().Checked = True Then Return StringTable.GetString(-1388865269)
+        If GetPortChoice3MenuItem().Checked = True Then Return StringTable.GetString(-1388865218)
+        If GetPortChoice4MenuItem().Checked = True Then Return StringTable.GetString(-1388865243)
+        If GetPortChoice5MenuItem().Checked = True Then Return StringTable.GetString(-1388865240)
+        If GetPortChoice6MenuItem().Checked = True Then Return StringTable.GetString(-1388865313)
+        If GetPortChoice7MenuItem().Checked = True Then Return StringTable.GetString(-1388865342)
+        If GetPortChoice8MenuItem().Checked = True Then Return StringTable.GetString(-1388865335)
+        If GetPortChoice9MenuItem().Checked = True Then Return StringTable.GetString(-1388865284)
         Return StringTable.GetString(-1388865276)
 
     End Function
@@ -599,14 +599,14 @@ Partial Friend NotInheritable Class MainForm2
 
     Private Sub OnPrimaryModeClick(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            If Not GetMenuCommand37().Checked Then
-                GetMenuCommand37().Checked = True
-                GetMenuCommand38().Checked = False
+            If Not GetAdvancedModeMenuItem().Checked Then
+                GetAdvancedModeMenuItem().Checked = True
+                GetStandardModeMenuItem().Checked = False
             End If
 
             ScanUtilities.ActiveProfile.SaveSettings()
-            ScanUtilities.IsRunning = GetMenuCommand37().Checked
-            LoadGrid(GetComboBoxSlot49().Text, ScanUtilities.IsRunning, True)
+            ScanUtilities.IsRunning = GetAdvancedModeMenuItem().Checked
+            LoadGrid(GetEcuComboBox().Text, ScanUtilities.IsRunning, True)
 
         Catch ex As System.Exception
             Cursor.Current = Cursors.Default
@@ -619,14 +619,14 @@ Partial Friend NotInheritable Class MainForm2
 
     Private Sub OnSecondaryModeClick(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            If Not GetMenuCommand38().Checked Then
-                GetMenuCommand38().Checked = True
-                GetMenuCommand37().Checked = False
+            If Not GetStandardModeMenuItem().Checked Then
+                GetStandardModeMenuItem().Checked = True
+                GetAdvancedModeMenuItem().Checked = False
             End If
 
             ScanUtilities.ActiveProfile.SaveSettings()
-            ScanUtilities.IsRunning = GetMenuCommand37().Checked
-            LoadGrid(GetComboBoxSlot49().Text, ScanUtilities.IsRunning, True)
+            ScanUtilities.IsRunning = GetAdvancedModeMenuItem().Checked
+            LoadGrid(GetEcuComboBox().Text, ScanUtilities.IsRunning, True)
 
         Catch ex As System.Exception
             Cursor.Current = Cursors.Default

@@ -167,7 +167,7 @@ Partial Friend NotInheritable Class MainForm2
 
         If bB Then
             ScanUtilities.ActiveProfile.LoadSettings()
-            LoadGrid(GetComboBoxSlot49().Text, ScanUtilities.IsRunning, True)
+            LoadGrid(GetEcuComboBox().Text, ScanUtilities.IsRunning, True)
         Else
 
             ScanUtilities.ActiveProfile.Detach()
@@ -369,7 +369,7 @@ resetState:
             SpinWaitMilliseconds(400)
         End If
 
-        If CommFailed AndAlso GetMenuEntry16().Checked AndAlso GetInputBox().Text = "" AndAlso Not IsAborted Then
+        If CommFailed AndAlso GetBaudFallbackMenuItem().Checked AndAlso GetInputBox().Text = "" AndAlso Not IsAborted Then
             ReportStatus("", LogLevel.Normal)
             ' A non-zero status from the speed change aborts with an exception before anything is
             ' sent at the new rate.
@@ -380,7 +380,7 @@ resetState:
             ReadValue(2)
             GetInputBox().Text = ""
             SaveSpeedSetting()
-        ElseIf CommFailed AndAlso GetMenuEntry16().Checked AndAlso GetInputBox().Text = "" AndAlso Not IsAborted Then
+        ElseIf CommFailed AndAlso GetBaudFallbackMenuItem().Checked AndAlso GetInputBox().Text = "" AndAlso Not IsAborted Then
             ReportStatus("", LogLevel.Normal)
             NativeApi.LastStatus = NativeApi.SetBaudRate(NativeApi.DeviceHandle, 15625)
             If NativeApi.LastStatus <> 0 Then Throw New ApplicationException("")
@@ -485,7 +485,7 @@ identify:
 
     Public Sub SaveLogEntry(ByRef message As String, ByRef details As String)
         ' Errors are written to the error log only while that menu option is checked.
-        If GetMenuEntry10().Checked Then ScanUtilities.WriteErrorLog(message, details, String.Empty, String.Empty)
+        If GetVerboseLoggingMenuItem().Checked Then ScanUtilities.WriteErrorLog(message, details, String.Empty, String.Empty)
     End Sub
 
     Friend Sub StartSession(ByVal mode As ScanUtilities.PanelState, ByVal fileName As String, ByVal append As Boolean, ByVal maxSize As Long)
@@ -525,9 +525,9 @@ identify:
             _session.SetStopBits(StopBits.One)
             _session.SetPortName(GetSortModeName())
             _session.SetProtocol(GetProtocol())
-            _session.SetFastMode(GetMenuCommand49().Checked)
+            _session.SetFastMode(GetPlaySoundsMenuItem().Checked)
             _session.SetMaxSize(maxSize)
-            _session.SetLogRaw(GetMenuEntry36().Checked)
+            _session.SetLogRaw(GetRawDataLogMenuItem().Checked)
 
             ' Inline mode runs synchronously and blocks the form until Run returns. It is used
             ' only when already on the UI thread.
@@ -586,7 +586,7 @@ identify:
             ReportStatus(e.GetException().Message, LogLevel.Error)
             ' Automatic reconnect happens only when not aborted, the option is on, and the link
             ' failed. PerfTicks counts attempts, and after 10000 the scan stops.
-            If Not IsAborted And GetMenuCommand40().Checked And CommFailed Then
+            If Not IsAborted And GetAutoReconnectMenuItem().Checked And CommFailed Then
                 ScanUtilities.PerfTicks += 1
                 If ScanUtilities.PerfTicks <= 10000 Then
                     ReleaseResources()

@@ -49,7 +49,7 @@ Partial Friend NotInheritable Class MainForm2
                 End If
             Case Protocol.SSM
                 ' SSM ECUs whose name contains "SH7" use the longer checksum text.
-                If GetComboBoxSlot49().Text.Contains("SH7") Then
+                If GetEcuComboBox().Text.Contains("SH7") Then
                     If Not (GetInputBox().Text = "CHECKSUM OK") Then
                         GetInputBox().BackColor = Color.Yellow
                     Else
@@ -76,7 +76,7 @@ Partial Friend NotInheritable Class MainForm2
         Try
             ' The key has no closing quote, so whatever stores this setting must build it byte for
             ' byte the same way.
-            Dim lInput As String = "SELECT " + GetProtocol().ToString + ",ECU='" + GetComboBoxSlot49().Text
+            Dim lInput As String = "SELECT " + GetProtocol().ToString + ",ECU='" + GetEcuComboBox().Text
 
             Select Case GetProtocol()
                 Case Protocol.Holden
@@ -92,7 +92,7 @@ Partial Friend NotInheritable Class MainForm2
                 Case Protocol.OBDII
                     Return ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388872128), lInput, "CHECKSUM OK ")
                 Case Protocol.SSM
-                    If GetComboBoxSlot49().Text.Contains("SH7") Then
+                    If GetEcuComboBox().Text.Contains("SH7") Then
                         Return ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388872128), lInput, "CHECKSUM OK")
                     End If
                     Return ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388872128), lInput, "SUM OK")
@@ -813,23 +813,23 @@ Partial Friend NotInheritable Class MainForm2
                 ScanUtilities.SerialConnection = New SerialPort
 
                 With ScanUtilities.SerialConnection
-                    If GetMenuCommand06().Checked Then
+                    If GetPortChoice1MenuItem().Checked Then
                         .PortName = "COM1"
-                    ElseIf GetMenuCommand07().Checked Then
+                    ElseIf GetPortChoice2MenuItem().Checked Then
                         .PortName = "COM2"
-                    ElseIf GetMenuCommand08().Checked Then
+                    ElseIf GetPortChoice3MenuItem().Checked Then
                         .PortName = "COM3"
-                    ElseIf GetMenuCommand09().Checked Then
+                    ElseIf GetPortChoice4MenuItem().Checked Then
                         .PortName = "COM4"
-                    ElseIf GetMenuCommand10().Checked Then
+                    ElseIf GetPortChoice5MenuItem().Checked Then
                         .PortName = "COM5"
-                    ElseIf GetMenuCommand11().Checked Then
+                    ElseIf GetPortChoice6MenuItem().Checked Then
                         .PortName = "COM6"
-                    ElseIf GetMenuCommand12().Checked Then
+                    ElseIf GetPortChoice7MenuItem().Checked Then
                         .PortName = "COM7"
-                    ElseIf GetMenuCommand13().Checked Then
+                    ElseIf GetPortChoice8MenuItem().Checked Then
                         .PortName = "COM8"
-                    ElseIf GetMenuCommand14().Checked Then
+                    ElseIf GetPortChoice9MenuItem().Checked Then
                         .PortName = "COM9"
                     End If
                     .BaudRate = baudRate
@@ -859,23 +859,23 @@ Partial Friend NotInheritable Class MainForm2
                 With ScanUtilities.SerialConnection
                     ' If no COM menu item is checked, PortName keeps the SerialPort default of
                     ' COM1.
-                    If GetMenuCommand06().Checked Then
+                    If GetPortChoice1MenuItem().Checked Then
                         .PortName = "COM1"
-                    ElseIf GetMenuCommand07().Checked Then
+                    ElseIf GetPortChoice2MenuItem().Checked Then
                         .PortName = "COM2"
-                    ElseIf GetMenuCommand08().Checked Then
+                    ElseIf GetPortChoice3MenuItem().Checked Then
                         .PortName = "COM3"
-                    ElseIf GetMenuCommand09().Checked Then
+                    ElseIf GetPortChoice4MenuItem().Checked Then
                         .PortName = "COM4"
-                    ElseIf GetMenuCommand10().Checked Then
+                    ElseIf GetPortChoice5MenuItem().Checked Then
                         .PortName = "COM5"
-                    ElseIf GetMenuCommand11().Checked Then
+                    ElseIf GetPortChoice6MenuItem().Checked Then
                         .PortName = "COM6"
-                    ElseIf GetMenuCommand12().Checked Then
+                    ElseIf GetPortChoice7MenuItem().Checked Then
                         .PortName = "COM7"
-                    ElseIf GetMenuCommand13().Checked Then
+                    ElseIf GetPortChoice8MenuItem().Checked Then
                         .PortName = "COM8"
-                    ElseIf GetMenuCommand14().Checked Then
+                    ElseIf GetPortChoice9MenuItem().Checked Then
                         .PortName = "COM9"
                     End If
                     .BaudRate = baudRate
@@ -898,7 +898,7 @@ Partial Friend NotInheritable Class MainForm2
 
     Private Sub ClearPortItems(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        GetListBoxSlot40().Items.Clear()
+        GetAlarmListBox().Items.Clear()
 
     End Sub
 

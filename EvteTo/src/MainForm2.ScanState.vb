@@ -304,29 +304,29 @@ Partial Friend NotInheritable Class MainForm2
     End Function
 
     Public Function GetInputLength() As Integer
-        Return Me.GetTextBoxSlot53().TextLength
+        Return Me.GetHexRequestTextBox().TextLength
     End Function
     Public Function GetInputLengthSafe() As Integer
         Try
             ' Off the UI thread, the read is marshalled through Invoke, which blocks until the UI
             ' thread answers.
-            If Me.GetTextBoxSlot53().InvokeRequired Then
-                Return CInt(Me.GetTextBoxSlot53().Invoke(New IntGetter(AddressOf GetInputLength)))
+            If Me.GetHexRequestTextBox().InvokeRequired Then
+                Return CInt(Me.GetHexRequestTextBox().Invoke(New IntGetter(AddressOf GetInputLength)))
             Else
-                Return Me.GetTextBoxSlot53().TextLength
+                Return Me.GetHexRequestTextBox().TextLength
             End If
         Finally
         End Try
     End Function
     Public Function GetInputText() As String
-        Return Me.GetTextBoxSlot53().Text
+        Return Me.GetHexRequestTextBox().Text
     End Function
     Public Function GetInputTextSafe() As String
         Try
-            If Me.GetTextBoxSlot53().InvokeRequired Then
-                Return CStr(Me.GetTextBoxSlot53().Invoke(New StringGetter(AddressOf GetInputText)))
+            If Me.GetHexRequestTextBox().InvokeRequired Then
+                Return CStr(Me.GetHexRequestTextBox().Invoke(New StringGetter(AddressOf GetInputText)))
             Else
-                Return Me.GetTextBoxSlot53().Text
+                Return Me.GetHexRequestTextBox().Text
             End If
         Finally
         End Try
@@ -419,16 +419,16 @@ Partial Friend NotInheritable Class MainForm2
     ''' True while a scan is running, because ToggleScan sets this text when it starts one.
     ''' </summary>
     Public Function IsStartLabel() As Boolean
-        Return Me.GetButtonSlot42().Text = StringTable.GetText(-1388891829)
+        Return Me.GetScanButton().Text = StringTable.GetText(-1388891829)
     End Function
 
     Public Sub ToggleScan()
         Try
             ' The button text decides the action. This text starts a scan, and any other text
             ' stops one. StopScan sets this same text back, so the next click starts again.
-            If Me.GetButtonSlot42().Text = StringTable.GetText(-1388891821) Then
+            If Me.GetScanButton().Text = StringTable.GetText(-1388891821) Then
                 Try
-                    If Me.GetComboBoxSlot49().Text = String.Empty Then
+                    If Me.GetEcuComboBox().Text = String.Empty Then
 
                         MessageBox.Show(StringTable.GetText(-1388859685))
                         Return
@@ -449,7 +449,7 @@ Partial Friend NotInheritable Class MainForm2
                 ScanUtilities.AppSettings.SaveToFile()
                 ' This is the text IsStartLabel tests for, so IsStartLabel is True while a scan
                 ' runs.
-                Me.GetButtonSlot42().Text = StringTable.GetText(-1388891829)
+                Me.GetScanButton().Text = StringTable.GetText(-1388891829)
                 ' The performance counter restarts at zero for every scan.
                 ScanUtilities.PerfTicks = 0
                 StartScan()
@@ -470,7 +470,7 @@ Partial Friend NotInheritable Class MainForm2
                 If _session IsNot Nothing Then
                     _session.SetCancelled(True)
                 End If
-                Me.GetButtonSlot42().Text = StringTable.GetText(-1388859760)
+                Me.GetScanButton().Text = StringTable.GetText(-1388859760)
             End If
         Catch ex As Exception
             ReportStatus(ex.Message, LogLevel.Failure)
@@ -480,7 +480,7 @@ Partial Friend NotInheritable Class MainForm2
 
 
     Private Sub SetStatusColor(ByVal statusColor As Color)
-        Me.GetListBoxSlot40().BackColor = statusColor
+        Me.GetAlarmListBox().BackColor = statusColor
         Me.GetStatusLabel().BackColor = statusColor
     End Sub
 
@@ -637,7 +637,7 @@ Partial Friend NotInheritable Class MainForm2
 
     Public Sub WriteTraceLog()
 
-        If Me.GetMenuItemSlot59().Checked Then
+        If Me.GetLogToFileMenuItem().Checked Then
             Dim logFile As String = ScanUtilities.LastFileName & StringTable.GetText(-1388867355) & Format(Now, StringTable.GetText(-1388867425)) & StringTable.GetText(-1388867403)
             ' Opens in append mode, so an existing file of the same name is extended. The writer
             ' stays open until StopScan closes it.
@@ -658,7 +658,7 @@ Partial Friend NotInheritable Class MainForm2
 
             End If
         Next setting
-        Me.GetButtonSlot42().Text = StringTable.GetText(-1388891821)
+        Me.GetScanButton().Text = StringTable.GetText(-1388891821)
         SetStatusColor(Color.FromName(StringTable.GetText(-1388867400)))
 
         Me.GetRefreshTimer().Enabled = False
@@ -668,7 +668,7 @@ Partial Friend NotInheritable Class MainForm2
         Me.GetPlaybackButton().Enabled = True
 
         _pollTimer.Stop()
-        If Me.GetMenuCommand49().Checked Then
+        If Me.GetPlaySoundsMenuItem().Checked Then
             Dim player As New EvteTo.Sound
             EvteTo.Sound.PlayWaveFile(ScanUtilities.LogFolder & StringTable.GetText(-1388867411))
         End If

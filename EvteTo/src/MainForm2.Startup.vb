@@ -142,14 +142,14 @@ Partial Friend NotInheritable Class MainForm2
             ' skipped.
             LoadFileList(String.Empty, True, False)
             If ScanUtilities.AppSettings.GetString("pidlist", "mode", "none") = "advanced" Then
-                GetMenuCommand37().Checked = True
-                GetMenuCommand38().Checked = False
+                GetAdvancedModeMenuItem().Checked = True
+                GetStandardModeMenuItem().Checked = False
             Else
-                GetMenuCommand37().Checked = False
-                GetMenuCommand38().Checked = True
+                GetAdvancedModeMenuItem().Checked = False
+                GetStandardModeMenuItem().Checked = True
             End If
             ' IsRunning mirrors whether advanced mode is checked.
-            ScanUtilities.IsRunning = GetMenuCommand37().Checked
+            ScanUtilities.IsRunning = GetAdvancedModeMenuItem().Checked
 
         Catch ex As Exception
             MsgBox("Error loading mainform config " & ex.Message)
@@ -177,8 +177,8 @@ Partial Friend NotInheritable Class MainForm2
             ' unknown value falls back to "0".
             GetPrimaryRadio().Checked = False
             GetAltRadio().Checked = False
-            GetRadioButtonSlot50().Checked = False
-            GetRadioButtonSlot8().Checked = False
+            GetUsbDirectRadioButton().Checked = False
+            GetPassThruRadioButton().Checked = False
 
             Select Case hardwareType
                 Case "1"
@@ -186,22 +186,22 @@ Partial Friend NotInheritable Class MainForm2
                 Case "2"
                     GetAltRadio().Checked = True
                 Case "0"
-                    GetRadioButtonSlot50().Checked = True
+                    GetUsbDirectRadioButton().Checked = True
                 Case "3"
-                    GetRadioButtonSlot8().Checked = True
+                    GetPassThruRadioButton().Checked = True
                 Case Else
                     hardwareType = "0"
-                    GetRadioButtonSlot50().Checked = True
+                    GetUsbDirectRadioButton().Checked = True
             End Select
 
             protocolName = ScanUtilities.AppSettings.GetString("pidlist", "procotolname", String.Empty)
             ' These boxes are cleared so only the saved protocol's box is checked.
-            GetOptionCheckBox56().Checked = False
+            GetMutiiProtocolCheckBox().Checked = False
             GetDsmCheckBox().Checked = False
-            GetOptionCheckBox58().Checked = False
-            GetOptionCheckBox59().Checked = False
+            GetSsmProtocolCheckBox().Checked = False
+            GetNissanProtocolCheckBox().Checked = False
             GetObdiCheckBox().Checked = False
-            GetOptionCheckBox57().Checked = False
+            GetObdiiProtocolCheckBox().Checked = False
             GetExportCheckBox().Checked = False
             Dim ecuDefault As String = ScanUtilities.AppSettings.GetString("pidlist", "selectedcnm", String.Empty)
             ' The input box is filled from a per-protocol setting named "device" plus the enum
@@ -211,7 +211,7 @@ Partial Friend NotInheritable Class MainForm2
                 Case "ISO"
                     Dim keyName As String = "device" & Protocol.MUTII.ToString & "PID"
                     GetInputBox().Text = ScanUtilities.AppSettings.GetString("pidlist", keyName, String.Empty)
-                    GetOptionCheckBox56().Checked = True
+                    GetMutiiProtocolCheckBox().Checked = True
                 Case "SAE J1850 PWM"
                     Dim keyName As String = "device" & Protocol.DSM.ToString & "PID"
                     GetInputBox().Text = ScanUtilities.AppSettings.GetString("pidlist", keyName, String.Empty)
@@ -219,11 +219,11 @@ Partial Friend NotInheritable Class MainForm2
                 Case "SAE J1850 VPW"
                     Dim keyName As String = "device" & GetProtocol().ToString & ecuDefault
                     GetInputBox().Text = ScanUtilities.AppSettings.GetString("pidlist", keyName, String.Empty)
-                    GetOptionCheckBox58().Checked = True
+                    GetSsmProtocolCheckBox().Checked = True
                 Case "LS CAN"
                     Dim keyName As String = "device" & Protocol.Nissan.ToString & "PID"
                     GetInputBox().Text = ScanUtilities.AppSettings.GetString("pidlist", keyName, String.Empty)
-                    GetOptionCheckBox59().Checked = True
+                    GetNissanProtocolCheckBox().Checked = True
                 Case "UART"
                     Dim keyName As String = "device" & Protocol.OBDI.ToString & "PID"
                     GetInputBox().Text = ScanUtilities.AppSettings.GetString("pidlist", keyName, String.Empty)
@@ -231,7 +231,7 @@ Partial Friend NotInheritable Class MainForm2
                 Case "I2C S-W"
                     Dim keyName As String = "device" & Protocol.OBDII.ToString & "PID"
                     GetInputBox().Text = ScanUtilities.AppSettings.GetString("pidlist", keyName, String.Empty)
-                    GetOptionCheckBox57().Checked = True
+                    GetObdiiProtocolCheckBox().Checked = True
                 Case "DS II"
                     Dim keyName As String = "device" & Protocol.Holden.ToString & "PID"
                     GetInputBox().Text = ScanUtilities.AppSettings.GetString("pidlist", keyName, String.Empty)
@@ -239,28 +239,28 @@ Partial Friend NotInheritable Class MainForm2
                 Case "CAN"
                     Dim keyName As String = "device" & Protocol.CAN.ToString & "PID"
                     GetInputBox().Text = ScanUtilities.AppSettings.GetString("pidlist", keyName, String.Empty)
-                    GetCheckBoxSlot12().Checked = True
+                    GetCanProtocolCheckBox().Checked = True
                 Case Else
                     Dim keyName As String = "device" & Protocol.MUTII.ToString & "PID"
                     GetInputBox().Text = ScanUtilities.AppSettings.GetString("pidlist", keyName, String.Empty)
                     protocolName = "ISO"
-                    GetOptionCheckBox56().Checked = True
+                    GetMutiiProtocolCheckBox().Checked = True
 
             End Select
 
             UpdateButtonColors()
             ' A missing setting counts as "Maximized", so this item is checked by default.
             GetMenuCommand35().Checked = IIf(ScanUtilities.AppSettings.GetString("pidlist", "showcodes", "Maximized") = "Maximized", True, False)
-            GetMenuCommand49().Checked = IIf(ScanUtilities.AppSettings.GetString("pidlist", "windowstate", "Normal") = "Maximized", True, False)
-            GetComboBoxSlot49().Text = ecuDefault
+            GetPlaySoundsMenuItem().Checked = IIf(ScanUtilities.AppSettings.GetString("pidlist", "windowstate", "Normal") = "Maximized", True, False)
+            GetEcuComboBox().Text = ecuDefault
 
             Try
                 Dim ecuName As String = ScanUtilities.AppSettings.GetString("pidlist", "ecuname", String.Empty)
-                For Each item As String In GetComboBoxSlot11().Items
+                For Each item As String In GetTroubleCodeEcuComboBox().Items
                     ' Dashes in the saved ECU name become asterisks before the prefix match. The
                     ' first matching item wins, and with no match the text is left unchanged.
                     If item.StartsWith(ecuName.Replace("-", "*")) Then
-                        GetComboBoxSlot11().Text = item
+                        GetTroubleCodeEcuComboBox().Text = item
                         Exit For
                     End If
                 Next
@@ -300,13 +300,13 @@ Partial Friend NotInheritable Class MainForm2
             MsgBox("Errorsetting selected interface " & ex.Message)
         End Try
         'config for start up selection
-        If GetRadioButtonSlot50().Checked Then
+        If GetUsbDirectRadioButton().Checked Then
             ScanUtilities.LeftPanelState = ScanUtilities.PanelState.UsbDirect
         ElseIf GetAltRadio().Checked Then
             ScanUtilities.LeftPanelState = ScanUtilities.PanelState.SerialAdapter
         ElseIf GetPrimaryRadio().Checked Then
             ScanUtilities.LeftPanelState = ScanUtilities.PanelState.Serial
-        ElseIf GetRadioButtonSlot8().Checked Then
+        ElseIf GetPassThruRadioButton().Checked Then
             ScanUtilities.LeftPanelState = ScanUtilities.PanelState.PassThru
         End If
         Try
@@ -317,7 +317,7 @@ Partial Friend NotInheritable Class MainForm2
         Try
             ' Interval is in milliseconds, so the timer fires every 3 seconds.
             GetRefreshTimer().Interval = 3000
-            GetButtonSlot42().Focus()
+            GetScanButton().Focus()
             ' A negative value means no position was supplied. Non-negative values override the
             ' saved layout applied earlier.
             If _savedLeft >= 0 Then
@@ -361,7 +361,7 @@ Partial Friend NotInheritable Class MainForm2
         End Try
     End Sub
     Public Sub LoadFileList(ByVal filter As String, ByVal clearItems As Boolean, ByVal matchStart As Boolean)
-        If clearItems Then GetComboBoxSlot49().Items.Clear()
+        If clearItems Then GetEcuComboBox().Items.Clear()
         ScanUtilities.ResourceStrings.Clear()
         ScanUtilities.ResourceOverrides.Clear()
         Dim files As New List(Of String)
@@ -386,14 +386,14 @@ Partial Friend NotInheritable Class MainForm2
                 If matchStart Then
                     If filter <> String.Empty AndAlso node.Attributes.GetNamedItem("name").Value.StartsWith(filter) Then
                         If node.Attributes.GetNamedItem("name").Value <> String.Empty Then
-                            GetComboBoxSlot49().Items.Add(node.Attributes.GetNamedItem("name").Value)
+                            GetEcuComboBox().Items.Add(node.Attributes.GetNamedItem("name").Value)
 
                         End If
 
                     End If
                 Else
                     If filter <> String.Empty AndAlso node.Attributes.GetNamedItem("name").Value.Contains(filter) Then
-                        GetComboBoxSlot49().Items.Add(node.Attributes.GetNamedItem("name").Value)
+                        GetEcuComboBox().Items.Add(node.Attributes.GetNamedItem("name").Value)
 
                     End If
                 End If
@@ -463,7 +463,7 @@ Partial Friend NotInheritable Class MainForm2
             Else
                 ' Button2 (No) is the default, so pressing Enter does not save.
                 If MessageBox.Show("The program config has changed. Do you wish to save this config for:" & vbNewLine & Join(ResultItems.ToArray, vbNewLine), "Save config for next run", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
-                    SaveConfigFor(ScanUtilities.LeftPanelState, GetComboBoxSlot49().Text, False)
+                    SaveConfigFor(ScanUtilities.LeftPanelState, GetEcuComboBox().Text, False)
 
                 End If
 

@@ -26,11 +26,11 @@ Partial Friend NotInheritable Class MainForm2
             If _isSessionOpen Then Return
             ' In Visual Basic's late-bound string comparison, Nothing equals an empty string, so
             ' having no selection also shows this notice.
-            If GetComboBoxSlot11().SelectedItem = String.Empty Then
+            If GetTroubleCodeEcuComboBox().SelectedItem = String.Empty Then
                 MessageBox.Show(StringTable.egs(-1388849517))
                 Return
             End If
-            Dim selected As String = CStr(GetComboBoxSlot11().SelectedItem)
+            Dim selected As String = CStr(GetTroubleCodeEcuComboBox().SelectedItem)
             ' If the item contains the marker text, only the part before the first "(" is kept,
             ' trimmed. For example, "Port A (x)" becomes "Port A".
             If selected.IndexOf(StringTable.egs(-1388889590)) >= 0 Then
@@ -41,7 +41,7 @@ Partial Friend NotInheritable Class MainForm2
             _isSessionOpen = False
         Catch ex As Exception
             ' Errors are added to the log text box instead of being rethrown.
-            GetTextBoxSlot64().Text &= ex.Message & StringTable.egs(-1388890586)
+            GetTroubleCodeTextBox().Text &= ex.Message & StringTable.egs(-1388890586)
             ' The flag is cleared here too, so a failure inside lak does not block every later
             ' selection.
             _isSessionOpen = False

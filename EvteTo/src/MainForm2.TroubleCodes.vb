@@ -9,7 +9,7 @@ Partial Friend NotInheritable Class MainForm2
         ' Both statements after Then belong to the single-line If. When the button text does not
         ' match, the message is set and the method returns before any state or protocol is
         ' changed.
-        If Me.GetButtonSlot42().Text <> StringTable.GetString(-1388891821) Then Me.GetTextBoxSlot64().Text = StringTable.GetString(-1388844286) : Exit Sub
+        If Me.GetScanButton().Text <> StringTable.GetString(-1388891821) Then Me.GetTroubleCodeTextBox().Text = StringTable.GetString(-1388844286) : Exit Sub
         Me.IsAborted = False
         ' Captured before the loop, so a retry pass still restores the settings that were active
         ' before the first pass.
@@ -22,7 +22,7 @@ Partial Friend NotInheritable Class MainForm2
         Do
             ' clearResponse is forced True before a retry, so the second pass always starts with
             ' an empty last-response box.
-            If clearResponse Then Me.GetTextBoxSlot64().Text = String.Empty
+            If clearResponse Then Me.GetTroubleCodeTextBox().Text = String.Empty
             Try
                 ' ResultItems is kept between calls; clearing it on every pass keeps a retry from
                 ' listing items twice.
@@ -71,8 +71,8 @@ Partial Friend NotInheritable Class MainForm2
                         ' Exit Select skips the remaining requests and goes straight to the
                         ' restore steps.
                         If Me.IsAborted Then Exit Select
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388844409) & Me.CurrentCommand & StringTable.GetString(-1388890586)
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388844522) & Me.CurrentCommand & StringTable.GetString(-1388890586)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388844409) & Me.CurrentCommand & StringTable.GetString(-1388890586)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388844522) & Me.CurrentCommand & StringTable.GetString(-1388890586)
                         ' DoEvents lets the text box repaint before the requests below.
                         Application.DoEvents()
                         Me.SendHexRequest(StringTable.GetString(-1388840653), 12)
@@ -92,17 +92,17 @@ Partial Friend NotInheritable Class MainForm2
                         If Me.IsAborted Then Exit Select
                         Dim statusC As Integer = Me.LastValue
 
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388845459) & Format(Now, StringTable.GetString(-1388890577)) & StringTable.GetString(-1388890586)
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388844494)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388845459) & Format(Now, StringTable.GetString(-1388890577)) & StringTable.GetString(-1388890586)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388844494)
 
                         ' When both are zero there is nothing to list, and statusC is not decoded.
                         If (statusA = 0 And statusB = 0) Then
-                            Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388844502)
+                            Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388844502)
                         Else
                             Dim statusFlags As List(Of String) = Me.DecodeStatusFlags(statusA, statusB, statusC)
                             For Each statusFlag As String In statusFlags
                                 Me.ResultItems.Add(statusFlag)
-                                Me.GetTextBoxSlot64().Text &= statusFlag & StringTable.GetString(-1388890586)
+                                Me.GetTroubleCodeTextBox().Text &= statusFlag & StringTable.GetString(-1388890586)
                             Next
                         End If
 
@@ -110,7 +110,7 @@ Partial Friend NotInheritable Class MainForm2
                         Me.SetProtocol(Protocol.MUTII)
                         Me.OpenSession(StringTable.GetString(-1388861666), False, Protocol.MUTII, 0)
                         If Me.IsAborted Then Exit Select
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388844666) & Me.CurrentCommand & StringTable.GetString(-1388890586)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388844666) & Me.CurrentCommand & StringTable.GetString(-1388890586)
 
                         Me.SendHexRequest(StringTable.GetString(-1388874093), 12)
                         Me.ReadResponse()
@@ -144,16 +144,16 @@ Partial Friend NotInheritable Class MainForm2
 
                         ' This assignment replaces the text box contents, dropping the command
                         ' line appended just above. The first case appends instead.
-                        Me.GetTextBoxSlot64().Text = StringTable.GetString(-1388845459) & Format(Now, StringTable.GetString(-1388890577)) & StringTable.GetString(-1388890586)
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388844494)
+                        Me.GetTroubleCodeTextBox().Text = StringTable.GetString(-1388845459) & Format(Now, StringTable.GetString(-1388890577)) & StringTable.GetString(-1388890586)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388844494)
 
                         Dim monitorFlags As List(Of String) = Me.DecodeMonitorFlags(monitor1, monitor2, monitor3, monitor4, monitor5, monitor6)
                         If monitorFlags.Count = 0 Then
-                            Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388843626)
+                            Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388843626)
                         Else
                             For Each monitorFlag As String In monitorFlags
                                 Me.ResultItems.Add(monitorFlag)
-                                Me.GetTextBoxSlot64().Text &= monitorFlag & StringTable.GetString(-1388890586)
+                                Me.GetTroubleCodeTextBox().Text &= monitorFlag & StringTable.GetString(-1388890586)
                             Next
                         End If
 
@@ -161,7 +161,7 @@ Partial Friend NotInheritable Class MainForm2
                         Me.SetProtocol(Protocol.MUTII)
                         Me.OpenSession(StringTable.GetString(-1388861598), False, Protocol.MUTII, 0)
                         If Me.IsAborted Then Exit Select
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388844666) & Me.CurrentCommand & StringTable.GetString(-1388890586)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388844666) & Me.CurrentCommand & StringTable.GetString(-1388890586)
 
                         Me.SendHexRequest(StringTable.GetString(-1388843689), 12)
                         Me.ReadResponse()
@@ -183,16 +183,16 @@ Partial Friend NotInheritable Class MainForm2
                         If Me.IsAborted Then Exit Select
                         Dim flag4 As Integer = Me.LastValue
 
-                        Me.GetTextBoxSlot64().Text = StringTable.GetString(-1388845459) & Format(Now, StringTable.GetString(-1388890577)) & StringTable.GetString(-1388890586)
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388844494)
+                        Me.GetTroubleCodeTextBox().Text = StringTable.GetString(-1388845459) & Format(Now, StringTable.GetString(-1388890577)) & StringTable.GetString(-1388890586)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388844494)
 
                         Dim flagLabels As List(Of String) = Me.GetFlagLabels(flag1, flag2, flag3, flag4)
                         If flagLabels.Count = 0 Then
-                            Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388843661)
+                            Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388843661)
                         Else
                             For Each flagLabel As String In flagLabels
                                 Me.ResultItems.Add(flagLabel)
-                                Me.GetTextBoxSlot64().Text &= flagLabel & StringTable.GetString(-1388890586)
+                                Me.GetTroubleCodeTextBox().Text &= flagLabel & StringTable.GetString(-1388890586)
                             Next
                         End If
 
@@ -201,7 +201,7 @@ Partial Friend NotInheritable Class MainForm2
                         Me.SetProtocol(Protocol.OBDII)
 
                         Me.ConnectWithRetry()
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388844666) & Me.CurrentCommand & StringTable.GetString(-1388890586)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388844666) & Me.CurrentCommand & StringTable.GetString(-1388890586)
 
                         SpinWaitMilliseconds(ScanUtilities.SampleIndex)
                         SendRequest(True, StringTable.GetString(-1388843728), True, 10)
@@ -216,8 +216,8 @@ Partial Friend NotInheritable Class MainForm2
                         Dim codeTotal As Integer = Me.ResponseBytes(5) And &H7F
 
                         If codeTotal = 0 Then
-                            Me.GetTextBoxSlot64().Text = StringTable.GetString(-1388845459) & Format(Now, StringTable.GetString(-1388890577)) & StringTable.GetString(-1388890586)
-                            Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388843813)
+                            Me.GetTroubleCodeTextBox().Text = StringTable.GetString(-1388845459) & Format(Now, StringTable.GetString(-1388890577)) & StringTable.GetString(-1388890586)
+                            Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388843813)
                         Else
                             ' Each reply frame is 11 bytes and holds up to three two-byte codes.
                             ' Example: 4 codes give 4 / 3, rounded up to 2 frames, and 22
@@ -246,30 +246,30 @@ Partial Friend NotInheritable Class MainForm2
                                     End If
                                 Next
                             Next
-                            Me.GetTextBoxSlot64().Text = StringTable.GetString(-1388845459) & Format(Now, StringTable.GetString(-1388890577)) & StringTable.GetString(-1388890586)
-                            Me.GetTextBoxSlot64().Text &= codeTotal.ToString() & StringTable.GetString(-1388843797)
-                            Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388843856)
-                            Me.GetTextBoxSlot64().Text &= obdCodes & StringTable.GetString(-1388890586)
+                            Me.GetTroubleCodeTextBox().Text = StringTable.GetString(-1388845459) & Format(Now, StringTable.GetString(-1388890577)) & StringTable.GetString(-1388890586)
+                            Me.GetTroubleCodeTextBox().Text &= codeTotal.ToString() & StringTable.GetString(-1388843797)
+                            Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388843856)
+                            Me.GetTroubleCodeTextBox().Text &= obdCodes & StringTable.GetString(-1388890586)
                         End If
 
                     Case StringTable.GetString(-1388843957)
                         Me.SetProtocol(Protocol.SSMII)
                         Me.OpenSession(StringTable.GetString(-1388861659), False, Protocol.SSMII, 1200 * 4)
                         If Me.IsAborted Then Exit Select
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388844666) & Me.CurrentCommand & StringTable.GetString(-1388890586)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388844666) & Me.CurrentCommand & StringTable.GetString(-1388890586)
                         Me.SendHexRequest(StringTable.GetString(-1388843909), 12)
                         ' The returned length is only logged; the scans below read ResponseBytes
                         ' regardless.
                         Dim frameLength As Integer = Me.ReadFrameLength(10)
 
-                        Me.GetTextBoxSlot64().Text = StringTable.GetString(-1388845459) & Format(Now, StringTable.GetString(-1388890577)) & StringTable.GetString(-1388890586)
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388844002) & Me.ResponseBytes(1).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388890586)
+                        Me.GetTroubleCodeTextBox().Text = StringTable.GetString(-1388845459) & Format(Now, StringTable.GetString(-1388890577)) & StringTable.GetString(-1388890586)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388844002) & Me.ResponseBytes(1).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388890586)
                         Me.WriteLog(StringTable.GetString(-1388863935) & frameLength.ToString() & StringTable.GetString(-1388863887))
                         Me.SendHexRequest(StringTable.GetString(-1388843969), 12)
                         frameLength = Me.ReadFrameLength(40)
                         Me.WriteLog(StringTable.GetString(-1388863935) & frameLength.ToString() & StringTable.GetString(-1388863887))
 
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388843114)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388843114)
 
                         ' Scans bytes 1 to 11, bit 7 down to 0, so up to 88 labels are added in
                         ' that order. Example: a byte 1 of &H05 adds the labels for (1, 2) and (1,
@@ -280,7 +280,7 @@ Partial Friend NotInheritable Class MainForm2
                             While bit >= 0
                                 If (Me.ResponseBytes(byteIndex) And CLng(2 ^ bit)) <> 0 Then
                                     Me.ResultItems.Add(Me.GetCellLabel(byteIndex, bit))
-                                    Me.GetTextBoxSlot64().Text &= Me.GetCellLabel(byteIndex, bit) & StringTable.GetString(-1388890586)
+                                    Me.GetTroubleCodeTextBox().Text &= Me.GetCellLabel(byteIndex, bit) & StringTable.GetString(-1388890586)
                                 End If
                                 bit = bit - 1
                             End While
@@ -293,14 +293,14 @@ Partial Friend NotInheritable Class MainForm2
                         frameLength = Me.ReadFrameLength(40)
                         Me.WriteLog(StringTable.GetString(-1388863935) & frameLength.ToString() & StringTable.GetString(-1388863887))
 
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388843159)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388843159)
                         Dim pendingIndex As Integer = 1
                         While pendingIndex <= 11
                             Dim pendingBit As Integer = 7
                             While pendingBit >= 0
                                 If (Me.ResponseBytes(pendingIndex) And CLng(2 ^ pendingBit)) <> 0 Then
                                     Me.ResultItems.Add(Me.GetCellLabel(pendingIndex, pendingBit))
-                                    Me.GetTextBoxSlot64().Text &= Me.GetCellLabel(pendingIndex, pendingBit) & StringTable.GetString(-1388890586)
+                                    Me.GetTroubleCodeTextBox().Text &= Me.GetCellLabel(pendingIndex, pendingBit) & StringTable.GetString(-1388890586)
                                 End If
                                 pendingBit = pendingBit - 1
                             End While
@@ -319,14 +319,14 @@ Partial Friend NotInheritable Class MainForm2
                         End If
 
                         If Not Me.TryBeginSession() Then Exit Select
-                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388843281) & mode & StringTable.GetString(-1388843365)
+                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388843281) & mode & StringTable.GetString(-1388843365)
                         ' An exception from this opening request is ignored and the read
                         ' continues. Only a reply whose byte 5 is not &H41 stops it.
                         Try
                             If mode = StringTable.GetString(-1388843216) OrElse mode = StringTable.GetString(-1388843219) Then
                                 Me.SendTwoPartRequest(StringTable.GetString(-1388843332), StringTable.GetString(-1388866695), StringTable.GetString(-1388866706), StringTable.GetString(-1388866695), StringTable.GetString(-1388866793))
                                 If Me.ResponseBytes(5) <> &H41 Then
-                                    Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388843351) & Me.ResponseBytes(5).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388843393)
+                                    Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388843351) & Me.ResponseBytes(5).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388843393)
                                     Exit Select
                                 End If
                             End If
@@ -381,15 +381,15 @@ Partial Friend NotInheritable Class MainForm2
                                             Me.SendTwoPartRequest(StringTable.GetString(-1388843505) & frameId & StringTable.GetString(-1388843472), StringTable.GetString(-1388866695), frameId, StringTable.GetString(-1388866695), replyId)
                                             If Me.ResponseBytes(5) <> &H50 Then
                                                 If Me.ResponseBytes(5) = &H7F Then
-                                                    Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388843483) & Me.ResponseBytes(5).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388843393)
+                                                    Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388843483) & Me.ResponseBytes(5).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388843393)
                                                     Exit While
                                                 Else
-                                                    Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388850701) & Me.ResponseBytes(5).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388843393)
+                                                    Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388850701) & Me.ResponseBytes(5).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388843393)
                                                     Exit While
                                                 End If
                                             End If
                                         Else
-                                            Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388850701) & Me.ResponseBytes(5).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388843393)
+                                            Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388850701) & Me.ResponseBytes(5).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388843393)
                                             Exit While
                                         End If
                                     End If
@@ -411,11 +411,11 @@ Partial Friend NotInheritable Class MainForm2
                             ' When neither position holds the expected reply byte, the value at
                             ' the offset in use is shown and the loop ends without another pass.
                             If Me.ResponseBytes(5) <> expectedReply AndAlso Me.ResponseBytes(6) <> expectedReply Then
-                                Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388850753) & Me.ResponseBytes(5 + headerOffset).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388843393)
+                                Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388850753) & Me.ResponseBytes(5 + headerOffset).ToString(StringTable.GetString(-1388867321)) & StringTable.GetString(-1388843393)
                                 Exit While
                             End If
 
-                            Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388850868)
+                            Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388850868)
                             ' In this layout the later frames hold three bytes per code; the other
                             ' suffix branch below uses two.
                             If requestSuffix = StringTable.GetString(-1388874158) Then
@@ -427,12 +427,12 @@ Partial Friend NotInheritable Class MainForm2
                                         codesRead += 1
                                     End If
                                     If codeList <> String.Empty Then
-                                        Me.GetTextBoxSlot64().Text &= codeCount.ToString() & StringTable.GetString(-1388850836)
-                                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388843856)
-                                        Me.GetTextBoxSlot64().Text &= codeList
+                                        Me.GetTroubleCodeTextBox().Text &= codeCount.ToString() & StringTable.GetString(-1388850836)
+                                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388843856)
+                                        Me.GetTroubleCodeTextBox().Text &= codeList
                                         codeList = String.Empty
                                     Else
-                                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388850893) & mode & StringTable.GetString(-1388850901)
+                                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388850893) & mode & StringTable.GetString(-1388850901)
                                     End If
 
                                     ' The first code's three bytes are 8, 9 and 10, so byte 11 is
@@ -504,7 +504,7 @@ Partial Friend NotInheritable Class MainForm2
                                                 index += 1
                                             End While
                                             If codeList <> String.Empty Then
-                                                Me.GetTextBoxSlot64().Text &= codeList
+                                                Me.GetTroubleCodeTextBox().Text &= codeList
                                                 codeList = String.Empty
                                             End If
                                         Next
@@ -519,12 +519,12 @@ Partial Friend NotInheritable Class MainForm2
                                         codesRead += 1
                                     End If
                                     If codeList <> String.Empty Then
-                                        Me.GetTextBoxSlot64().Text &= codeCount.ToString() & StringTable.GetString(-1388850836)
-                                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388843856)
-                                        Me.GetTextBoxSlot64().Text &= codeList
+                                        Me.GetTroubleCodeTextBox().Text &= codeCount.ToString() & StringTable.GetString(-1388850836)
+                                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388843856)
+                                        Me.GetTroubleCodeTextBox().Text &= codeList
                                         codeList = String.Empty
                                     Else
-                                        Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388851014) & mode & StringTable.GetString(-1388850901)
+                                        Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388851014) & mode & StringTable.GetString(-1388850901)
                                     End If
                                 End If
                             ElseIf headerOffset > 0 Then
@@ -542,17 +542,17 @@ Partial Friend NotInheritable Class MainForm2
                                     ' This suffix is only set for the second pass, so the count
                                     ' text distinguishes the two passes.
                                     If requestSuffix = StringTable.GetString(-1388843806) Then
-                                        Me.GetTextBoxSlot64().Text &= codeCount.ToString() & StringTable.GetString(-1388851030)
+                                        Me.GetTroubleCodeTextBox().Text &= codeCount.ToString() & StringTable.GetString(-1388851030)
                                     Else
-                                        Me.GetTextBoxSlot64().Text &= codeCount.ToString() & StringTable.GetString(-1388851080)
+                                        Me.GetTroubleCodeTextBox().Text &= codeCount.ToString() & StringTable.GetString(-1388851080)
                                     End If
-                                    Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388843856)
-                                    Me.GetTextBoxSlot64().Text &= codeList
+                                    Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388843856)
+                                    Me.GetTroubleCodeTextBox().Text &= codeList
                                     codeList = String.Empty
                                 ElseIf requestSuffix = StringTable.GetString(-1388843806) Then
-                                    Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388851145) & mode & StringTable.GetString(-1388851164)
+                                    Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388851145) & mode & StringTable.GetString(-1388851164)
                                 Else
-                                    Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388850240) & mode & StringTable.GetString(-1388850901)
+                                    Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388850240) & mode & StringTable.GetString(-1388850901)
                                 End If
 
                                 ' More than two codes requires the following frames. The same
@@ -640,7 +640,7 @@ Partial Friend NotInheritable Class MainForm2
                                         End If
 FlushCodes:
                                         If codeList <> String.Empty Then
-                                            Me.GetTextBoxSlot64().Text &= codeList
+                                            Me.GetTroubleCodeTextBox().Text &= codeList
                                             codeList = String.Empty
                                         End If
                                     Next
@@ -661,20 +661,20 @@ FlushCodes:
                                 End If
                                 If codeList <> String.Empty Then
                                     If requestSuffix = StringTable.GetString(-1388843806) Then
-                                        Me.GetTextBoxSlot64().Text &= codeCount.ToString() & StringTable.GetString(-1388851030)
+                                        Me.GetTroubleCodeTextBox().Text &= codeCount.ToString() & StringTable.GetString(-1388851030)
                                     Else
-                                        Me.GetTextBoxSlot64().Text &= codeCount.ToString() & StringTable.GetString(-1388851080)
+                                        Me.GetTroubleCodeTextBox().Text &= codeCount.ToString() & StringTable.GetString(-1388851080)
                                     End If
-                                    Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388843856)
-                                    Me.GetTextBoxSlot64().Text &= codeList
+                                    Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388843856)
+                                    Me.GetTroubleCodeTextBox().Text &= codeList
                                     codeList = String.Empty
                                 ElseIf requestSuffix = StringTable.GetString(-1388843806) Then
-                                    Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388851145) & mode & StringTable.GetString(-1388850901)
+                                    Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388851145) & mode & StringTable.GetString(-1388850901)
                                 Else
-                                    Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388850240) & mode & StringTable.GetString(-1388850901)
+                                    Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388850240) & mode & StringTable.GetString(-1388850901)
                                 End If
                             End If
-                            Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388890586)
+                            Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388890586)
                             ' The mode matched by StringTable.GetString(-1388843219) runs the loop
                             ' a second time with the other request suffix and reply byte &H43.
                             ' After that the suffix no longer matches, so the next check exits.
@@ -686,14 +686,14 @@ FlushCodes:
                                 codeList = String.Empty
                                 codeCount = 0
                                 codesRead = 0
-                                Me.GetTextBoxSlot64().Text &= StringTable.GetString(-1388850178)
+                                Me.GetTroubleCodeTextBox().Text &= StringTable.GetString(-1388850178)
                             Else
                                 Exit While
                             End If
                         End While
 
                     Case Else
-                        Me.GetTextBoxSlot64().Text = StringTable.GetString(-1388850429) & mode & StringTable.GetString(-1388890586)
+                        Me.GetTroubleCodeTextBox().Text = StringTable.GetString(-1388850429) & mode & StringTable.GetString(-1388890586)
                 End Select
                 ' Exit Select from any branch lands here, so aborted or refused reads still
                 ' restore the CAN variant and protocol. Continue Do skips these lines.
@@ -705,13 +705,13 @@ FlushCodes:
                 ' ActiveCanVariant as the CAN branch set it.
                 Me.SetProtocol(previousProtocol)
                 Me.WriteLog(ioEx.Message)
-                Me.GetTextBoxSlot64().Text &= ioEx.Message
+                Me.GetTroubleCodeTextBox().Text &= ioEx.Message
                 MessageBox.Show(ioEx.Message, StringTable.GetString(-1388860309))
                 Me.ResetSession(StringTable.GetString(-1388850482))
             Catch ex As Exception
                 Me.SetProtocol(previousProtocol)
                 Me.WriteLog(ex.Message)
-                Me.GetTextBoxSlot64().Text &= ex.Message
+                Me.GetTroubleCodeTextBox().Text &= ex.Message
                 Me.ResetSession(StringTable.GetString(-1388844961))
             End Try
             ' Reached after the Try, so a pass that ended in a handler is not repeated.

@@ -61,44 +61,44 @@ Partial Friend NotInheritable Class MainForm2
     Friend WithEvents InputBox As TextBox
     Friend WithEvents HintLabel As Label
     Friend WithEvents HelpTip As ToolTip
-    Friend WithEvents MenuEntry01 As MenuItem
+    Friend WithEvents RtsOffMenuItem As MenuItem
     Friend WithEvents MenuEntry02 As MenuItem
-    Friend WithEvents MenuEntry03 As MenuItem
+    Friend WithEvents InlineScanMenuItem As MenuItem
     Friend WithEvents MenuEntry04 As MenuItem
     Friend WithEvents MenuEntry05 As MenuItem
-    Friend WithEvents MenuEntry06 As MenuItem
+    Friend WithEvents OptionsMenuItem As MenuItem
     Friend WithEvents MenuEntry07 As MenuItem
     Friend WithEvents MenuEntry08 As MenuItem
-    Friend WithEvents MenuEntry09 As MenuItem
-    Friend WithEvents MenuEntry10 As MenuItem
+    Friend WithEvents NoSerialParserMenuItem As MenuItem
+    Friend WithEvents VerboseLoggingMenuItem As MenuItem
     Friend WithEvents ExportCheckBox As CheckBox
     Friend WithEvents MenuEntry11 As MenuItem
-    Friend WithEvents MenuEntry12 As MenuItem
+    Friend WithEvents RtsOnMenuItem As MenuItem
     Friend WithEvents AltRadio As RadioButton
     Friend WithEvents MenuEntry13 As MenuItem
     Friend WithEvents MenuEntry14 As MenuItem
     Friend WithEvents MenuEntry15 As MenuItem
-    Friend WithEvents MenuEntry16 As MenuItem
+    Friend WithEvents BaudFallbackMenuItem As MenuItem
     Friend WithEvents MenuEntry17 As MenuItem
     Friend WithEvents RowContextMenu As ContextMenuStrip
-    Friend WithEvents StripEntry01 As ToolStripMenuItem
+    Friend WithEvents EditRowMenuItem As ToolStripMenuItem
     Friend WithEvents MenuEntry18 As MenuItem
     Friend WithEvents MenuEntry19 As MenuItem
-    Friend WithEvents StripEntry02 As ToolStripMenuItem
-    Friend WithEvents StripEntry03 As ToolStripMenuItem
-    Friend WithEvents StripEntry04 As ToolStripMenuItem
+    Friend WithEvents MoveRowUpMenuItem As ToolStripMenuItem
+    Friend WithEvents MoveRowDownMenuItem As ToolStripMenuItem
+    Friend WithEvents SelectAllRowsMenuItem As ToolStripMenuItem
     Friend WithEvents MenuEntry20 As MenuItem
     Friend WithEvents RunButton As Button
     Friend WithEvents MenuEntry21 As MenuItem
     Friend WithEvents MenuEntry22 As MenuItem
     Friend WithEvents MenuEntry23 As MenuItem
     Friend WithEvents MenuEntry24 As MenuItem
-    Friend WithEvents MenuEntry25 As MenuItem
-    Friend WithEvents MenuEntry26 As MenuItem
+    Friend WithEvents GraphPanelMenuItem As MenuItem
+    Friend WithEvents MinimizeMenuItem As MenuItem
     Friend WithEvents MenuEntry27 As MenuItem
     Friend WithEvents MenuEntry28 As MenuItem
-    Friend WithEvents MenuEntry29 As MenuItem
-    Friend WithEvents MenuEntry30 As MenuItem
+    Friend WithEvents SaveSessionAsMenuItem As MenuItem
+    Friend WithEvents StatusFrameParserMenuItem As MenuItem
     Friend WithEvents MenuEntry31 As MenuItem
     Friend WithEvents MenuEntry32 As MenuItem
     Friend WithEvents MenuEntry33 As MenuItem
@@ -107,7 +107,7 @@ Partial Friend NotInheritable Class MainForm2
     Friend WithEvents StatusText As ToolStripStatusLabel
     Friend WithEvents MenuEntry34 As MenuItem
     Friend WithEvents MenuEntry35 As MenuItem
-    Friend WithEvents MenuEntry36 As MenuItem
+    Friend WithEvents RawDataLogMenuItem As MenuItem
     Friend WithEvents ResultGrid As DataGridView
     Friend WithEvents KeyColumn As DataGridViewTextBoxColumn
     Friend WithEvents ActionColumn As DataGridViewButtonColumn
@@ -119,7 +119,7 @@ Partial Friend NotInheritable Class MainForm2
     Friend WithEvents FilterBox As TextBox
     Friend WithEvents CountLabel As Label
     Friend WithEvents MenuEntry37 As MenuItem
-    Friend WithEvents MenuEntry38 As MenuItem
+    Friend WithEvents HelpMenuItem As MenuItem
 
 #End Region
 
@@ -150,7 +150,7 @@ Partial Friend NotInheritable Class MainForm2
             ' highlight.
             selection.FocusBackColor = selection.BackColor
             _formBinder = New FormBinder(Me)
-            _slotText = ToolStripMenuItemSlot22.Text
+            _slotText = DefaultProfileMenuItem.Text
         End If
     End Sub
 
@@ -160,9 +160,9 @@ Partial Friend NotInheritable Class MainForm2
 
     ' The alarm list box lists the alarms by name.
     Friend Sub PopulateAlarmListBox()
-        GetListBoxSlot40().Items.Clear()
+        GetAlarmListBox().Items.Clear()
         For Each item As Alarm In ScanUtilities.Alarms
-            GetListBoxSlot40().Items.Add(item.AlarmName)
+            GetAlarmListBox().Items.Add(item.AlarmName)
         Next
     End Sub
 
@@ -175,13 +175,13 @@ Partial Friend NotInheritable Class MainForm2
 
     ' At start-up the items saved for the chosen adapter and ECU become the current ones.
     Private Sub ApplyStartupSelection()
-        Dim items As String = ScanUtilities.AppSettings.GetString("pidlist", ScanUtilities.LeftPanelState.ToString() & ",ECU='" & GetComboBoxSlot49().Text, String.Empty)
+        Dim items As String = ScanUtilities.AppSettings.GetString("pidlist", ScanUtilities.LeftPanelState.ToString() & ",ECU='" & GetEcuComboBox().Text, String.Empty)
         If items <> String.Empty Then ResultItems = New ArrayList(items.Split(CChar(vbTab)))
     End Sub
 
     ' The designer builds the profile submenu and the select-all entry but leaves them out of the row menu.
     Private Sub FinishInitialization()
-        RowContextMenu.Items.AddRange(New ToolStripItem() {StripEntry04, ToolStripMenuItemSlot21})
+        RowContextMenu.Items.AddRange(New ToolStripItem() {SelectAllRowsMenuItem, ProfilesMenuItem})
     End Sub
 
     ' No server client exists in this program, so the command goes to the message log.
@@ -190,7 +190,7 @@ Partial Friend NotInheritable Class MainForm2
     End Sub
 
     Private Sub UpdateModeList(ByVal caption As String)
-        GetLabelSlot47().Text = caption
+        GetStatusCaptionLabel().Text = caption
     End Sub
 
     Private Sub ShowGraphPanel()
@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class MainForm2
     ' The ECU in use: its definition file, and the log the dyno chart loaded last.
     Friend ReadOnly Property Rom As RomInfo
         Get
-            Dim ecu As String = GetComboBoxSlot49().Text
+            Dim ecu As String = GetEcuComboBox().Text
             Return New RomInfo With {.IdFile = If(ScanUtilities.ResourceStrings.ContainsKey(ecu), ScanUtilities.ResourceStrings(ecu), String.Empty), .FilePath = ScanUtilities.AppSettings.GetString(StringTable.GetString(-1388879198), StringTable.GetString(-1388879276), String.Empty)}
         End Get
     End Property

@@ -44,7 +44,7 @@ Friend NotInheritable Class ProfileMenuController
         ownerForm = owner
 
         'Set the default profile name.
-        defaultName = ownerForm.GetToolStripMenuItemSlot22().Text
+        defaultName = ownerForm.GetDefaultProfileMenuItem().Text
     End Sub
 
     ''' <summary>
@@ -133,7 +133,7 @@ Friend NotInheritable Class ProfileMenuController
     Private Sub UpdateCheckMarks()
         Dim marked As Boolean = False
 
-        For Each tsi As ToolStripItem In ownerForm.GetToolStripMenuItemSlot21().DropDownItems
+        For Each tsi As ToolStripItem In ownerForm.GetProfilesMenuItem().DropDownItems
             If TypeOf tsi Is ToolStripMenuItem Then
                 Dim asMenuItem As ToolStripMenuItem = DirectCast(tsi, ToolStripMenuItem)
                 If asMenuItem.Text = GetCurrentName() Then
@@ -165,7 +165,7 @@ Friend NotInheritable Class ProfileMenuController
             add = True
 
             'Check if profile exist
-            For Each tsi As ToolStripItem In ownerForm.GetToolStripMenuItemSlot21().DropDownItems
+            For Each tsi As ToolStripItem In ownerForm.GetProfilesMenuItem().DropDownItems
                 ' The menu text is the only link between a menu item and its profile, so a profile
                 ' that already has a matching item is skipped.
                 If TypeOf tsi Is ToolStripMenuItem AndAlso tsi.Text = key Then
@@ -177,17 +177,17 @@ Friend NotInheritable Class ProfileMenuController
                 ' The item from GetToolStripMenuItemSlot24 must be in this drop-down at index 1 or
                 ' later, because IndexOf returning -1 makes the Insert throw. Example: at index 5,
                 ' the new item takes index 4 and the item that was there moves to 5.
-                pos = ownerForm.GetToolStripMenuItemSlot21().DropDownItems.IndexOf(ownerForm.GetToolStripMenuItemSlot24())
+                pos = ownerForm.GetProfilesMenuItem().DropDownItems.IndexOf(ownerForm.GetToolStripMenuItemSlot24())
 
                 'Item is not present in list, add it.
                 newSelectMenuItem = New ToolStripMenuItem(key)
-                ownerForm.GetToolStripMenuItemSlot21().DropDownItems.Insert(pos - 1, newSelectMenuItem)
+                ownerForm.GetProfilesMenuItem().DropDownItems.Insert(pos - 1, newSelectMenuItem)
                 AddHandler newSelectMenuItem.Click, AddressOf ProfileMenuItem_Click
 
                 newDeleteMenuItem = New ToolStripMenuItem(key)
                 ' Each profile gets a twin item with the same text in the delete menu, and both
                 ' are found again by text when removed.
-                ownerForm.GetToolStripMenuItemSlot25().DropDownItems.Add(newDeleteMenuItem)
+                ownerForm.GetDeleteProfileMenuItem().DropDownItems.Add(newDeleteMenuItem)
                 AddHandler newDeleteMenuItem.Click, AddressOf DeleteProfileMenuItem_Click
             End If
         Next
@@ -248,8 +248,8 @@ Friend NotInheritable Class ProfileMenuController
     Private Sub RemoveAllProfileItems()
         ' Walks backward so removing an item does not shift the ones still to visit. Index 0 and
         ' the last three items are left in place.
-        For i As Integer = (ownerForm.GetToolStripMenuItemSlot21().DropDownItems.Count - 4) To 1 Step -1
-            RemoveProfileItem(ownerForm.GetToolStripMenuItemSlot21().DropDownItems.Item(i).Text, False)
+        For i As Integer = (ownerForm.GetProfilesMenuItem().DropDownItems.Count - 4) To 1 Step -1
+            RemoveProfileItem(ownerForm.GetProfilesMenuItem().DropDownItems.Item(i).Text, False)
         Next
     End Sub
 
@@ -258,19 +258,19 @@ Friend NotInheritable Class ProfileMenuController
     ''' the collection while For Each enumerates it would throw on the next step.
     ''' </summary>
     Private Sub RemoveProfileItem(ByVal name As String, ByVal switchToDefault As Boolean)
-        For Each tsi As ToolStripItem In ownerForm.GetToolStripMenuItemSlot21().DropDownItems
+        For Each tsi As ToolStripItem In ownerForm.GetProfilesMenuItem().DropDownItems
             'Search for existing menu item with this name and remove it.
             If TypeOf tsi Is ToolStripMenuItem AndAlso tsi.Text = name Then
                 RemoveHandler tsi.Click, AddressOf ProfileMenuItem_Click
-                ownerForm.GetToolStripMenuItemSlot21().DropDownItems.Remove(tsi)
+                ownerForm.GetProfilesMenuItem().DropDownItems.Remove(tsi)
                 Exit For
             End If
         Next
 
-        For Each tsi As ToolStripItem In ownerForm.GetToolStripMenuItemSlot25().DropDownItems
+        For Each tsi As ToolStripItem In ownerForm.GetDeleteProfileMenuItem().DropDownItems
             If TypeOf tsi Is ToolStripMenuItem AndAlso tsi.Text = name Then
                 RemoveHandler tsi.Click, AddressOf DeleteProfileMenuItem_Click
-                ownerForm.GetToolStripMenuItemSlot25().DropDownItems.Remove(tsi)
+                ownerForm.GetDeleteProfileMenuItem().DropDownItems.Remove(tsi)
                 Exit For
             End If
         Next
@@ -312,7 +312,7 @@ Friend NotInheritable Class ProfileMenuController
     ''' </summary>
     Public Sub Detach()
         'Remove events.
-        RemoveHandler ownerForm.GetToolStripMenuItemSlot22().Click, AddressOf ProfileMenuItem_Click
+        RemoveHandler ownerForm.GetDefaultProfileMenuItem().Click, AddressOf ProfileMenuItem_Click
 
         RemoveAllProfileItems()
     End Sub
@@ -483,13 +483,13 @@ Friend NotInheritable Class ProfileMenuController
     ''' </summary>
     Public Sub ToggleChecked()
         'Get saved value
-        ownerForm.GetCheckBoxSlot16().Checked = ScanUtilities.AppSettings.GetBool(StringTable.GetString(-1388903723), GetCheckedKey(), ownerForm.GetCheckBoxSlot16().Checked)
+        ownerForm.GetCustomOrderCheckBox().Checked = ScanUtilities.AppSettings.GetBool(StringTable.GetString(-1388903723), GetCheckedKey(), ownerForm.GetCustomOrderCheckBox().Checked)
 
         RefreshOrderedEntries()
     End Sub
 
     Public Function IsChecked() As Object
-        Return ownerForm.GetCheckBoxSlot16().Checked
+        Return ownerForm.GetCustomOrderCheckBox().Checked
     End Function
 
 #Region "Naming helpers"
@@ -571,7 +571,7 @@ Friend NotInheritable Class ProfileMenuController
         ScanUtilities.AppSettings.SetValue(
             StringTable.GetString(-1388903723),
             GetCheckedKey(),
-            ownerForm.GetCheckBoxSlot16().Checked.ToString)
+            ownerForm.GetCustomOrderCheckBox().Checked.ToString)
 
         'Save number of profiles.
         ScanUtilities.AppSettings.SetValue(
@@ -728,7 +728,7 @@ Friend NotInheritable Class ProfileMenuController
 
         Try
             'Add event handlers
-            AddHandler ownerForm.GetToolStripMenuItemSlot22().Click, AddressOf ProfileMenuItem_Click
+            AddHandler ownerForm.GetDefaultProfileMenuItem().Click, AddressOf ProfileMenuItem_Click
 
             'Set current profile to saved choice, or default profile if none was saved earlier on.
             SetCurrentName(ScanUtilities.AppSettings.GetString(

@@ -12,7 +12,7 @@ Public Class EngineTests
     ' Choosing an ECU runs LoadGrid, which builds the data set a scan fills.
     Private Shared Function ChooseEcu(ByVal form As MainForm2) As MainForm2
         form.LoadFileList("Normal Collect", False, True)
-        form.ComboBoxSlot49.SelectedItem = "Normal Collect A"
+        form.EcuComboBox.SelectedItem = "Normal Collect A"
         Return form
     End Function
 
@@ -22,7 +22,7 @@ Public Class EngineTests
     Private Shared Function ReadyWindow() As MainForm2
         Dim form As MainForm2 = ChooseEcu(OpenMainWindow())
         form.SetProtocol(MainForm2.Protocol.Holden)
-        form.MenuEntry03.Checked = True
+        form.InlineScanMenuItem.Checked = True
         Dim handle As IntPtr = form.Handle
         Return form
     End Function
@@ -51,7 +51,7 @@ Public Class EngineTests
     <Fact>
     Public Sub ScanButtonLogsOverThePassThruAdapterUntilStopped()
         Dim form As MainForm2 = ReadyWindow()
-        form.RadioButtonSlot8.Checked = True
+        form.PassThruRadioButton.Checked = True
         ' The timeout box's designer text is hidden; the connect parses it as a number.
         form.SearchBox.Text = "100"
         ' The catalog's items need hidden element names: one item and its data column, as LoadGrid adds them.
@@ -60,17 +60,17 @@ Public Class EngineTests
         Using stopper As New Timer With {.Interval = 300}
             AddHandler stopper.Tick, Sub()
                                          stopper.Stop()
-                                         Click(form.ButtonSlot42)
+                                         Click(form.ScanButton)
                                      End Sub
             stopper.Start()
             ' Stopping ends in StopScan, whose hidden colour name is transparent: the list box refuses it, and
             ' that error is shown instead of the rest of StopScan (closing the log and the adapter) running.
-            Assert.Single(DismissingDialogs(Sub() Click(form.ButtonSlot42)))
+            Assert.Single(DismissingDialogs(Sub() Click(form.ScanButton)))
         End Using
 
         Assert.Equal(1UI, PassThruApi.ConnectCount)
         Assert.Equal(StringTable.GetString(-1388863531), form.StatusText.Text)
-        Assert.Equal(StringTable.GetText(-1388891821), form.ButtonSlot42.Text)
+        Assert.Equal(StringTable.GetText(-1388891821), form.ScanButton.Text)
         Dim rows As DataRowCollection = ScanUtilities.AlarmDataSet.Tables(0).Rows
         Assert.True(rows.Count > 1)
         Assert.Equal(0.0, rows(0)("Boost"))
@@ -91,9 +91,9 @@ Public Class EngineTests
         Dim form As MainForm2 = ReadyWindow()
         Dim log As String = WriteLog(StringTable.egs(-1388879511))
         ' The window's first load state is a hidden string, so the first click only takes the stop branch.
-        Assert.Empty(DismissingDialogs(Sub() Click(form.ActionButton05)))
+        Assert.Empty(DismissingDialogs(Sub() Click(form.LoadPlaybackButton)))
         GetType(MainForm2).GetField("_loadState", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(form, "Load Playback Data...")
-        Choosing(log, Sub() Click(form.ActionButton05))
+        Choosing(log, Sub() Click(form.LoadPlaybackButton))
 
         Dim table As DataTable = ScanUtilities.LogDataSet.Tables(0)
         Assert.Equal({GetType(Integer), GetType(Double), GetType(Double), GetType(Double)}, table.Columns.Cast(Of DataColumn)().Select(Function(c) c.DataType))
@@ -103,7 +103,7 @@ Public Class EngineTests
         Assert.Equal(0.0, table.Rows(0)(1))
         Assert.Equal(0, ScanUtilities.AlarmDataSet.Tables(0).Rows.Count)
         Assert.Equal(StringTable.GetString(-1388842365), form.StatusText.Text)
-        Assert.True(form.ButtonSlot42.Enabled And form.ActionButton05.Enabled)
+        Assert.True(form.ScanButton.Enabled And form.LoadPlaybackButton.Enabled)
     End Sub
 
     <Fact>
@@ -128,7 +128,7 @@ Public Class EngineTests
         ScanUtilities.LinkAlarmsToLogs()
         form.PopulateAlarmListBox()
 
-        Assert.Equal({"High boost", "Low rpm", "Low boost"}, form.ListBoxSlot40.Items.Cast(Of String)())
+        Assert.Equal({"High boost", "Low rpm", "Low boost"}, form.AlarmListBox.Items.Cast(Of String)())
         Assert.Equal({0, 2}, boost.Indices)
         Assert.Equal({1}, rpm.Indices)
         Assert.Null(speed.Indices)
@@ -139,8 +139,8 @@ Public Class EngineTests
     <Fact>
     Public Sub RecordsClearSetOrLeaveEachFieldAndAreQueuedAsCopies()
         Dim form As MainForm2 = ChooseEcu(OpenMainWindow())
-        form.LabelSlot47.Text = "status"
-        form.TextBoxSlot64.Text = "code"
+        form.StatusCaptionLabel.Text = "status"
+        form.TroubleCodeTextBox.Text = "code"
         Dim item As New ExpressionSettings
         Dim record As New DataRecord
         record.SetKey(item)
@@ -152,7 +152,7 @@ Public Class EngineTests
         record.SetKey(item)
         record.SetText("9")
         CallPrivate(form, "ProcessNextRecord", Nothing, EventArgs.Empty)
-        Assert.Equal({"1.5", "", "code"}, {form.TextBoxSlot54.Text, form.LabelSlot47.Text, form.TextBoxSlot64.Text})
+        Assert.Equal({"1.5", "", "code"}, {form.TextBoxSlot54.Text, form.StatusCaptionLabel.Text, form.TroubleCodeTextBox.Text})
         record.SetText(String.Empty)
         form.UpdateRecordDisplay(record)
         Assert.Equal("", form.TextBoxSlot54.Text)
@@ -162,7 +162,7 @@ Public Class EngineTests
     Public Sub AdapterRadiosSetThePanelState()
         Dim form As MainForm2 = OpenMainWindow()
         Dim states As New List(Of ScanUtilities.PanelState)
-        For Each radio As RadioButton In {form.RadioButtonSlot8, form.AltRadio, form.RadioButtonSlot50}
+        For Each radio As RadioButton In {form.PassThruRadioButton, form.AltRadio, form.UsbDirectRadioButton}
             DismissingDialogs(Sub() radio.Checked = True)
             states.Add(ScanUtilities.LeftPanelState)
         Next
@@ -194,9 +194,9 @@ Public Class EngineTests
         Dim running As String = StringTable.GetText(-1388891829)
         ' A firing alarm set to stop the data logger clicks the scan button while it shows the running text.
         Dim fires = Function(check As Action) As Boolean
-                        form.ButtonSlot42.Text = running
+                        form.ScanButton.Text = running
                         check()
-                        Return form.ButtonSlot42.Text <> running
+                        Return form.ScanButton.Text <> running
                     End Function
         Dim alarm As New Alarm With {.AlarmEnabled = True, .optStopDataLogger = True, .optAlarmAbove = True, .AlarmAbove = 100, .optAlarmBelow = True, .AlarmBelow = 10}
         Dim row As DataRow = Nothing

@@ -20,7 +20,7 @@ Public Class MainWindowTests
 
     Private Shared Function ChooseEcu(ByVal form As MainForm2) As MainForm2
         form.LoadFileList("Normal Collect", False, True)
-        form.ComboBoxSlot49.SelectedItem = "Normal Collect A"
+        form.EcuComboBox.SelectedItem = "Normal Collect A"
         Return form
     End Function
 
@@ -52,7 +52,7 @@ Public Class MainWindowTests
         Assert.True(form._showWindow And form._autoConnect)
         Dim session As DocumentSession = Assert.Single(ScanUtilities.OpenSessions)
         Assert.Equal({40, 30, 1.5}, {session.Top, session.Left, session.ScaleFactor})
-        Assert.Equal({"Boost"}, form.ListBoxSlot40.Items.Cast(Of String)())
+        Assert.Equal({"Boost"}, form.AlarmListBox.Items.Cast(Of String)())
         Dim chart As ChartForm = Assert.IsType(Of ChartForm)(Assert.Single(ScanUtilities.ReceivedFrames))
         Assert.Equal(New Drawing.Point(30, 40), chart.Location)
     End Sub
@@ -61,7 +61,7 @@ Public Class MainWindowTests
     Public Sub EcuListComesFromTheDataFolder()
         Dim form As MainForm2 = OpenMainWindow()
         form.LoadFileList("Normal Collect", False, True)
-        Assert.Equal({"Normal Collect A", "Normal Collect B"}, form.ComboBoxSlot49.Items.Cast(Of String)())
+        Assert.Equal({"Normal Collect A", "Normal Collect B"}, form.EcuComboBox.Items.Cast(Of String)())
         Assert.Equal("ecu.eml", Path.GetFileName(ScanUtilities.ResourceStrings("Normal Collect B")))
         Assert.Equal("Normal Collect A", ScanUtilities.ResourceOverrides("MUTII"))
     End Sub
@@ -86,8 +86,8 @@ Public Class MainWindowTests
         Dim was As Boolean = form.MenuCommand35.Checked
         form.MenuCommand35.PerformClick()
         Assert.NotEqual(was, form.MenuCommand35.Checked)
-        form.MenuCommand08.PerformClick()
-        Assert.Equal({False, False, True}, {form.MenuCommand06.Checked, form.MenuCommand07.Checked, form.MenuCommand08.Checked})
+        form.PortChoice3MenuItem.PerformClick()
+        Assert.Equal({False, False, True}, {form.PortChoice1MenuItem.Checked, form.PortChoice2MenuItem.Checked, form.PortChoice3MenuItem.Checked})
     End Sub
 
     <Fact>
@@ -106,7 +106,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub RowKeysAreIgnoredWhileScanning()
         Dim form As MainForm2 = WithRows(ChooseEcu(OpenMainWindow()), 2)
-        form.ButtonSlot42.Text = StringTable.GetText(-1388891829)
+        form.ScanButton.Text = StringTable.GetText(-1388891829)
         Assert.Equal(-1, Press(form, Keys.A))
         Assert.Empty(DismissingDialogs(Sub() Press(form, Keys.E)))
     End Sub
@@ -133,9 +133,9 @@ Public Class MainWindowTests
     Public Sub EcuNamesFilterByPrefixOrSubstringAndWarnOnDuplicates()
         Dim form As MainForm2 = OpenMainWindow()
         form.LoadFileList("Collect B", True, True)
-        Assert.Empty(form.ComboBoxSlot49.Items)
+        Assert.Empty(form.EcuComboBox.Items)
         form.LoadFileList("Collect B", True, False)
-        Assert.Equal({"Normal Collect B"}, form.ComboBoxSlot49.Items.Cast(Of String)())
+        Assert.Equal({"Normal Collect B"}, form.EcuComboBox.Items.Cast(Of String)())
         File.Copy(ScanUtilities.LogFolder & "Data\ecu.eml", ScanUtilities.LogFolder & "Data\copy.eml")
         Assert.Single(DismissingDialogs(Sub() form.LoadFileList(String.Empty, True, False)))
         Assert.Equal(2, ScanUtilities.ResourceStrings.Count)

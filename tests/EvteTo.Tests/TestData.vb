@@ -39,7 +39,7 @@ Friend Module TestData
         CallPrivate(form, "SetPrimaryMenuByName", String.Empty)
         CallPrivate(form, "SetSortModeByName", String.Empty)
         CallPrivate(form, "SetLogFolder", ScanUtilities.LogFolder & ".\Logs\")
-        form.RadioButtonSlot50.Checked = True
+        form.UsbDirectRadioButton.Checked = True
         CallPrivate(form, "UpdateButtonColors")
         Bootstrap.Initialize()
         ScanUtilities.ImportAlarmsFromXml(ScanUtilities.LogFolder & "\Config\alarms.xml")

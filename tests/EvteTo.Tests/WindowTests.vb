@@ -60,7 +60,7 @@ Public Class WindowTests
     <Fact>
     Public Sub ToolWindowShowsTheCurrentRow()
         Dim form As MainForm2 = OpenMainWindow()
-        form.MenuCommand31.PerformClick()
+        form.ToolWindowMenuItem.PerformClick()
         Assert.True(form.ToolWindow.Visible)
         CallPrivate(form, "UpdatePopupView", Record("RPM", 4000))
         Dim row As DataGridViewRow = Assert.Single(form.ToolWindow.gridRow.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow))
@@ -72,10 +72,10 @@ Public Class WindowTests
     Public Sub RowEditorSavesOnlyIntoAParameterListItFinds()
         Dim form As MainForm2 = OpenMainWindow()
         form.LoadFileList("Normal Collect", False, True)
-        form.ComboBoxSlot49.SelectedItem = "Normal Collect A"
+        form.EcuComboBox.SelectedItem = "Normal Collect A"
         Dim catalog As String = ScanUtilities.ResourceStrings("Normal Collect A")
         Dim before As String = IO.File.ReadAllText(catalog)
-        Dim editor As New EditRowDialog(form.ComboBoxSlot49.Text, 0)
+        Dim editor As New EditRowDialog(form.EcuComboBox.Text, 0)
         editor.txtName.Text = "Boost"
         ' Under the placeholder strings the catalog's parameter list (a hidden XPath) is never found, so Save stops at its error box.
         Assert.Single(DismissingDialogs(Sub() CallPrivate(editor, "cmdSave_Click", editor, EventArgs.Empty)))
@@ -95,7 +95,7 @@ Public Class WindowTests
                                        Next
                                    End Sub
             timer.Start()
-            form.MenuEntry06.PerformClick()
+            form.OptionsMenuItem.PerformClick()
         End Using
         CallPrivate(form, "OnOptionsClick", form, EventArgs.Empty)
         ' A value keeps its own '=' signs and non-ASCII letters.
