@@ -724,6 +724,7 @@ Partial Friend Module ScanUtilities
     Friend Function DeserializeFromSoap(ByVal text As String) As Object
 
         Dim formatter As IFormatter = New SoapFormatter
+        formatter.Binder = New SoapTypeBinder
         Dim stream As Stream = ScanUtilities.CreateStringStream(text)
         Dim result As Object = formatter.Deserialize(stream)
         stream.Close()
@@ -731,6 +732,18 @@ Partial Friend Module ScanUtilities
         Return result
 
     End Function
+
+    ' Alarm and session files are read back only into the types that they are saved from.
+    Private NotInheritable Class SoapTypeBinder
+        Inherits SerializationBinder
+        Private Shared ReadOnly AllowedTypes As Type() = {GetType(EvteTo.Alarm), GetType(Sound), GetType(ArrayList), GetType(Globals.GaugeDataItem), GetType(Globals.gType), GetType(Object()), GetType(Object), GetType(String), GetType(Boolean), GetType(Double), GetType(Integer)}
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            For Each allowed As Type In AllowedTypes
+                If allowed.FullName = typeName Then Return allowed
+            Next
+            Throw New SerializationException("Type not allowed: " & typeName)
+        End Function
+    End Class
 #End Region
 
 #Region " Logging "

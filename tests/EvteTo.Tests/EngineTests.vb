@@ -132,6 +132,8 @@ Public Class EngineTests
         Assert.Equal({0, 2}, boost.Indices)
         Assert.Equal({1}, rpm.Indices)
         Assert.Null(speed.Indices)
+        ' Only the types that alarms and sessions are saved from are read back: a saved point is refused.
+        Assert.Throws(Of Runtime.Serialization.SerializationException)(Function() ScanUtilities.DeserializeFromSoap(ScanUtilities.SerializeToSoap(New Drawing.Point(1, 2))))
         ' The alarm editor lists the shipped sounds.
         Assert.Equal({"alarm.wav"}, New AlarmEditForm(form).cboSoundFile.Items.Cast(Of String)())
     End Sub
