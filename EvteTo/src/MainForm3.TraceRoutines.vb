@@ -27,8 +27,8 @@ RetryRead:
                 Catch ex As Exception
                     GetTextBox9().Text &= StringTable.GetString(-1388895021)
                     Application.DoEvents()
-                    'Repeat try
-                    GoTo RetryRead
+                    'Repeat try, unless the cancel box was ticked meanwhile
+                    Continue Do
                 End Try
 
                 ' The fourth header byte sets the length of the next read: count + 1 bytes, so 5
@@ -254,8 +254,8 @@ Exit_Param:
             ScanUtilities.ActiveConfig.SendHexRequest(StringTable.GetString(-1388843514), 12)
 
             ' The setup reply is retried from the two requests at the top of this loop until five
-            ' single bytes are read in one pass. The cancel box is not checked here.
-            While True
+            ' single bytes are read in one pass, or until the cancel box is ticked.
+            While Not GetChkCancel().Checked
                 Try
                     SpinWaitMilliseconds(250)
                     ScanUtilities.ActiveConfig.SendHexRequest(StringTable.GetString(-1389033030), 12)
