@@ -743,6 +743,8 @@ Partial Friend Class HeatGridControl
 
     Private Sub HeatGridControl_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.ShiftKey Then shiftKeyDown = True
+        ' A key pressed without Control clears the flag that the last Control release left set.
+        If e.KeyCode <> Keys.ControlKey Then controlKeyDown = e.Control
     End Sub
 
 #End Region
@@ -875,7 +877,8 @@ Partial Friend Class HeatGridControl
                         Next
                     Next
 
-                Else
+                ElseIf Not (e.KeyCode = Keys.A AndAlso e.Control) Then
+                    ' Ctrl+A changes nothing, as the Keys.A case below has it.
 
                     PushUndo(True)
 
@@ -1148,7 +1151,7 @@ Partial Friend Class HeatGridControl
         ' and the message boxes below.
         If Mid(input, 1, 2) = StringTable.egs(-1388889454) Then
             input = input.Replace(StringTable.egs(-1388889454), StringTable.egs(-1389006869))
-            ApplyCellValue(x, y, CInt(Val(input)))
+            result = ApplyCellValue(x, y, CInt(Val(input)))
         Else
             ' If the input contains any of these marker strings, it is evaluated as an expression
             ' first. TryParse then sees only the result.
@@ -1739,10 +1742,13 @@ Partial Friend Class HeatGridControl
     End Sub
 
     ''' <summary>
-    ''' CDec throws OverflowException on NaN or Infinity. ReadCellValue returns NaN for a zero cell
-    ''' in SampleAverage mode, so smoothing from such a cell fails here.
+    ''' ReadCellValue returns NaN for a zero cell in SampleAverage mode, so NaN is taken back as
+    ''' that zero here; CDec would throw OverflowException on it.
     ''' </summary>
     Private Function AverageText(ByVal first As Double, ByVal second As Double) As String
+
+        If Double.IsNaN(first) Then first = 0
+        If Double.IsNaN(second) Then second = 0
 
         If numberFormat.ToLower = StringTable.egs(-1389006996).ToLower Then
             Dim average As Decimal = CDec((first + second) / 2)

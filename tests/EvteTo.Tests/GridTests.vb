@@ -64,6 +64,35 @@ Public Class GridTests
     End Sub
 
     <Fact>
+    Public Sub CtrlAChangesNothingAndAControlReleaseDoesNotTurnALaterPlainVIntoAPaste()
+        Dim grid As HeatGridControl = ShowGrid(255)
+        KeyUp(grid, Keys.OemMinus)
+        Assert.Empty(DismissingDialogs(Sub() KeyUp(grid, Keys.A Or Keys.Control)))
+        Assert.Equal(CByte(1), grid.GetCellState(1, 1))
+        grid.SetEmptyText(StringTable.egs(-1388889598))
+        Clipboard.SetText("7")
+        CallPrivate(grid, "OnKeyDown", New KeyEventArgs(Keys.ControlKey Or Keys.Control))
+        KeyUp(grid, Keys.ControlKey)
+        CallPrivate(grid, "OnKeyDown", New KeyEventArgs(Keys.V))
+        KeyUp(grid, Keys.V)
+        Assert.Equal(CByte(1), grid.GetCellState(1, 1))
+        ' Ctrl+V still pastes when Control is released before V.
+        CallPrivate(grid, "OnKeyDown", New KeyEventArgs(Keys.V Or Keys.Control))
+        KeyUp(grid, Keys.ControlKey)
+        KeyUp(grid, Keys.V)
+        Assert.Equal(CByte(7), grid.GetCellState(1, 1))
+    End Sub
+
+    <Fact>
+    Public Sub SmoothingFromAnEmptyAverageCellLeavesTheGridReady()
+        Dim grid As HeatGridControl = ShowGrid(255)
+        grid.SetValueMode(HeatGridControl.ValueMode.SampleAverage)
+        ' The hidden average format yields no number, so each neighbour's entry is refused with a message.
+        DismissingDialogs(Sub() KeyUp(grid, Keys.Add Or Keys.Control))
+        Assert.Equal(Cursors.Default, grid.Cursor)
+    End Sub
+
+    <Fact>
     Public Sub SignedCellsWrapBelowZeroToTheirRawByte()
         Dim grid As HeatGridControl = ShowGrid(127)
         grid.SetNumberFormat(Nothing)
