@@ -102,7 +102,7 @@ Friend NotInheritable Class VehicleSettingsForm
         ' Suppresses cboPreset_SelectedIndexChanged while the saved profile name is selected, so
         ' preset values do not overwrite the saved values loaded below.
         mcPresetChanging = True
-        If DataHelpers.SharedCalculator.Setup.ProfileName = String.Empty Then
+        If DataHelpers.SharedCalculator.Setup Is Nothing OrElse DataHelpers.SharedCalculator.Setup.ProfileName = String.Empty Then
             cboPreset.SelectedItem = "Other"
         Else
             cboPreset.SelectedItem = DataHelpers.SharedCalculator.Setup.ProfileName

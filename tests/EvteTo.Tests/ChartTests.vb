@@ -151,6 +151,10 @@ Public Class ChartTests
         Dim power As Double = DataHelpers.SharedCalculator.ComputeDragPower(5000, 4000, 2, 1)
         Assert.False(Double.IsNaN(power) OrElse Double.IsInfinity(power))
         Assert.Equal(power, later.ComputeDragPower(5000, 4000, 2, 1), 6)
+        ' With no profile loaded the form says so instead of failing in its Load.
+        DataHelpers.SharedCalculator.Setup = Nothing
+        Assert.Single(DismissingDialogs(Sub() Call New VehicleSettingsForm().Show()))
+        DataHelpers.SharedCalculator.Setup = setup
     End Sub
 
     <Fact>
