@@ -1220,9 +1220,10 @@ Friend Module DataHelpers
                     SL1 = Convert.ToDouble(dt.Rows(Index - 1).Item(StringTable.egs(-1388915114)).ToString)
                 End If
                 ' ComputeDragPower runs on SharedCalculator, not on Me, so its Setup is the one
-                ' loaded from file at module start rather than this instance's. With a single row,
-                ' SL1 and MHG1 stay 0 and the difference is taken against zero.
-                dt.Rows(Index).Item(StringTable.egs(-1389007251)) = Math.Abs(SharedCalculator.ComputeDragPower(dt.Rows(Index).Item(StringTable.egs(-1388915114)), SL1, dt.Rows(Index).Item(StringTable.egs(-1389019210)), MHG1))
+                ' loaded from file at module start rather than this instance's. It takes the current
+                ' X, the current Y, the previous Y and the previous X. With a single row, SL1 and
+                ' MHG1 stay 0 and the difference is taken against zero.
+                dt.Rows(Index).Item(StringTable.egs(-1389007251)) = Math.Abs(SharedCalculator.ComputeDragPower(dt.Rows(Index).Item(StringTable.egs(-1388915114)), dt.Rows(Index).Item(StringTable.egs(-1389019210)), MHG1, SL1))
                 dt.Rows(Index).Item(StringTable.egs(-1389007336)) = NewLateBinding.LateGet(Nothing, GetType(Math), StringTable.egs(-1389013965), New Object() {((dt.Rows(Index).Item(StringTable.egs(-1389007251)) * _NumPoints) * 4) / dt.Rows(Index).Item(StringTable.egs(-1388915114))}, Nothing, Nothing, Nothing)
 
                 ' Gain and metric factors apply after the second column is derived, so it is built

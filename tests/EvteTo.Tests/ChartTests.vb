@@ -151,6 +151,20 @@ Public Class ChartTests
         Dim power As Double = DataHelpers.SharedCalculator.ComputeDragPower(5000, 4000, 2, 1)
         Assert.False(Double.IsNaN(power) OrElse Double.IsInfinity(power))
         Assert.Equal(power, later.ComputeDragPower(5000, 4000, 2, 1), 6)
+        ' A logged row's power comes from its rpm change over its time step, wherever the step lies in the log.
+        Dim powerOfStep = Function(time As Double) As Double
+                              Dim table As New DataTable
+                              For Each id As Integer In {-1388915114, -1389019210, -1389007251, -1389007336}
+                                  table.Columns.Add(StringTable.egs(id), GetType(Double))
+                              Next
+                              table.Rows.Add(3000, time, 0, 0)
+                              table.Rows.Add(3500, time + 1, 0, 0)
+                              DataHelpers.SharedCalculator.ResetCurves()
+                              DataHelpers.SharedCalculator.RefreshCurves(table)
+                              Return CDbl(table.Rows(1)(StringTable.egs(-1389007251)))
+                          End Function
+        Assert.NotEqual(0.0, powerOfStep(1))
+        Assert.Equal(powerOfStep(1), powerOfStep(11), 6)
         ' With no profile loaded the form says so instead of failing in its Load.
         DataHelpers.SharedCalculator.Setup = Nothing
         Assert.Single(DismissingDialogs(Sub() Call New VehicleSettingsForm().Show()))
