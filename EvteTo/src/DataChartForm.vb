@@ -801,9 +801,9 @@ Friend NotInheritable Class DataChartForm
         Try
             ' Nothing can be ticked on the comparison list until a second log is loaded.
             If gLoggedDataSet2 Is Nothing Then e.NewValue = CheckState.Unchecked : Exit Sub
-            If Chart1.Series.Count > ListView2.Items.Count + e.Index Then
+            If Chart1.Series.Count > 0 Then
                 'if the series in question presently has no data points, stop the item from being checked and don't unhide the series
-                If Chart1.Series(ListView2.Items.Count + e.Index).Points.Count = 0 Then e.NewValue = CheckState.Unchecked : Exit Sub
+                If Chart1.Series(ListView2.Items(e.Index).SubItems(0).Text & sData2Suffix).Points.Count = 0 Then e.NewValue = CheckState.Unchecked : Exit Sub
                 Chart1.Series(ListView2.Items(e.Index).SubItems(0).Text & sData2Suffix).Enabled = e.NewValue
 
             End If
@@ -960,16 +960,16 @@ Friend NotInheritable Class DataChartForm
                 'get the crank angle data for the static data series being examined
                 If e.HitTestResult.Series.Name = "Crank Angle (degrees)" OrElse e.HitTestResult.Series.Name = "Crank Angle (degrees) Log 2" Then
                     For Each oRow As DataRow In gLoggedDataSet.Tables(0).Rows
-                        If oRow.Item("Data Log Elapsed Time (sec)") >= Chart1.Series("Crank Angle (degrees)").Points(e.HitTestResult.PointIndex - 1).XValue Then
+                        If oRow.Item("Data Log Elapsed Time (sec)") >= Chart1.Series("Crank Angle (degrees)").Points(e.HitTestResult.PointIndex).XValue Then
                             Exit For
                         End If
                         counter += 1
                     Next
-                    iCollectedPointValue = e.HitTestResult.PointIndex - 1
+                    iCollectedPointValue = e.HitTestResult.PointIndex
                 Else
                     ' counter indexes the points of each ticked series, so the tooltip lists
                     ' values at the same point index across series.
-                    counter = e.HitTestResult.PointIndex - 1
+                    counter = e.HitTestResult.PointIndex
                 End If
 
 

@@ -117,6 +117,8 @@ Public Class ChartTests
         ' The filter cannot name the first column, so it gets no line: list and series positions differ.
         Dim header As String = "AFR [lambda],Data Log Elapsed Time (sec),Crank Angle (degrees)," & StringTable.egs(-1388879552) & ",Boost,OilTemp"
         Dim rows = Enumerable.Range(1, 20).Select(Function(i) String.Format("14,{0},{1},{0},{0},90,", i, If(i < 15, i, 30 - i) * 100))
+        ScanUtilities.NamedValues = New EntryCollection
+        ScanUtilities.NamedValues.Add(New ExpressionSettings With {.SourceName = "Boost", .ElementName = "Boost", .Scale = 1})
         Dim form As New DataChartForm(False)
         form.LoadRunFile(WriteLog("c.csv", header, rows))
         form.LoadFileSource(WriteLog("d.csv", header, rows))
@@ -124,6 +126,13 @@ Public Class ChartTests
         form.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Boost").Checked = True
         Assert.True(form.Chart1.Series("Boost").Enabled)
         Assert.False(form.Chart1.Series("OilTemp").Enabled)
+        form.ListView2.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Boost").Checked = True
+        Assert.True(form.Chart1.Series("BoostAll Engines").Enabled)
+        Assert.False(form.Chart1.Series("OilTempAll Engines").Enabled)
+        ' Hovering a point shows that point's value.
+        Dim tip As New ToolTipEventArgs With {.HitTestResult = New HitTestResult With {.ChartElementType = ChartElementType.DataPoint, .Series = form.Chart1.Series("Boost"), .PointIndex = 0}}
+        CallPrivate(form, "ToolTips", form.Chart1, tip)
+        Assert.Contains("Boost : " & (2.5).ToString("F"), tip.Text)
         ' Averages per 500 degrees of all 20 rows, then of the seconds of the one run, which follows the two
         ' fixed entries: rows 2 to 16.
         Assert.Equal({2.5, 7, 15}, Ys(form.Chart1.Series("Boost")))
