@@ -43,14 +43,14 @@ Partial Friend NotInheritable Class MainForm2
     Public Function BuildFrameCommand(ByVal highByte As Byte, ByVal lowByte As Byte, context As String) As String
         ' highByte >> 6 takes the top two bits of the byte (0 to 3), and all four cases build the
         ' same text. For example, &HC1, &H23 gives 3, then &HC1 And 63 = 1, so the result is
-        ' "Title: 123/0".
+        ' "Title: 0123/0".
         Select Case (highByte >> 6)
-            ' ToString("X") does not pad with zeros, so &H01, &H05 gives "Title: 15". Resolve
+            ' Both bytes are padded to two hex digits, so &H01, &H05 gives "Title: 0105". Resolve
             ' receives the title without the "/0" suffix.
-            Case 0 : Return "Title: " & (highByte And 63).ToString("X"c) & lowByte.ToString("X"c) & "/" & "0" & vbNewLine & Resolve("Title: " & (highByte And 63).ToString("X"c) & lowByte.ToString("X"c), context)
-            Case 1 : Return "Title: " & (highByte And 63).ToString("X"c) & lowByte.ToString("X"c) & "/" & "0" & vbNewLine & Resolve("Title: " & (highByte And 63).ToString("X"c) & lowByte.ToString("X"c), context)
-            Case 2 : Return "Title: " & (highByte And 63).ToString("X"c) & lowByte.ToString("X"c) & "/" & "0" & vbNewLine & Resolve("Title: " & (highByte And 63).ToString("X"c) & lowByte.ToString("X"c), context)
-            Case 3 : Return "Title: " & (highByte And 63).ToString("X"c) & lowByte.ToString("X"c) & "/" & "0" & vbNewLine & Resolve("Title: " & (highByte And 63).ToString("X"c) & lowByte.ToString("X"c), context)
+            Case 0 : Return "Title: " & (highByte And 63).ToString("X2") & lowByte.ToString("X2") & "/" & "0" & vbNewLine & Resolve("Title: " & (highByte And 63).ToString("X2") & lowByte.ToString("X2"), context)
+            Case 1 : Return "Title: " & (highByte And 63).ToString("X2") & lowByte.ToString("X2") & "/" & "0" & vbNewLine & Resolve("Title: " & (highByte And 63).ToString("X2") & lowByte.ToString("X2"), context)
+            Case 2 : Return "Title: " & (highByte And 63).ToString("X2") & lowByte.ToString("X2") & "/" & "0" & vbNewLine & Resolve("Title: " & (highByte And 63).ToString("X2") & lowByte.ToString("X2"), context)
+            Case 3 : Return "Title: " & (highByte And 63).ToString("X2") & lowByte.ToString("X2") & "/" & "0" & vbNewLine & Resolve("Title: " & (highByte And 63).ToString("X2") & lowByte.ToString("X2"), context)
             Case Else : Return highByte.ToString("X"c) & lowByte.ToString("X"c)
         End Select
     End Function
@@ -143,7 +143,7 @@ Partial Friend NotInheritable Class MainForm2
                         ReportStatus("Clear success?")
                     Else
                         ReportStatus("Fault Clear failed. Send 14 At xx? " & ResponseBytes(0).ToString("X"c) & " At " & ResponseBytes(1).ToString("X"c))
-                        Exit Sub
+                        Exit Select
                     End If
                     SpinWaitMilliseconds(ScanUtilities.SampleIndex)
                     SendRequest(True, "14FF00", True, 5)
@@ -151,7 +151,7 @@ Partial Friend NotInheritable Class MainForm2
                         ReportStatus("Clear success?")
                     Else
                         ReportStatus("Fault Clear failed. Send 14 At xx? " & ResponseBytes(0).ToString("X"c) & " At " & ResponseBytes(1).ToString("X"c))
-                        Exit Sub
+                        Exit Select
                     End If
                     ReportStatus("Clear again.")
                     GetTroubleCodeTextBox().Text = vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
@@ -204,8 +204,8 @@ Partial Friend NotInheritable Class MainForm2
                         GetTroubleCodeTextBox().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                     Else
                         ReportStatus("Clear again.")
-                        GetTroubleCodeTextBox().Text = vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
-                        GetTroubleCodeTextBox().Text &= "Fault Clear failed." & vbNewLine
+                        GetTroubleCodeTextBox().Text &= vbNewLine & "----------------------------------------------------------" & vbNewLine & Format(Now, "MM/dd/yy hh:mm:ss") & vbNewLine
+                        GetTroubleCodeTextBox().Text &= "Fault Clear succeeded." & vbNewLine
                     End If
 
                 Case StringTable.GetString(-1388843216), StringTable.GetString(-1388843303), StringTable.GetString(-1388843278)
@@ -271,9 +271,9 @@ Partial Friend NotInheritable Class MainForm2
                     End If
 
 
-                    If ResponseBytes(5) = &H54 OrElse ResponseBytes(5) = &H7F Then
+                    If ResponseBytes(5) = &H7F Then
                         GetTroubleCodeTextBox().Text &= "kjs(5)  = " & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
-                    Else
+                    ElseIf ResponseBytes(5) <> &H54 Then
                         GetTroubleCodeTextBox().Text &= "Timeout error: A" & ResponseBytes(5).ToString("X"c) & " instead of 0x44" & vbNewLine
                     End If
 

@@ -25,6 +25,13 @@ Public Class MainWindowTests
     End Function
 
     <Fact>
+    Public Sub TroubleCodeTitlesKeepTwoHexDigitsPerByte()
+        Dim form As MainForm2 = OpenMainWindow()
+        Assert.StartsWith("Title: 0123/0", form.BuildFrameCommand(&H1, &H23, String.Empty))
+        Assert.StartsWith("Title: 1203/0", form.BuildFrameCommand(&H12, &H3, String.Empty))
+    End Sub
+
+    <Fact>
     Public Sub CommandLineOptionsApplyToTheWindow()
         Dim form As MainForm2 = OpenMainWindow()
         Dim folder As String = ScanUtilities.LogFolder
