@@ -369,7 +369,9 @@ resetState:
             SpinWaitMilliseconds(400)
         End If
 
-        If CommFailed AndAlso GetBaudFallbackMenuItem().Checked AndAlso GetInputBox().Text = "" AndAlso Not IsAborted Then
+        ' As in ReadEcuInfo, the box holds one of two rates: each branch switches to the other one
+        ' and writes it back to the box.
+        If CommFailed AndAlso GetBaudFallbackMenuItem().Checked AndAlso GetInputBox().Text = StringTable.GetString(-1388865626) AndAlso Not IsAborted Then
             ReportStatus("", LogLevel.Normal)
             ' A non-zero status from the speed change aborts with an exception before anything is
             ' sent at the new rate.
@@ -378,16 +380,16 @@ resetState:
             CommFailed = False
             SendHexRequest("", 12)
             ReadValue(2)
-            GetInputBox().Text = ""
+            GetInputBox().Text = StringTable.GetString(-1388864020)
             SaveSpeedSetting()
-        ElseIf CommFailed AndAlso GetBaudFallbackMenuItem().Checked AndAlso GetInputBox().Text = "" AndAlso Not IsAborted Then
+        ElseIf CommFailed AndAlso GetBaudFallbackMenuItem().Checked AndAlso GetInputBox().Text = StringTable.GetString(-1388864020) AndAlso Not IsAborted Then
             ReportStatus("", LogLevel.Normal)
             NativeApi.LastStatus = NativeApi.SetBaudRate(NativeApi.DeviceHandle, 15625)
             If NativeApi.LastStatus <> 0 Then Throw New ApplicationException("")
             CommFailed = False
             SendHexRequest("1A90", 12)
             ReadValue(2)
-            GetInputBox().Text = ""
+            GetInputBox().Text = StringTable.GetString(-1388865626)
             SaveSpeedSetting()
         End If
 
