@@ -648,14 +648,16 @@ Partial Friend Module ScanUtilities
         Public Param As Int32
     End Structure
 
-    Friend Function SetHeaderText(ByVal listView As ListView, ByVal text As String) As Boolean
+    ' Shows the picture at imagePath (a file or URL) behind the list's items.
+    Friend Function SetBackgroundImage(ByVal listView As ListView, ByVal imagePath As String) As Boolean
 
         Dim item As NativeListViewItem
 
-        item.Text = text ' Set the text of the header.
-        item.TextMax = Len(item.Text) ' Set the text length.
-        item.Mask = &H2 ' Set the mask.
+        item.Text = imagePath ' Set the picture's path.
+        item.TextMax = Len(item.Text) ' Set the path length.
+        item.Mask = &H2 ' Set the mask: the picture comes from the path.
 
+        ' The item text gets no background of its own, so the picture shows through.
         ScanUtilities.SendMessage(listView.Handle, (&H1000 + 38), 0, CInt(-1))
 
         Dim result As Boolean = ScanUtilities.SendMessage(listView.Handle, (&H1000 + 68), 0, item)
